@@ -1,0 +1,456 @@
+Imports System.Drawing.Imaging
+Imports System.Runtime.InteropServices
+
+Public Module Bitmaps
+    Private SyncLockBitmaps As New Object
+
+    ''' <summary>
+    ''' The caller keeps b and must dispose it; RescaleFormat is cast to an InterpolationMode value.
+    ''' </summary>
+    Public Function ResizeBitmap(ByVal b As Bitmap, ByVal w As Integer, ByVal h As Integer, ByVal RescaleFormat As Integer) As Bitmap
+        Dim result As New Bitmap(w, h, PixelFormat.Format32bppArgb)
+        Dim g As Graphics = Graphics.FromImage(result)
+        g.SmoothingMode = Drawing2D.SmoothingMode.HighQuality
+        g.InterpolationMode = RescaleFormat
+        g.DrawImage(b, 0, 0, w, h)
+        g.Dispose()
+        Return result
+    End Function
+
+    ''' <summary>
+    ''' Draws b unscaled at (xPos, yPos) on a w x h canvas; anything past the edges is clipped. b is
+    ''' disposed, so callers must not use it afterwards.
+    ''' </summary>
+    Public Function BlitToFullBitmap(ByVal b As Bitmap, ByVal w As Integer, ByVal h As Integer, ByVal xPos As Integer, ByVal yPos As Integer) As Bitmap
+        Dim result As New Bitmap(w, h, PixelFormat.Format32bppArgb)
+        Dim g As Graphics = Graphics.FromImage(result)
+        g.SmoothingMode = Drawing2D.SmoothingMode.HighQuality
+        g.DrawImage(b, xPos, yPos, b.Width, b.Height)
+        g.Dispose()
+        b.Dispose()
+        Return result
+    End Function
+
+    ''' <summary>
+    ''' Redraws b into a new 32bpp ARGB bitmap and disposes b.
+    ''' </summary>
+    Public Function Make32BitARGB(ByVal b As Bitmap) As Bitmap
+        Dim result As New Bitmap(b.Width, b.Height, PixelFormat.Format32bppArgb)
+        Dim g As Graphics = Graphics.FromImage(result)
+        g.DrawImage(b, 0, 0, b.Width, b.Height)
+        g.Dispose()
+        b.Dispose()
+        Return result
+    End Function
+
+    ''' <summary>
+    ''' Weights for a 3x3 convolution. Each preset sets Factor to the weight sum so a flat area
+    ''' keeps its value; SetAllEqual sums to 1+4+1+4+16+4+1+4+1 = 36. Offset is added after the
+    ''' division.
+    ''' </summary>
+    Public Structure Matrix
+        Public TopLeft As Integer
+        Public TopMid As Integer
+        Public TopRight As Integer
+        Public MidLeft As Integer
+        Public Pixel As Integer
+        Public MidRight As Integer
+        Public BottomLeft As Integer
+        Public BottomMid As Integer
+        Public BottomRight As Integer
+        Public Factor As Integer
+        Public Offset As Integer
+        Public AlphaCeiling As Integer
+
+        Public Function GetAll() As Integer
+            Return TopLeft + TopMid + TopRight + MidLeft + Pixel + MidRight + BottomLeft + BottomMid + BottomRight
+        End Function
+
+        Public Sub SetAllEqual()
+            Me.BottomLeft = 1
+            Me.BottomMid = 4
+            Me.BottomRight = 1
+            Me.MidLeft = 4
+            Me.Pixel = 16
+            Me.MidRight = 4
+            Me.TopLeft = 1
+            Me.TopMid = 4
+            Me.TopRight = 1
+            Factor = GetAll()
+        End Sub
+
+        Public Sub SetLow()
+            BottomLeft = 1
+            BottomMid = 1
+            BottomRight = 1
+            MidLeft = 1
+            Pixel = 1
+            MidRight = 1
+            TopLeft = 1
+            TopMid = 1
+            TopRight = 1
+            Factor = GetAll()
+        End Sub
+
+        Public Sub SetMedium()
+            BottomLeft = 1
+            BottomMid = 2
+            BottomRight = 1
+            MidLeft = 2
+            Pixel = 4
+            MidRight = 2
+            TopLeft = 1
+            TopMid = 2
+            TopRight = 1
+            Factor = GetAll()
+        End Sub
+
+        Public Sub SetHigh()
+            BottomLeft = 1
+            BottomMid = 2
+            BottomRight = 1
+            MidLeft = 2
+            Pixel = 16
+            MidRight = 2
+            TopLeft = 1
+            TopMid = 2
+            TopRight = 1
+            Factor = GetAll()
+        End Sub
+
+        Public Sub SetHighest()
+            BottomLeft = 1
+            BottomMid = 2
+            BottomRight = 1
+            MidLeft = 2
+            Pixel = 64
+            MidRight = 2
+            TopLeft = 1
+            TopMid = 2
+            TopRight = 1
+            Factor = GetAll()
+        End Sub
+
+        Public Sub SetLowFlat()
+            BottomLeft = 0
+            BottomMid = 1
+            BottomRight = 0
+            MidLeft = 1
+            Pixel = 1
+            MidRight = 1
+            TopLeft = 0
+            TopMid = 1
+            TopRight = 0
+            Factor = GetAll()
+        End Sub
+
+        ''' <summary>
+        ''' Weights sum to 11 - 4 * 2 = 3, equal to Factor, so flat areas are unchanged: 100 all
+        ''' round gives (1100 - 800) / 3 = 100, while edges are amplified.
+        ''' </summary>
+        Public Sub Sharpen()
+            BottomLeft = 0
+            BottomMid = -2
+            BottomRight = 0
+            MidLeft = -2
+            Pixel = 11
+            MidRight = -2
+            TopLeft = 0
+            TopMid = -2
+            TopRight = 0
+            Factor = 3
+        End Sub
+    End Structure
+
+
+    ''' <summary>
+    ''' Filters b in place and returns the same bitmap. Neighbours are read from a clone, so every
+    ''' output pixel uses unfiltered input even though earlier pixels in the pass have already been
+    ''' rewritten. The one-pixel border keeps its colours, because the window at i writes the pixel
+    ''' one row down and one right.
+    ''' </summary>
+    Public Function BlurBitmapSrc(ByVal b As Bitmap, ByVal m As Matrix, Optional ByVal xStart As Integer = 0, Optional ByVal yStart As Integer = 0, Optional ByVal xEnd As Integer = 0, Optional ByVal yEnd As Integer = 0) As Bitmap
+        Dim buf As Bitmap = b.Clone
+        ' Both locks ask for 24bpp, so each pixel is three bytes in blue, green, red order
+        ' whatever b stores.
+        Dim p1 As BitmapData = b.LockBits(New Rectangle(0, 0, b.Width, b.Height), ImageLockMode.ReadWrite, Imaging.PixelFormat.Format24bppRgb)
+        Dim p2 As BitmapData = buf.LockBits(New Rectangle(0, 0, buf.Width, buf.Height), ImageLockMode.ReadWrite, Imaging.PixelFormat.Format24bppRgb)
+        Dim ps1 As Integer = p1.Stride
+        Dim ps2 As Integer = ps1 * 2
+        Dim sl1 As IntPtr = p1.Scan0
+        Dim sl2 As IntPtr = p2.Scan0
+        Dim nOffset As Integer = b.Height * p1.Stride
+        Dim buffer1 As Byte() = New Byte(nOffset - 1) {}
+        Dim buffer2 As Byte() = New Byte(nOffset - 1) {}
+        Marshal.Copy(sl1, buffer1, 0, nOffset)
+        Marshal.Copy(sl2, buffer2, 0, nOffset)
+        ' Bytes left to the start of the next row once the inner loop has stepped over Width - 2
+        ' pixels; e.g. Width 100 with stride 300 gives 300 - 294 = 6.
+        Dim nStride As Integer = ps1 - (b.Width - 2) * 3
+        Dim nWidth As Integer = b.Width - 2
+        Dim nHeight As Integer = b.Height - 2
+        Dim i As Integer = yStart * b.Width * 3 + xStart * 3
+        Dim x As Integer
+        Dim y As Integer
+        Dim res As Integer
+        ' A positive yEnd replaces the last row bound; zero keeps Height - 2.
+        If yEnd > 0 Then nHeight = yEnd
+        ' The filter loop and the copy back run under one module-wide lock, so only one call at a
+        ' time does this part.
+        SyncLock SyncLockBitmaps
+            For y = yStart To nHeight - 1
+                For x = xStart To nWidth - 1
+                    'R
+                    res = CInt((buffer2(i + 2) * m.TopLeft + buffer2(i + 5) * m.TopMid + buffer2(i + 8) * m.TopRight + buffer2(i + 2 + ps1) * m.MidLeft + buffer2(i + 5 + ps1) * m.Pixel + buffer2(i + 8 + ps1) * m.MidRight + buffer2(i + 2 + ps2) * m.BottomLeft + buffer2(i + 5 + ps2) * m.BottomMid + buffer2(i + 8 + ps2) * m.BottomRight) / m.Factor + m.Offset)
+                    ' "/" divides as Double and CInt rounds halves to even. The result is then
+                    ' clamped to a byte, since Sharpen's negative weights can push it below 0 or
+                    ' above 255. Factor must not be zero: the division then gives infinity or NaN
+                    ' and CInt throws OverflowException.
+                    If res < 0 Then res = 0
+                    If res > 255 Then res = 255
+                    ' i + 3 + ps1 is the middle pixel of the 3x3 window.
+                    buffer1(i + 5 + ps1) = CByte(res)
+                    'G
+                    res = CInt((buffer2(i + 1) * m.TopLeft + buffer2(i + 4) * m.TopMid + buffer2(i + 7) * m.TopRight + buffer2(i + 1 + ps1) * m.MidLeft + buffer2(i + 4 + ps1) * m.Pixel + buffer2(i + 7 + ps1) * m.MidRight + buffer2(i + 1 + ps2) * m.BottomLeft + buffer2(i + 4 + ps2) * m.BottomMid + buffer2(i + 7 + ps2) * m.BottomRight) / m.Factor + m.Offset)
+                    If res < 0 Then res = 0
+                    If res > 255 Then res = 255
+                    buffer1(i + 4 + ps1) = CByte(res)
+                    'B
+                    res = CInt((buffer2(i + 0) * m.TopLeft + buffer2(i + 3) * m.TopMid + buffer2(i + 6) * m.TopRight + buffer2(i + 0 + ps1) * m.MidLeft + buffer2(i + 3 + ps1) * m.Pixel + buffer2(i + 6 + ps1) * m.MidRight + buffer2(i + 0 + ps2) * m.BottomLeft + buffer2(i + 3 + ps2) * m.BottomMid + buffer2(i + 6 + ps2) * m.BottomRight) / m.Factor + m.Offset)
+                    If res < 0 Then res = 0
+                    If res > 255 Then res = 255
+                    buffer1(i + 3 + ps1) = CByte(res)
+                    i += 3
+                Next
+                i += nStride
+            Next
+            Marshal.Copy(buffer1, 0, sl1, nOffset)
+        End SyncLock
+        b.UnlockBits(p1)
+        buf.UnlockBits(p2)
+        buf.Dispose()
+        Return b
+
+    End Function
+
+    Private Declare Function GetTickCount Lib "Kernel32" () As Integer
+
+    ''' <summary>
+    ''' Modifies b in place. The 32bpp lock yields bytes in blue, green, red, alpha order, and with
+    ''' four bytes per pixel rows carry no padding, so stepping i by 4 visits every pixel.
+    ''' </summary>
+    Public Function SetAlphaLevels(b As Bitmap, AlphaCorrect As Integer) As Bitmap
+        Dim i2 As Integer
+        Dim clrBG As Color = b.GetPixel(1, 1)
+        clrBG = Color.FromArgb(243, 243, 243)
+        Dim data As System.Drawing.Imaging.BitmapData = b.LockBits(New Rectangle(0, 0, b.Width, b.Height), System.Drawing.Imaging.ImageLockMode.ReadWrite, Imaging.PixelFormat.Format32bppArgb)
+        Dim stride As Integer = data.Stride
+
+        Dim bytes As Integer = data.Stride * b.Height
+        Dim p As System.IntPtr = data.Scan0
+        Dim rgbValues(bytes - 1) As Byte
+        Runtime.InteropServices.Marshal.Copy(p, rgbValues, 0, bytes)
+
+        For i = 0 To bytes - 4 Step 4
+            Dim clr As Color = Color.FromArgb(rgbValues(i + 3), rgbValues(i + 2), rgbValues(i + 1), rgbValues(i))
+            ' The background test must come before the grey test, since 243,243,243 is itself grey
+            ' and would otherwise get alpha 12 + AlphaCorrect. Background pixels become fully
+            ' transparent with grey 80 left in the colour bytes.
+            If clr = clrBG Then
+                rgbValues(i + 3) = 0
+                rgbValues(i) = 80
+                rgbValues(i + 1) = 80
+                rgbValues(i + 2) = 80
+            Else
+                If rgbValues(i) = rgbValues(i + 1) AndAlso rgbValues(i) = rgbValues(i + 2) Then
+                    'Grayscale line work
+                    i2 = (255 - rgbValues(i)) + AlphaCorrect
+                    If i2 > 255 Then i2 = 255
+                    If i2 < 0 Then i2 = 0
+                    rgbValues(i + 3) = CByte(i2) 'Alpha
+                    rgbValues(i) = 0 'blue
+                    rgbValues(i + 1) = 0 'green
+                    rgbValues(i + 2) = 0 'red
+                ElseIf rgbValues(i) = 33 And rgbValues(i + 1) = 28 And rgbValues(i + 2) = 24 Then
+                    rgbValues(i) = 3 'blue
+                    rgbValues(i + 1) = 3 'green
+                    rgbValues(i + 2) = 3 'red
+                    rgbValues(i + 3) = 112 'Alpha
+                ElseIf rgbValues(i) = 23 And rgbValues(i + 1) = 18 And rgbValues(i + 2) = 14 Then
+                    rgbValues(i) = 3 'blue
+                    rgbValues(i + 1) = 3 'green
+                    rgbValues(i + 2) = 3 'red
+                    rgbValues(i + 3) = 255 'Alpha
+                Else
+                    rgbValues(i + 3) = 255 'Alpha
+                End If
+            End If
+        Next
+
+        Runtime.InteropServices.Marshal.Copy(rgbValues, 0, p, bytes)
+
+        b.UnlockBits(data)
+        Return b
+
+    End Function
+
+    Public Function SetAlphaLevelsMagenta(b As Bitmap) As Bitmap
+        Dim clrBG As Color = b.GetPixel(0, 0)
+        Dim data As System.Drawing.Imaging.BitmapData = b.LockBits(New Rectangle(0, 0, b.Width, b.Height), System.Drawing.Imaging.ImageLockMode.ReadWrite, Imaging.PixelFormat.Format32bppArgb)
+        Dim stride As Integer = data.Stride
+
+        Dim bytes As Integer = data.Stride * b.Height
+        Dim p As System.IntPtr = data.Scan0
+        Dim rgbValues(bytes - 1) As Byte
+        Runtime.InteropServices.Marshal.Copy(p, rgbValues, 0, bytes)
+
+        For i = 0 To bytes - 1 - 4 Step 4
+            ' Runs for every pixel, letting the UI process messages during the loop.
+            Application.DoEvents()
+            Dim clr As Color = Color.FromArgb(rgbValues(i + 3), rgbValues(i + 2), rgbValues(i + 1), rgbValues(i))
+            ' Matches exact blue, green, red bytes regardless of alpha.
+            If rgbValues(i) = 1 And rgbValues(i + 1) = 3 And rgbValues(i + 2) = 5 Then
+                rgbValues(i) = 255 'blue
+                rgbValues(i + 1) = 0 'green
+                rgbValues(i + 2) = 0 'red
+                rgbValues(i + 3) = 112 'Alpha
+            ElseIf rgbValues(i) = 1 And rgbValues(i + 1) = 3 And rgbValues(i + 2) = 15 Then
+                rgbValues(i) = 2 'blue
+                rgbValues(i + 1) = 2 'green
+                rgbValues(i + 2) = 2 'red
+                rgbValues(i + 3) = 255 'Alpha
+            End If
+        Next
+
+        Runtime.InteropServices.Marshal.Copy(rgbValues, 0, p, bytes)
+
+        b.UnlockBits(data)
+        Return b
+
+    End Function
+
+    Public Function SetMagentaBG(b As Bitmap) As Bitmap
+        Dim clrBG As Color = b.GetPixel(0, 0)
+        Dim data As System.Drawing.Imaging.BitmapData = b.LockBits(New Rectangle(0, 0, b.Width, b.Height), System.Drawing.Imaging.ImageLockMode.ReadWrite, Imaging.PixelFormat.Format32bppArgb)
+        Dim stride As Integer = data.Stride
+
+        Dim bytes As Integer = data.Stride * b.Height
+        Dim p As System.IntPtr = data.Scan0
+        Dim rgbValues(bytes - 1) As Byte
+        Runtime.InteropServices.Marshal.Copy(p, rgbValues, 0, bytes)
+
+        For i = 0 To bytes - 4 Step 4
+            Dim clr As Color = Color.FromArgb(rgbValues(i), rgbValues(i + 1), rgbValues(i + 2), rgbValues(i + 3))
+            ' Only pixels whose four bytes are all zero match, so the byte order passed above
+            ' makes no difference. They get magenta colour bytes but stay at alpha 0.
+            If clr = Color.FromArgb(0, 0, 0, 0) Then
+                rgbValues(i + 3) = 0
+                rgbValues(i) = 255
+                rgbValues(i + 1) = 0
+                rgbValues(i + 2) = 255
+            End If
+        Next
+
+        Runtime.InteropServices.Marshal.Copy(rgbValues, 0, p, bytes)
+
+        b.UnlockBits(data)
+        Return b
+
+    End Function
+
+    Public Function SetDarkBG(b As Bitmap) As Bitmap
+        Dim clrBG As Color = b.GetPixel(0, 0)
+        Dim data As System.Drawing.Imaging.BitmapData = b.LockBits(New Rectangle(0, 0, b.Width, b.Height), System.Drawing.Imaging.ImageLockMode.ReadWrite, Imaging.PixelFormat.Format32bppArgb)
+        Dim stride As Integer = data.Stride
+
+        Dim bytes As Integer = data.Stride * b.Height
+        Dim p As System.IntPtr = data.Scan0
+        Dim rgbValues(bytes - 1) As Byte
+        Runtime.InteropServices.Marshal.Copy(p, rgbValues, 0, bytes)
+
+        For i = 0 To bytes - 4 Step 4
+            Dim clr As Color = Color.FromArgb(rgbValues(i), rgbValues(i + 1), rgbValues(i + 2), rgbValues(i + 3))
+            ' Only all-zero pixels match; they get grey 50 colour bytes but stay at alpha 0.
+            If clr = Color.FromArgb(0, 0, 0, 0) Then
+                rgbValues(i + 3) = 0
+                rgbValues(i) = 50
+                rgbValues(i + 1) = 50
+                rgbValues(i + 2) = 50
+            End If
+        Next
+
+        Runtime.InteropServices.Marshal.Copy(rgbValues, 0, p, bytes)
+
+        b.UnlockBits(data)
+        Return b
+
+    End Function
+
+    Public Function Make8BitPNG(ByVal b As Bitmap) As Bitmap
+        Dim result As New Bitmap(b.Width, b.Height, PixelFormat.Format8bppIndexed)
+        Dim g As Graphics = Graphics.FromImage(result)
+        g.DrawImage(b, 0, 0, b.Width, b.Height)
+        g.Dispose()
+        b.Dispose()
+        Return result
+    End Function
+
+    ''' <summary>
+    ''' Reads four bytes per pixel, so b must already be 32bpp, e.g. from Make32BitARGB. A pixel
+    ''' gets index 1 when its HSL brightness exceeds 0.5; pure red (255, 0, 0) is exactly 0.5 and
+    ''' keeps index 0. Disposes b.
+    ''' </summary>
+    Public Function MakeMonoBitmap(ByVal b As Bitmap) As Bitmap
+
+        Dim bmd As Imaging.BitmapData = b.LockBits(New Rectangle(0, 0, b.Width, b.Height), Imaging.ImageLockMode.[ReadOnly], b.PixelFormat)
+        Dim bm As New Bitmap(b.Width, b.Height, Imaging.PixelFormat.Format1bppIndexed)
+        Dim x As Integer
+        Dim y As Integer
+        Dim i As Integer
+
+        Dim bmdNew As Imaging.BitmapData = bm.LockBits(New Rectangle(0, 0, bm.Width, bm.Height), Imaging.ImageLockMode.ReadWrite, Imaging.PixelFormat.Format1bppIndexed)
+
+        For y = 0 To b.Height - 1
+            For x = 0 To b.Width - 1
+
+                i = y * bmd.Stride + x * 4
+
+                Dim c As Color = Color.FromArgb(CInt(Runtime.InteropServices.Marshal.ReadByte(bmd.Scan0, i + 2)), CInt(Runtime.InteropServices.Marshal.ReadByte(bmd.Scan0, i + 1)), CInt(Runtime.InteropServices.Marshal.ReadByte(bmd.Scan0, i)))
+                If c.GetBrightness > 0.5 Then
+                    ' Only bright pixels are written; the rest keep the new bitmap's initial
+                    ' index.
+                    SetIndexedPixel(x, y, bmdNew, True)
+                End If
+
+            Next
+        Next
+
+        bm.UnlockBits(bmdNew)
+        b.UnlockBits(bmd)
+
+        b.Dispose()
+
+        Return bm
+
+    End Function
+
+    Private Sub SetIndexedPixel(ByVal x As Integer, ByVal y As Integer, ByVal bmd As Imaging.BitmapData, ByVal pixel As Boolean)
+
+        ' Eight pixels per byte, leftmost in the high bit: x = 10 uses byte 1 of the row with mask
+        ' &H20.
+        Dim index As Integer = y * bmd.Stride + (x >> 3)
+        Dim p As Byte = Runtime.InteropServices.Marshal.ReadByte(bmd.Scan0, index)
+        Dim mask As Byte = CByte(&H80 >> (x And &H7))
+
+        If pixel = True Then
+            p = p Or mask
+        Else
+            p = p And (CByte(Math.Pow(mask, 255)))
+        End If
+
+        Runtime.InteropServices.Marshal.WriteByte(bmd.Scan0, index, p)
+
+    End Sub
+
+
+End Module

@@ -1,0 +1,2606 @@
+Imports System.ComponentModel
+Imports System.Drawing.Drawing2D
+Imports System.Drawing.Imaging
+Imports System.Drawing.Text
+Imports System.Runtime.InteropServices
+Imports System.Security.Permissions
+Imports FreeImageAPI
+
+<ComClass(InteropBitmapRender.ClassId, InteropBitmapRender.InterfaceId, InteropBitmapRender.EventsId)> _
+Public Class InteropBitmapRender
+
+#Region "Constants"
+    Public Const ClassId As String = "700042b1-eb72-47b6-96a5-17399016950a"
+    Public Const InterfaceId As String = "4736cece-f9ac-4424-9d76-5c96c53e67d9"
+    Public Const EventsId As String = "1030b5a8-139f-4483-9c1e-4cd580ff17b0"
+#End Region
+
+#Region "COM Registration"
+    <EditorBrowsable(EditorBrowsableState.Never)> _
+    <ComRegisterFunction()> _
+    Private Shared Sub Register(ByVal t As Type)
+        ComRegistration.RegisterControl(t)
+    End Sub
+
+    <ComUnregisterFunction()> _
+    <EditorBrowsable(EditorBrowsableState.Never)> _
+    Private Shared Sub Unregister(ByVal t As Type)
+        ComRegistration.UnregisterControl(t)
+    End Sub
+#End Region
+
+#Region "Interop Events"
+    Public Shadows Event Click()
+    Public Event DblClick()
+
+    ''' <summary>
+    ''' Click is re-raised with no arguments for the COM events interface.
+    ''' </summary>
+    Private Sub InteropUserControl_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Click
+        RaiseEvent Click()
+    End Sub
+    Private Sub InteropUserControl_DoubleClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.DoubleClick
+        RaiseEvent DblClick()
+    End Sub
+#End Region
+
+#Region "Interop Properties"
+    Public Shadows Property Visible() As Boolean
+        Get
+            Return MyBase.Visible
+        End Get
+        Set(ByVal value As Boolean)
+            MyBase.Visible = value
+        End Set
+    End Property
+
+    Public Shadows Property Enabled() As Boolean
+        Get
+            Return MyBase.Enabled
+        End Get
+        Set(ByVal value As Boolean)
+            MyBase.Enabled = value
+        End Set
+    End Property
+
+    Public Property ForegroundColor() As Integer
+        Get
+            Return ActiveXControlHelpers.GetOleColorFromColor(MyBase.ForeColor)
+        End Get
+        Set(ByVal value As Integer)
+            MyBase.ForeColor = ActiveXControlHelpers.GetColorFromOleColor(value)
+        End Set
+    End Property
+
+    Public Property BackgroundColor() As Integer
+        Get
+            Return ActiveXControlHelpers.GetOleColorFromColor(MyBase.BackColor)
+        End Get
+        Set(ByVal value As Integer)
+            MyBase.BackColor = ActiveXControlHelpers.GetColorFromOleColor(value)
+        End Set
+    End Property
+
+    ''' <summary>
+    ''' Always reads as Nothing. A non-null value shows a blocking message box and is discarded.
+    ''' </summary>
+    Public Overrides Property BackgroundImage() As Image
+        Get
+            Return Nothing
+        End Get
+        Set(ByVal value As Image)
+            If Not (value Is Nothing) Then MsgBox("Setting the background image of an Interop UserControl is not supported, please use a PictureBox instead.", MsgBoxStyle.Information)
+            MyBase.BackgroundImage = Nothing
+        End Set
+    End Property
+#End Region
+
+#Region "Interop Methods"
+    Public Overrides Sub Refresh()
+        MyBase.Refresh()
+    End Sub
+
+    ' Keeps tabbing between COM host controls and this control working
+    Private Sub UserControl_LostFocus(ByVal sender As Object, ByVal e As EventArgs) Handles Me.LostFocus
+        ActiveXControlHelpers.HandleFocus(Me)
+    End Sub
+
+    ''' <summary>
+    ''' Raises Load, because COM hosts do not create the control the .NET way.
+    ''' </summary>
+    Public Sub New()
+        InitializeComponent()
+        ' Raise the Load event for COM hosts
+        Me.OnCreateControl()
+    End Sub
+
+    ''' <summary>
+    ''' COM hosts do not raise Enter. It is raised on WM_SETFOCUS, and on a mouse button press over
+    ''' a child when focus is outside the control. WM_DESTROY disposes the control unless disposal
+    ''' is already under way.
+    ''' </summary>
+    <SecurityPermission(SecurityAction.LinkDemand, Flags:=SecurityPermissionFlag.UnmanagedCode)> _
+    Protected Overrides Sub WndProc(ByRef m As Message)
+        Const WM_DESTROY As Integer = &H2
+        Const WM_SETFOCUS As Integer = &H7
+        Const WM_PARENTNOTIFY As Integer = &H210
+        Const WM_LBUTTONDOWN As Integer = &H201
+        Const WM_RBUTTONDOWN As Integer = &H204
+
+        If m.Msg = WM_SETFOCUS Then
+            Me.OnEnter(New EventArgs())
+        ElseIf m.Msg = WM_PARENTNOTIFY AndAlso _
+            (m.WParam.ToInt32() = WM_LBUTTONDOWN OrElse m.WParam.ToInt32() = WM_RBUTTONDOWN) Then
+            If Not Me.ContainsFocus Then
+                Me.OnEnter(New EventArgs())
+            End If
+        ElseIf m.Msg = WM_DESTROY AndAlso Not Me.IsDisposed AndAlso Not Me.Disposing Then
+            ' Make sure the host cleans the control up
+            Me.Dispose()
+        End If
+
+        MyBase.WndProc(m)
+    End Sub
+
+    Private Sub InteropUserControl_ControlAdded(ByVal sender As Object, ByVal e As ControlEventArgs) Handles Me.ControlAdded
+        ActiveXControlHelpers.WireUpHandlers(e.Control, AddressOf ValidationHandler)
+    End Sub
+
+    ' Raises the Leave, Validating and Validated events for COM hosts
+    Friend Sub ValidationHandler(ByVal sender As Object, ByVal e As EventArgs)
+        ' Does nothing while focus is still inside the control. A cancelled validation puts focus
+        ' back on the active child.
+        If Me.ContainsFocus Then Return
+
+        Me.OnLeave(e)
+
+        If Me.CausesValidation Then
+            Dim validationArgs As New CancelEventArgs()
+            Me.OnValidating(validationArgs)
+            If validationArgs.Cancel AndAlso Me.ActiveControl IsNot Nothing Then
+                Me.ActiveControl.Focus()
+            Else
+                Me.OnValidated(e)
+            End If
+        End If
+    End Sub
+#End Region
+
+#Region "Fields"
+    ''' <summary>
+    ''' Row slots for placing a subtitle. The 11-character ColorString and AlignmentString defaults
+    ''' give one digit per slot.
+    ''' </summary>
+    Const MAX_LINES As Integer = 11
+
+    Private m_Bitmap As Bitmap
+    Private m_BlankBitmap As Bitmap
+    Private m_drawMargins As Boolean = False
+    Private m_imageWidth As Integer
+    Private m_imageHeight As Integer
+    Private m_fileExtension As String = ".png"
+    Private m_imageFormat As ImageFormat = ImageFormat.Png
+    Private m_bitDepth As PixelFormat = PixelFormat.Format32bppArgb
+    Private m_subtitleText As String = ""
+    Private m_fontName As String = "Arial"
+    Private m_fontSizePixels As Integer = 32
+    Private m_fontColor As Color = Color.White
+    Private m_karaokeColor As Color = Color.Yellow
+    Private m_fontBold As Boolean = False
+    Private m_imageSoftening As Single = 0.0F
+    ''' <summary>
+    ''' The quality fields hold raw enum values. 2 is SmoothingMode.HighQuality, 4 is
+    ''' PixelOffsetMode.Half, 2 is CompositingQuality.HighQuality and 7 is
+    ''' InterpolationMode.HighQualityBicubic.
+    ''' </summary>
+    Private m_smoothingMode As Integer = 2
+    Private m_pixelOffsetMode As Integer = 4
+    Private m_compositingQuality As Integer = 2
+    Private m_InterpolationMode As Integer = 7
+    Private m_borderSize As Integer = 2
+    Private m_borderBlurDepth As Single = 0.0
+    ''' <summary>
+    ''' Holds a LineJoin value for outline corners. 2 is Round.
+    ''' </summary>
+    Private m_borderShape As Integer = 2
+    Private m_borderColor As Color = Color.Black
+    Private m_baseline As Single = 10
+    Private m_ceiling As Single = 10
+    Private m_marginLeft As Single = 10
+    Private m_marginRight As Single = 10
+    Private m_marginCentre As Single = 0
+    Private m_alignment As Integer = 2
+    Private m_spacing As Single = 0
+    Private m_rowSpacing As Integer = 2
+    Private m_ascentAdjust As Integer = 0
+    Private m_boxType As Integer = 0
+    Private m_boxPadLeft As Integer = 3
+    Private m_boxPadRight As Integer = 3
+    Private m_boxPadTop As Integer = 0
+    Private m_boxPadBottom As Integer = 0
+    Private m_boxOpacity As Integer = 100
+    Private m_shadowX As Integer = 0
+    Private m_shadowY As Integer = 0
+    Private m_scaleTransformX As Single = 1.0F
+    Private m_scaleTransformY As Single = 1.0F
+    Private m_cropBitmap As Boolean = False
+    Private m_xOffset3D As Integer
+    Private m_RightToLeft As Boolean
+    Private m_boldCharLeft As String
+    Private m_boldCharRight As String
+    Private m_isKaraokeSubtitle As Boolean
+    Private m_karaokeCharLeft As String
+    Private m_karaokeCharRight As String
+#End Region
+
+#Region "Public Properties"
+    ''' <summary>
+    ''' SaveBitmap and SaveBlankBitmapAs act only on 32 and 8. Any other value saves nothing.
+    ''' </summary>
+    Public Property BitDepth() As Integer
+        Get
+            Return m_bitDepth
+        End Get
+        Set(ByVal value As Integer)
+            m_bitDepth = value
+        End Set
+    End Property
+    Public Property ImageWidth() As Integer
+        Get
+            Return m_imageWidth
+        End Get
+        Set(ByVal value As Integer)
+            m_imageWidth = value
+        End Set
+    End Property
+    Public Property ImageHeight() As Integer
+        Get
+            Return m_imageHeight
+        End Get
+        Set(ByVal value As Integer)
+            m_imageHeight = value
+        End Set
+    End Property
+    Public Property BoldCharLeft() As String
+        Get
+            Return m_boldCharLeft
+        End Get
+        Set(ByVal value As String)
+            m_boldCharLeft = value
+        End Set
+    End Property
+    Public Property BoldCharRight() As String
+        Get
+            Return m_boldCharRight
+        End Get
+        Set(ByVal value As String)
+            m_boldCharRight = value
+        End Set
+    End Property
+    Public Property KaraokeCharLeft() As String
+        Get
+            Return m_karaokeCharLeft
+        End Get
+        Set(ByVal value As String)
+            m_karaokeCharLeft = value
+        End Set
+    End Property
+    Public Property KaraokeCharRight() As String
+        Get
+            Return m_karaokeCharRight
+        End Get
+        Set(ByVal value As String)
+            m_karaokeCharRight = value
+        End Set
+    End Property
+    ''' <summary>
+    ''' Only ".png", ".bmp" and ".tiff" change the format. Any other extension keeps the previous
+    ''' format.
+    ''' </summary>
+    Public Property FileExtension() As String
+        Get
+            Return m_fileExtension
+        End Get
+        Set(ByVal value As String)
+            m_fileExtension = value
+            If value = ".png" Then
+                m_imageFormat = ImageFormat.Png
+            ElseIf value = ".bmp" Then
+                m_imageFormat = ImageFormat.Bmp
+            ElseIf value = ".tiff" Then
+                m_imageFormat = ImageFormat.Tiff
+            End If
+
+        End Set
+    End Property
+    Public Property CroppedBitmap() As Boolean
+        Get
+            Return m_cropBitmap
+        End Get
+        Set(ByVal value As Boolean)
+            m_cropBitmap = value
+        End Set
+    End Property
+    Public Property FontColor() As Integer
+        Get
+            Return ActiveXControlHelpers.GetOleColorFromColor(m_fontColor)
+        End Get
+        Set(ByVal value As Integer)
+            m_fontColor = ActiveXControlHelpers.GetColorFromOleColor(value)
+        End Set
+    End Property
+    Public Property KaraokeColor() As Integer
+        Get
+            Return ActiveXControlHelpers.GetOleColorFromColor(m_karaokeColor)
+        End Get
+        Set(ByVal value As Integer)
+            m_karaokeColor = ActiveXControlHelpers.GetColorFromOleColor(value)
+        End Set
+    End Property
+
+    Public Property MyFontName() As String
+        Get
+            Return m_fontName
+        End Get
+        Set(ByVal value As String)
+            m_fontName = value
+        End Set
+    End Property
+    Public Property SubtitleText() As String
+        Get
+            Return m_subtitleText
+        End Get
+        Set(ByVal value As String)
+            m_subtitleText = value
+        End Set
+    End Property
+    Public Property Alignment() As Integer
+        Get
+            Return m_alignment
+        End Get
+        Set(ByVal value As Integer)
+            m_alignment = value
+        End Set
+    End Property
+    Public Property BorderSize() As Integer
+        Get
+            Return m_borderSize
+        End Get
+        Set(ByVal value As Integer)
+            m_borderSize = value
+        End Set
+    End Property
+    ''' <summary>
+    ''' The Integer property truncates any fractional blur depth set through COM.
+    ''' </summary>
+    Public Property BorderBlurDepth() As Integer
+        Get
+            Return m_borderBlurDepth
+        End Get
+        Set(ByVal value As Integer)
+            m_borderBlurDepth = value
+        End Set
+    End Property
+    Public Property ImageSoften() As Single
+        Get
+            Return m_imageSoftening
+        End Get
+        Set(ByVal value As Single)
+            m_imageSoftening = value
+        End Set
+    End Property
+    Public Property SmoothingModeText() As Integer
+        Get
+            Return m_smoothingMode
+        End Get
+        Set(ByVal value As Integer)
+            m_smoothingMode = value
+        End Set
+    End Property
+    Public Property InterpolationModeText() As Integer
+        Get
+            Return m_InterpolationMode
+        End Get
+        Set(ByVal value As Integer)
+            m_InterpolationMode = value
+        End Set
+
+    End Property
+    Public Property PixelOffsetModeText() As Integer
+        Get
+            Return m_pixelOffsetMode
+        End Get
+        Set(ByVal value As Integer)
+            m_pixelOffsetMode = value
+        End Set
+    End Property
+    Public Property CompositingQualityText() As Integer
+        Get
+            Return m_compositingQuality
+        End Get
+        Set(ByVal value As Integer)
+            m_compositingQuality = value
+        End Set
+    End Property
+    Public Property BoxType() As Integer
+        Get
+            Return m_boxType
+        End Get
+        Set(ByVal value As Integer)
+            m_boxType = value
+        End Set
+    End Property
+    Public Property Baseline() As Single
+        Get
+            Return m_baseline
+        End Get
+        Set(ByVal value As Single)
+            m_baseline = value
+        End Set
+    End Property
+    Public Property Ceiling() As Single
+        Get
+            Return m_ceiling
+        End Get
+        Set(ByVal value As Single)
+            m_ceiling = value
+        End Set
+    End Property
+    Public Property MarginLeft() As Single
+        Get
+            Return m_marginLeft
+        End Get
+        Set(ByVal value As Single)
+            m_marginLeft = value
+        End Set
+    End Property
+    Public Property MarginRight() As Single
+        Get
+            Return m_marginRight
+        End Get
+        Set(ByVal value As Single)
+            m_marginRight = value
+        End Set
+    End Property
+    Public Property MarginCentre() As Single
+        Get
+            Return m_marginCentre
+        End Get
+        Set(ByVal value As Single)
+            m_marginCentre = value
+        End Set
+    End Property
+    Public Property RowSpacing() As Integer
+        Get
+            Return m_rowSpacing
+        End Get
+        Set(ByVal value As Integer)
+            m_rowSpacing = value
+        End Set
+    End Property
+    Public Property AscentAdjust() As Integer
+        Get
+            Return m_ascentAdjust
+        End Get
+        Set(ByVal value As Integer)
+            m_ascentAdjust = value
+        End Set
+    End Property
+    Public Property BoxPadLeft() As Integer
+        Get
+            Return m_boxPadLeft
+        End Get
+        Set(ByVal value As Integer)
+            m_boxPadLeft = value
+        End Set
+    End Property
+    Public Property BoxPadRight() As Integer
+        Get
+            Return m_boxPadRight
+        End Get
+        Set(ByVal value As Integer)
+            m_boxPadRight = value
+        End Set
+    End Property
+    Public Property BoxPadTop() As Integer
+        Get
+            Return m_boxPadTop
+        End Get
+        Set(ByVal value As Integer)
+            m_boxPadTop = value
+        End Set
+    End Property
+    Public Property BoxPadBottom() As Integer
+        Get
+            Return m_boxPadBottom
+        End Get
+        Set(ByVal value As Integer)
+            m_boxPadBottom = value
+        End Set
+    End Property
+    Public Property ShadowX() As Integer
+        Get
+            Return m_shadowX
+        End Get
+        Set(ByVal value As Integer)
+            m_shadowX = value
+        End Set
+    End Property
+    Public Property ShadowY() As Integer
+        Get
+            Return m_shadowY
+        End Get
+        Set(ByVal value As Integer)
+            m_shadowY = value
+        End Set
+    End Property
+    Public Property FontSize() As Integer
+        Get
+            Return m_fontSizePixels
+        End Get
+        Set(ByVal value As Integer)
+            m_fontSizePixels = value
+        End Set
+    End Property
+    Public Property FontBold() As Boolean
+        Get
+            Return m_fontBold
+        End Get
+        Set(ByVal value As Boolean)
+            m_fontBold = value
+        End Set
+    End Property
+    Public Property BorderShape() As Integer
+        Get
+            Return m_borderShape
+        End Get
+        Set(ByVal value As Integer)
+            m_borderShape = value
+        End Set
+    End Property
+    ''' <summary>
+    ''' Unlike FontColor, this takes a .NET ARGB integer, not an OLE colour. Its alpha is replaced
+    ''' when drawing: 254 in DrawBitmap, 245 elsewhere.
+    ''' </summary>
+    Public Property BorderColor() As Integer
+        Get
+            Return m_borderColor.ToArgb()
+        End Get
+        Set(ByVal value As Integer)
+            m_borderColor = System.Drawing.Color.FromArgb(value)
+        End Set
+    End Property
+    Public Property BoxOpacity() As Integer
+        Get
+            Return m_boxOpacity
+        End Get
+        Set(ByVal value As Integer)
+            m_boxOpacity = value
+        End Set
+    End Property
+    Public Property CharacterSpacing() As Single
+        Get
+            Return m_spacing
+        End Get
+        Set(ByVal value As Single)
+            m_spacing = value
+        End Set
+    End Property
+
+    Public Property ScaleTransformX() As Single
+        Get
+            Return m_scaleTransformX
+        End Get
+        Set(ByVal value As Single)
+            m_scaleTransformX = value
+        End Set
+    End Property
+    Public Property ScaleTransformY() As Single
+        Get
+            Return m_scaleTransformY
+        End Get
+        Set(ByVal value As Single)
+            m_scaleTransformY = value
+        End Set
+    End Property
+    Public Property xOffset3D() As Integer
+        Get
+            Return m_xOffset3D
+        End Get
+        Set(ByVal value As Integer)
+            m_xOffset3D = value
+        End Set
+    End Property
+    ''' <summary>
+    ''' Holds a PictureBoxSizeMode value.
+    ''' </summary>
+    Public Property PreviewSizeMode() As Integer
+        Get
+            Return pbPreview.SizeMode
+        End Get
+        Set(ByVal value As Integer)
+            pbPreview.SizeMode = value
+        End Set
+    End Property
+    Public Property PictureBoxWidth() As Integer
+        Get
+            Return pbPreview.Width
+        End Get
+        Set(ByVal value As Integer)
+            pbPreview.Width = value
+        End Set
+    End Property
+    Public Property PictureBoxHeight() As Integer
+        Get
+            Return pbPreview.Height
+        End Get
+        Set(ByVal value As Integer)
+            pbPreview.Height = value
+        End Set
+    End Property
+    Public Property isRightToLeft() As Boolean
+        Get
+            Return m_RightToLeft
+        End Get
+        Set(ByVal value As Boolean)
+            m_RightToLeft = value
+        End Set
+    End Property
+    Public Property CanAutoScroll() As Boolean
+        Get
+            Return Me.AutoScroll
+        End Get
+        Set(ByVal value As Boolean)
+            Me.AutoScroll = value
+        End Set
+    End Property
+    Public Property DrawMargins() As Boolean
+        Get
+            Return m_drawMargins
+        End Get
+        Set(ByVal value As Boolean)
+            m_drawMargins = value
+        End Set
+    End Property
+    Public Property KaraokeSubtitle() As Boolean
+        Get
+            Return m_isKaraokeSubtitle
+        End Get
+        Set(ByVal value As Boolean)
+            m_isKaraokeSubtitle = value
+        End Set
+    End Property
+
+
+#End Region
+
+#Region "Events"
+    Public Event BitmapDrawn()
+    Public Event BitmapSaved()
+#End Region
+
+    ''' <summary>
+    ''' Maps per-row alignment digits to the Alignment values used below: 1 to 0 (left), 2 to 2
+    ''' (centre), 3 to 1 (right). Any other digit means centre. Block alignment (3) is never
+    ''' produced.
+    ''' </summary>
+    Private Function SpotAlignToNetAlign(ByVal spotAlign As Integer) As Integer
+        Select Case spotAlign
+            Case 1
+                Return 0
+            Case 2
+                Return 2
+            Case 3
+                Return 1
+            Case Else
+                Return 2
+        End Select
+    End Function
+
+
+    ''' <summary>
+    ''' Saves Bitmap
+    ''' </summary>
+    ''' <param name="bitmapName">Name of Produced Bitmap</param>
+    Public Sub SaveBitmap(ByVal bitmapName As String)
+        If (m_Bitmap Is Nothing) Then Exit Sub
+        ' Only BitDepth values 32 and 8 write a file. Any other value returns without saving.
+        If (m_bitDepth = 32) Then
+            m_Bitmap.Save(bitmapName, m_imageFormat)
+        ElseIf (m_bitDepth = 8) Then
+            Dim trans As Byte()
+            Dim freeBitmap As FIBITMAP
+            ' Wu quantisation to 8 bits puts the magenta fill from the 8-bit drawing path into the
+            ' palette. The loop below looks for it as an exact 255,0,255 entry.
+            freeBitmap = FreeImage.CreateFromBitmap(m_Bitmap)
+            freeBitmap = FreeImage.ConvertColorDepth(freeBitmap, FREE_IMAGE_COLOR_DEPTH.FICD_08_BPP, FREE_IMAGE_QUANTIZE.FIQ_WUQUANT, True)
+            Dim p As Palette = FreeImage.GetPaletteEx(freeBitmap)
+            Dim i As Integer
+            Dim colour As RGBQUAD
+            ' Magenta background becomes the transparent index
+            For i = 0 To p.Count - 1
+                colour = p(i)
+                If (colour.rgbBlue = 255 AndAlso colour.rgbGreen = 0 AndAlso colour.rgbRed = 255) Then
+                    FreeImageAPI.FreeImage.SetTransparentIndex(freeBitmap, i)
+                    Exit For
+                End If
+            Next
+            ' The transparency table is read after SetTransparentIndex, so it already holds the
+            ' magenta entry's alpha.
+            trans = FreeImage.GetTransparencyTableEx(freeBitmap)
+            For i = 0 To p.Count - 1
+                colour = p(i)
+                ' Palette entries whose red and blue are equal and whose green is under two thirds
+                ' of blue lean towards the magenta background. Their alpha comes from the red/blue
+                ' average and their colour is set to black. Example: R=B=200, G=40 gives 60 < 200,
+                ' so alpha = 255 - 200 = 55. Pure magenta gives alpha 0.
+                If (colour.rgbBlue = colour.rgbRed) AndAlso ((colour.rgbGreen * 1.5) < colour.rgbBlue) Then
+                    ' CInt makes the sum an Integer, because two Bytes can overflow: 255 + 255
+                    ' does not fit in a Byte. The "/" gives a Double, which is rounded back into
+                    ' the Byte.
+                    trans(i) = 255 - ((CInt(colour.rgbBlue) + colour.rgbRed) / 2)
+                    colour.rgbBlue = 0
+                    colour.rgbRed = 0
+                    colour.rgbGreen = 0
+                    p(i) = colour
+                ElseIf (colour.rgbBlue = colour.rgbRed) AndAlso (colour.rgbGreen < colour.rgbBlue) Then
+                    colour.rgbBlue = colour.rgbGreen
+                    colour.rgbRed = colour.rgbBlue
+                    p(i) = colour
+                End If
+            Next
+            ' The edited alpha table is written back before saving. The 8-bit file is always PNG,
+            ' whatever FileExtension says.
+            FreeImage.SetTransparencyTable(freeBitmap, trans)
+            FreeImage.SaveEx(freeBitmap, bitmapName, FREE_IMAGE_FORMAT.FIF_PNG)
+            FreeImage.Unload(freeBitmap)
+        End If
+    End Sub
+
+
+    ''' <summary>
+    ''' param must hold a Bitmap at index 0 and a string at index 1. The bitmap is disposed, so the
+    ''' caller must not use it afterwards.
+    ''' </summary>
+    Public Sub SaveTheBitmap(ByVal param As Object)
+        Dim fileName As String
+        Dim bm As Bitmap
+        bm = param(0)
+        fileName = param(1)
+        bm.Dispose()
+    End Sub
+
+    Public Sub SaveBlankBitmapAs(ByVal bitmapName As String)
+        If (m_BlankBitmap Is Nothing) Then Exit Sub
+
+        If (m_bitDepth = 32) Then
+            m_BlankBitmap.Save(bitmapName, m_imageFormat)
+        ElseIf (m_bitDepth = 8) Then
+            Dim trans As Byte()
+            Dim freeBitmap As FIBITMAP
+            freeBitmap = FreeImage.CreateFromBitmap(m_BlankBitmap)
+            freeBitmap = FreeImage.ConvertColorDepth(freeBitmap, FREE_IMAGE_COLOR_DEPTH.FICD_08_BPP, FREE_IMAGE_QUANTIZE.FIQ_WUQUANT, True)
+
+            Dim p As Palette = FreeImage.GetPaletteEx(freeBitmap)
+
+            Dim i As Integer
+            Dim colour As RGBQUAD
+
+            For i = 0 To p.Count - 1
+                colour = p(i)
+                If (colour.rgbBlue = 255 AndAlso colour.rgbGreen = 0 AndAlso colour.rgbRed = 255) Then
+                    FreeImageAPI.FreeImage.SetTransparentIndex(freeBitmap, i)
+                    Exit For
+                End If
+            Next
+
+            trans = FreeImage.GetTransparencyTableEx(freeBitmap)
+            For i = 0 To p.Count - 1
+                colour = p(i)
+                ' The blank-image variant alpha-keys every entry with zero green and some red and
+                ' blue, then clears red and blue. Those entries come out black with alpha 255
+                ' minus the red/blue average.
+                If (colour.rgbBlue > 0 AndAlso colour.rgbGreen = 0 AndAlso colour.rgbRed > 0) Then
+                    trans(i) = 255 - ((CInt(colour.rgbBlue) + colour.rgbRed) / 2)
+                    colour.rgbBlue = 0
+                    colour.rgbRed = 0
+                    p(i) = colour
+                End If
+            Next
+            FreeImage.SetTransparencyTable(freeBitmap, trans)
+            FreeImage.SaveEx(freeBitmap, bitmapName, FREE_IMAGE_FORMAT.FIF_PNG)
+            FreeImage.Unload(freeBitmap)
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' param must hold a Bitmap at index 0 and a string at index 1. The bitmap is disposed, so the
+    ''' caller must not use it afterwards.
+    ''' </summary>
+    Public Sub SaveBlankBitmap(ByVal param As Object)
+        Dim fileName As String
+        Dim bm As Bitmap
+        bm = param(0)
+        fileName = param(1)
+        bm.Dispose()
+    End Sub
+
+    ''' <summary>
+    ''' Creating a FontFamily for a name that is not installed throws ArgumentException, which is
+    ''' reported here as the style not existing.
+    ''' </summary>
+    Public Function FontStyleExists(ByVal fontFamilyName As String, ByVal fontStyle As FontStyle) As Boolean
+        ' This code overcomes a bug in GDI+ that ignores missing fonts and fakes their appearance:
+        Try
+            Using fontFamily As New FontFamily(fontFamilyName)
+                Return fontFamily.IsStyleAvailable(fontStyle)
+            End Using
+        Catch ex As ArgumentException
+            Return False
+        End Try
+    End Function
+
+
+    Public Sub DrawBitmap(Optional ByRef xPos As Integer = Nothing, _
+                          Optional ByRef yPos As Integer = Nothing, _
+                          Optional ByRef outputWidth As Integer = Nothing, _
+                          Optional ByRef outputHeight As Integer = Nothing, _
+                          Optional ByVal IsItalic As Boolean = False, _
+                          Optional ByVal rowNumber As Integer = 0, _
+                          Optional ByVal ColorString As String = "00000000000", _
+                          Optional ByVal AlignmentString As String = "00000000000")
+        Dim bgColor As Color
+        Dim baselineY As Single
+        Dim ceilingY As Single
+        Dim imgWidth As Integer
+        Dim imgHeight As Integer
+        Dim leftMarginX As Single
+        Dim rightMarginX As Single
+        Dim brushBorder As System.Drawing.SolidBrush
+        Dim brushBox As System.Drawing.SolidBrush
+        Dim descentProportional As Single
+        Dim lFontEm As Single
+        Dim lFontAscent As Single
+        Dim lineSpacing As Single
+        Dim leading As Single
+        Dim TextBounds As Rectangle
+        Dim normalFont As Font = Nothing
+        Dim italicFont As Font = Nothing
+        Dim boldFont As Font = Nothing
+        Dim newLogicalFontNormal As Font = Nothing
+        Dim underlineFont As Font
+        Dim rectBox As Rectangle
+        Dim rectVector() As Rectangle
+        Dim c, r As Integer
+        Dim szText As SizeF
+        Dim isHalfBold As Boolean
+        Dim boolIsItalic As Boolean
+        Dim boolIsUnderline As Boolean
+        Dim boolKaraoke As Boolean
+        Dim curPos As Single
+        Dim curPosDelta As Single
+        Dim outputGraphic As Graphics
+        Dim rectBorderMargin As Rectangle
+        Dim curPosX As Integer
+        Dim blockPosX As Integer
+        Dim curLogicalWidth As Integer
+        Dim rowTop, centerYOffset As Single
+        Dim tmpYpos As Integer
+        Dim charFormat As StringFormat
+        Dim imageText As String
+        Dim tmpValueForeColor As String
+        Dim blurMatrix As Bitmaps.Matrix
+        Dim s_Alpha As Integer = 254
+
+        imgWidth = m_imageWidth
+        imgHeight = m_imageHeight
+        ' Baseline, Ceiling and the side margins are percentages of the image size. Example:
+        ' height 576 with Baseline 10 gives baselineY 518.4, and Ceiling 10 gives ceilingY 57.6.
+        baselineY = imgHeight * (100 - m_baseline) / 100
+        ceilingY = imgHeight * m_ceiling / 100
+        leftMarginX = m_imageWidth * m_marginLeft / 100
+        rightMarginX = m_imageWidth * m_marginRight / 100
+
+        Dim fontstylebold As FontStyle
+        If m_fontBold Then
+            fontstylebold = FontStyle.Bold
+        Else
+            fontstylebold = FontStyle.Regular
+        End If
+
+        ' Only use the styles the font really provides
+        Dim regularExists As Boolean = FontStyleExists(m_fontName, FontStyle.Regular)
+        Dim italicExists As Boolean = FontStyleExists(m_fontName, FontStyle.Italic)
+        Dim underlineExists As Boolean = FontStyleExists(m_fontName, FontStyle.Underline)
+        Dim boldExists As Boolean = FontStyleExists(m_fontName, FontStyle.Bold)
+
+        'Set fonts according to the setting
+        If fontstylebold = FontStyle.Regular And regularExists Then
+            normalFont = New Font(m_fontName, FontSize, fontstylebold, GraphicsUnit.Pixel)
+            newLogicalFontNormal = New Font(m_fontName, FontSize, fontstylebold, GraphicsUnit.Pixel)
+            fontstylebold = FontStyle.Regular
+        ElseIf fontstylebold = FontStyle.Regular And boldExists Then
+            normalFont = New Font(m_fontName, FontSize, FontStyle.Bold, GraphicsUnit.Pixel)
+            newLogicalFontNormal = New Font(m_fontName, FontSize, FontStyle.Bold, GraphicsUnit.Pixel)
+            fontstylebold = FontStyle.Bold
+        End If
+        If italicExists Then
+            italicFont = New Font(m_fontName, FontSize, FontStyle.Italic, GraphicsUnit.Pixel)
+        End If
+        If boldExists Then
+            boldFont = New Font(m_fontName, FontSize, FontStyle.Bold, GraphicsUnit.Pixel)
+        End If
+        If underlineExists Then
+            underlineFont = New Font(m_fontName, FontSize, FontStyle.Underline, GraphicsUnit.Pixel)
+        End If
+
+        Dim fontBrush As New SolidBrush(m_fontColor)
+        brushBorder = New System.Drawing.SolidBrush(Color.FromArgb(s_Alpha, m_borderColor))
+        ' BoxOpacity is a percentage turned into alpha. Example: 50 gives 127.5, which CInt rounds
+        ' to 128. 100 gives 255.
+        brushBox = New System.Drawing.SolidBrush(Color.FromArgb(CInt((m_boxOpacity * 255 / 100)), Color.Black))
+        ' Box types 130 and 132 are always fully opaque, whatever BoxOpacity is.
+        If m_boxType = 130 Or m_boxType = 132 Then brushBox.Color = Color.FromArgb(255, Color.Black)
+
+        ' Each draw creates a new image in m_Bitmap. DisposeBitmap releases the one currently
+        ' held.
+        m_Bitmap = New Bitmap(imgWidth, imgHeight, PixelFormat.Format32bppArgb)
+
+        outputGraphic = Graphics.FromImage(m_Bitmap)
+
+        ' Design units are scaled by font.Size read as points. Example: FontSize 32 at DpiY 96
+        ' gives lFontEm = 96 × 32 / 72 = 42.67.
+        lFontEm = GetPixelsFromDesignUnits(normalFont.FontFamily.GetEmHeight(normalFont.Style), normalFont, outputGraphic.DpiY)
+        lFontAscent = GetPixelsFromDesignUnits(normalFont.FontFamily.GetCellAscent(normalFont.Style), normalFont, outputGraphic.DpiY)
+        lineSpacing = GetPixelsFromDesignUnits(normalFont.FontFamily.GetLineSpacing(normalFont.Style), normalFont, outputGraphic.DpiY)
+        descentProportional = GetPixelsFromDesignUnits(normalFont.FontFamily.GetCellDescent(normalFont.Style), normalFont, outputGraphic.DpiY)
+        ' Leading is line spacing minus ascent and descent. It is used to place each row's glyph
+        ' origin.
+        leading = lineSpacing - (lFontAscent + descentProportional)
+        '=============================================================
+        bgColor = Color.FromArgb(0, 255, 255, 255)  'transparent
+        outputGraphic.Clear(bgColor)
+
+
+        ' In 8-bit mode the image is flooded with exact magenta, which SaveBitmap keys to
+        ' transparent. This colour and the 255,0,255 test in SaveBitmap must stay in step.
+        If m_bitDepth = 8 Then
+            Dim brushPink As SolidBrush = New SolidBrush(Color.Magenta)
+            outputGraphic.FillRectangle(brushPink, New Rectangle(0, 0, imgWidth, imgHeight))
+        End If
+
+        outputGraphic.SmoothingMode = m_smoothingMode
+        outputGraphic.PixelOffsetMode = m_pixelOffsetMode
+        outputGraphic.InterpolationMode = InterpolationMode.HighQualityBilinear
+        outputGraphic.CompositingQuality = m_compositingQuality
+
+        Dim myLineStringsArray() As String
+
+        ' Lines split only on CR LF, so a lone LF stays inside a line. Empty text still gives one
+        ' empty line, so rectVector always has at least one entry.
+        myLineStringsArray = Split(m_subtitleText, vbNewLine)
+
+        ReDim rectVector(myLineStringsArray.Length - 1)
+        curLogicalWidth = 0
+        blockPosX = 0
+        ' Block alignment: centre the widest line, all lines start at the same x
+        If m_alignment = 3 Then
+            For c = 0 To myLineStringsArray.Length - 1
+                Dim myLineStringArray() As Char
+                myLineStringArray = myLineStringsArray(c).ToCharArray()
+                szText = Me.GetStringSizeF(myLineStringArray, outputGraphic, normalFont, italicFont, newLogicalFontNormal)
+
+                ' CharacterSpacing is added once per gap: n characters, markup included, give n-1
+                ' gaps. Example: 10 characters at spacing 2 add 18.
+                szText.Width += (myLineStringArray.Length * m_spacing) - m_spacing
+
+                If (szText.Width > curLogicalWidth) Then
+                    curLogicalWidth = szText.Width
+                    blockPosX = CInt((imgWidth - curLogicalWidth) / 2)
+                End If
+            Next
+        End If
+
+        Dim firstEmptyLine As Integer = StringArrayFirstEmptyLine(myLineStringsArray)
+        Dim lastEmptyLine As Integer = StringArrayLastEmptyLine(myLineStringsArray)
+        boolKaraoke = False
+        szText = System.Drawing.Size.Empty
+        m_isKaraokeSubtitle = True
+        m_alignment = Alignment
+
+        ' Pass 1: borders, shadows and boxes
+        For r = 0 To myLineStringsArray.Length - 1
+            Dim myLineStringArray() As Char
+            myLineStringArray = myLineStringsArray(r).ToCharArray()
+            ' Braces are left out of the measured width only. The drawing loops still treat them
+            ' as ordinary characters.
+            If myLineStringsArray(r).Contains("{") Or myLineStringsArray(r).Contains("}") Then
+                szText = Me.GetStringSizeF(myLineStringsArray(r).Replace("{", "").Replace("}", "").ToCharArray(), outputGraphic, normalFont, italicFont, newLogicalFontNormal)
+
+            Else
+                szText = Me.GetStringSizeF(myLineStringArray, outputGraphic, normalFont, italicFont, newLogicalFontNormal)
+            End If
+
+            szText.Width += (myLineStringArray.Length * m_spacing) - m_spacing
+            Dim noDesignNextRow As Boolean = False
+            Dim rectMaxHeight As Integer
+            Dim rowMaxHeight As Integer
+
+
+            ' If rowNumber plus the line count goes past 10, rowNumber is pulled back so the block
+            ' fits in MAX_LINES slots, and the first row is pinned to the ceiling. Example: 3
+            ' lines at rowNumber 9 gives 12 > 10, so rowNumber becomes 8. rowNumber is ByVal, so
+            ' pass 2 sees the clamped value.
+            If rowNumber + myLineStringsArray.Length > 10 Then
+                rowNumber = MAX_LINES - myLineStringsArray.Length
+                noDesignNextRow = True
+            End If
+
+            ' Free slots are 11 minus the line count, never below 1. This keeps the division below
+            ' away from zero and negative values.
+            rowMaxHeight = MAX_LINES - myLineStringsArray.Length
+            If (rowMaxHeight <= 0) Then
+                rowMaxHeight = 1
+            End If
+            ' Step in pixels per unit of rowNumber. Example: baselineY 518.4, ceilingY 57.6, two
+            ' lines, lFontEm 42.67, RowSpacing 2 gives (460.8 - 83.33) / 9 = 41.94. Stored in an
+            ' Integer, that becomes 42.
+            rectMaxHeight = ((baselineY - ceilingY - (myLineStringsArray.Length * lFontEm - m_rowSpacing)) / rowMaxHeight)
+
+            ' With more than 8 lines, rows before the first empty line stack down from the ceiling
+            ' and rows after the last empty line stack up from the baseline. Rows from the first
+            ' to the last empty line keep the previous row's rowTop, because rowTop lives outside
+            ' the loop.
+            If myLineStringsArray.Length > 8 Then
+                If firstEmptyLine = -1 Or (lastEmptyLine > -1 And r > lastEmptyLine) Then
+                    rowTop = baselineY - lFontEm * myLineStringsArray.Length + lFontEm * r - rowNumber * rectMaxHeight + m_rowSpacing
+                ElseIf r < firstEmptyLine Then
+                    rowTop = ceilingY + (lFontEm * r) + IIf(Not (r = 0), m_rowSpacing, 0)
+                End If
+
+            Else
+                ' Rows stack up from the baseline, and each rowNumber unit lifts them by
+                ' rectMaxHeight. Example (2 lines, rowNumber 0, RowSpacing 2, em 42.67, baselineY
+                ' 518.4): row 0 at 435.07, row 1 at 475.73. Here the spacing term is added, which
+                ' moves each row down by RowSpacing for every row below it.
+                rowTop = baselineY - lFontEm * myLineStringsArray.Length + lFontEm * r - rowNumber * rectMaxHeight + m_rowSpacing * ((myLineStringsArray.Length - 1) - r)
+
+            End If
+
+            If (noDesignNextRow) Then
+                If (r = 0) Then
+                    rowTop = ceilingY
+                End If
+            End If
+
+            ' No row may start above the ceiling. Tall blocks are squeezed against it rather than
+            ' pushed off the top.
+            If rowTop < ceilingY Then rowTop = ceilingY
+            ' end of calculations
+
+            centerYOffset = lFontEm - normalFont.Height + leading + m_ascentAdjust - m_borderSize
+            ' The glyph origin is shifted down by em minus font height plus leading and
+            ' AscentAdjust, and up by BorderSize so the outline stays inside the row. normalFont
+            ' here is whatever the markup of the previous row left selected.
+            tmpYpos = rowTop + centerYOffset
+
+            ' AlignmentString holds one digit per row: 1 left, 2 centre, 3 right. The all-zero
+            ' default keeps Alignment. Any other string must have at least as many characters as
+            ' lines, and digits only, or Substring or CInt throws. The last row's value stays in
+            ' m_alignment after the call.
+            If AlignmentString <> "00000000000" Then
+                m_alignment = SpotAlignToNetAlign(CInt(AlignmentString.Substring(r, 1)))
+            End If
+
+            ' Alignment 0 is left margin, 1 is right margin, 2 is image centre and 3 is the shared
+            ' block start. Example for right alignment: 720 - 72 - 300 = 348. Any other value
+            ' keeps curPosX from the previous row, or 0 on the first row.
+            If (m_alignment = 0) Then
+                curPosX = leftMarginX
+            ElseIf (m_alignment = 2) Then
+                curPosX = (imgWidth - szText.Width) / 2
+            ElseIf (m_alignment = 1) Then
+                curPosX = imgWidth - rightMarginX - szText.Width
+            ElseIf m_alignment = 3 Then
+                curPosX = blockPosX
+            End If
+            ' MarginCentre and xOffset3D are added after alignment, so they shift every alignment
+            ' mode alike.
+            curPosX += m_marginCentre
+            curPosX = curPosX + m_xOffset3D
+
+            ' The margin guide is drawn into the output image itself, once per row, so it is saved
+            ' with the subtitle.
+            If (m_drawMargins) Then
+                rectBorderMargin = New Rectangle()
+                rectBorderMargin.X = leftMarginX
+                rectBorderMargin.Y = ceilingY
+                rectBorderMargin.Width = imgWidth - (leftMarginX + rightMarginX)
+                rectBorderMargin.Height = baselineY - ceilingY
+                outputGraphic.DrawRectangle(New Pen(Color.Cyan, 1), rectBorderMargin)
+
+            End If
+
+            rectBox = New Rectangle()
+            ' Box types below 132 hug the text, padded by BoxPad values and the border. Example: x
+            ' = 200 - 3 - 2 = 195, width = 300 + 3 + 3 + 4 = 310. Types above 131 span the full
+            ' image width.
+            If (m_boxType < 132) Then
+                rectBox.X = curPosX - m_boxPadLeft - m_borderSize
+                ' In this method the box is lowered by half of centerYOffset.
+                ' DrawBitmapBorderAndShadow and DrawBitmapRightToLeft use rowTop alone.
+                rectBox.Y = CInt(rowTop) - m_boxPadTop + centerYOffset / 2
+                rectBox.Width = CInt(szText.Width) + m_boxPadLeft + m_boxPadRight + (m_borderSize * 2)
+                rectBox.Height = CInt(lFontEm) + m_boxPadTop + m_boxPadBottom
+
+            ElseIf (m_boxType > 131) Then
+
+                rectBox.X = 0
+                rectBox.Y = CInt(rowTop) - m_boxPadTop + centerYOffset / 2
+                rectBox.Width = imgWidth
+                rectBox.Height = CInt(lFontEm) + m_boxPadTop + m_boxPadBottom
+            End If
+            ' Any 3D offset widens the box to the full image so the shifted text stays covered.
+            If (m_xOffset3D <> 0) Then
+                rectBox.X = 0
+                rectBox.Width = imgWidth
+            End If
+
+
+            ' Boxes are filled only for types above 128, and only when the line has width beyond
+            ' its spacing gaps. An empty line therefore gets no box.
+            If (m_boxType > 128) And Not m_borderBlurDepth AndAlso _
+             (szText.Width - ((myLineStringArray.Length * m_spacing) - m_spacing)) > 0 Then
+                outputGraphic.FillRectangle(brushBox, rectBox)
+            End If
+
+
+            ' Every row's box is kept, filled or not, for the crop bounds and for the blur start
+            ' row.
+            rectVector(r) = rectBox
+
+            boolIsItalic = False
+            isHalfBold = False
+            boolIsUnderline = False
+            imageText = ""
+            curPos = 0
+
+            ' Shadows are drawn inside this block, so a BorderSize of 0 also turns off the shadow.
+            If (m_borderSize > 0) Then
+                Dim charStartPos As Integer
+
+
+                For charStartPos = 0 To myLineStringsArray(r).Length - 1
+                    ' '<' and '>' switch italic on and off and each draws as a space. That is why
+                    ' GetStringSizeF measures them as a space.
+                    If (myLineStringArray(charStartPos) = "<") Then
+                        boolIsItalic = True
+                        imageText = " "
+                        normalFont = italicFont
+                        If (italicExists) Then
+                            fontstylebold = FontStyle.Italic
+                        End If
+                    ElseIf (myLineStringArray(charStartPos) = ">") Then
+                        boolIsItalic = False
+                        imageText = " "
+                        normalFont = newLogicalFontNormal
+                        If (regularExists) Then
+                            fontstylebold = FontStyle.Regular
+                        End If
+                    ElseIf (myLineStringArray(charStartPos) = m_boldCharLeft) Then
+                        isHalfBold = True
+                        imageText = ""
+                        normalFont = boldFont
+                        If (boldExists) Then
+                            fontstylebold = FontStyle.Bold
+                        End If
+                    ElseIf (myLineStringArray(charStartPos) = m_boldCharRight) Then
+                        isHalfBold = False
+                        imageText = ""
+                        normalFont = newLogicalFontNormal
+                        If (regularExists) Then
+                            fontstylebold = FontStyle.Regular
+                        End If
+                    ElseIf (myLineStringArray(charStartPos) = m_karaokeCharLeft) Then
+                        fontBrush.Color = m_karaokeColor
+                        imageText = ""
+                    ElseIf (myLineStringArray(charStartPos) = m_karaokeCharRight) Then
+                        fontBrush.Color = m_fontColor
+                        imageText = ""
+                    ElseIf (myLineStringArray(charStartPos) = ChrW(1)) Then
+                        imageText = ""
+                    ElseIf (myLineStringArray(charStartPos) = ChrW(2)) Then
+                        imageText = ""
+                    ElseIf (myLineStringArray(charStartPos) = ChrW(3)) Then
+                        imageText = ""
+                    ElseIf (myLineStringArray(charStartPos) = ChrW(4)) Then
+                        imageText = ""
+                    ElseIf (myLineStringArray(charStartPos) = ChrW(5)) Then
+                        imageText = ""
+                    ElseIf (myLineStringArray(charStartPos) = ChrW(6)) Then
+                        imageText = ""
+                    ElseIf (myLineStringArray(charStartPos) = ChrW(7)) Then
+                        imageText = ""
+                    Else
+                        ' Single text point
+                        imageText = myLineStringArray(charStartPos)
+                    End If
+
+                    ' The effective style comes from the markup state, limited to the styles the
+                    ' font has. The IsItalic argument then forces italic on the whole subtitle.
+                    If (isHalfBold) And Not (boolIsItalic) Then
+                        If (boldExists) Then
+                            fontstylebold = FontStyle.Bold
+                        End If
+                    ElseIf (boolIsItalic) And Not (isHalfBold) Then
+                        If (italicExists) Then
+                            fontstylebold = FontStyle.Italic
+                        End If
+                    ElseIf (boolIsItalic) And (isHalfBold) Then
+                        If (italicExists) And (boldExists) Then
+                            fontstylebold = FontStyle.Bold Or FontStyle.Italic
+                        End If
+                    ElseIf (regularExists) Then
+                        fontstylebold = FontStyle.Regular
+                    End If
+                    If IsItalic Then
+                        fontstylebold = fontstylebold Or FontStyle.Italic
+                    End If
+                    If boolIsUnderline Then
+                        fontstylebold = fontstylebold Or FontStyle.Underline
+                    End If
+                    If isHalfBold Then
+                        fontstylebold = fontstylebold Or FontStyle.Bold
+                    End If
+
+                    ' create a string format
+                    charFormat = System.Drawing.StringFormat.GenericTypographic
+                    charFormat.FormatFlags = System.Drawing.StringFormatFlags.FitBlackBox
+                    charFormat.Alignment = StringAlignment.Near
+                    Dim outlinePaths As New GraphicsPath
+                    ' emSize is FontSize in pixels, matching the GraphicsUnit.Pixel fonts. Point
+                    ' takes integers, so each character's x is rounded from the running Single
+                    ' position.
+                    outlinePaths.AddString(imageText, _
+                           normalFont.FontFamily, _
+                           fontstylebold, _
+                           FontSize, _
+                           New Point(curPosX + curPos, tmpYpos), _
+                           charFormat)
+
+                    ' The pen is twice BorderSize because a stroke straddles the path edge. Pass 2
+                    ' fills over the inner half. Example: BorderSize 2 gives a 4 px pen and 2 px
+                    ' of visible outline.
+                    Dim outlinePen As New Pen(brushBorder, m_borderSize * 2)
+                    outlinePen.LineJoin = m_borderShape
+                    outputGraphic.SmoothingMode = m_smoothingMode
+                    outputGraphic.PixelOffsetMode = m_pixelOffsetMode
+                    outputGraphic.InterpolationMode = m_InterpolationMode
+                    outputGraphic.CompositingQuality = m_compositingQuality
+                    outputGraphic.TextRenderingHint = TextRenderingHint.AntiAliasGridFit
+
+                    outputGraphic.DrawPath(outlinePen, outlinePaths)
+                    ' Only positive offsets make a shadow. The shadow is the same outline stroke,
+                    ' moved, not a filled copy of the text.
+                    If (ShadowX > 0) Or (ShadowY > 0) Then
+                        outlinePaths.Reset()
+                        outlinePaths.AddString(imageText, _
+                               normalFont.FontFamily, _
+                               fontstylebold, _
+                               FontSize, _
+                               New Point(curPosX + curPos + ShadowX, tmpYpos + ShadowY), _
+                               charFormat)
+
+
+                        outputGraphic.DrawPath(outlinePen, outlinePaths)
+                    End If
+
+                    ' Determine horizontal size of char string, add to horiz offset
+                    szText = MeasureString(imageText, outputGraphic, normalFont)
+                    curPosDelta = szText.Width
+
+                    curPos += curPosDelta + m_spacing
+                Next
+
+                curPosDelta = 0.0
+                curPos = 0.0
+
+            End If
+
+        Next
+
+        ' The blur runs between the passes, so only outlines, shadows and boxes are softened while
+        ' pass 2 stays sharp. Math.Round uses banker's rounding: depth 2.5 gives 2 passes and 3.5
+        ' gives 4.
+        If m_borderBlurDepth > 0 Then
+
+            blurMatrix.SetHigh()
+            For iCount As Integer = 1 To CInt(Math.Round(m_borderBlurDepth))
+                ' Each pass replaces m_Bitmap with the returned image.
+                m_Bitmap = Bitmaps.BlurBitmapSrc32(m_Bitmap, blurMatrix, 0, rectVector(0).Y, 0, 0)
+            Next
+            m_Bitmap = Bitmaps.SetAlphaLevels3(m_Bitmap, m_borderColor, s_Alpha)
+        End If
+
+        ' Pass 2: the characters themselves
+        For r = 0 To myLineStringsArray.Length - 1
+            Dim myLineStringArray() As Char
+            myLineStringArray = myLineStringsArray(r).ToCharArray()
+            If myLineStringsArray(r).Contains("{") Or myLineStringsArray(r).Contains("}") Then
+                szText = Me.GetStringSizeF(myLineStringsArray(r).Replace("{", "").Replace("}", "").ToCharArray(), outputGraphic, normalFont, italicFont, newLogicalFontNormal)
+
+            Else
+                szText = Me.GetStringSizeF(myLineStringArray, outputGraphic, normalFont, italicFont, newLogicalFontNormal)
+            End If
+
+            szText.Width += (myLineStringArray.Length * m_spacing) - m_spacing
+            Dim noDesignNextRow As Boolean = False
+            Dim rectMaxHeight As Integer
+            Dim rowMaxHeight As Integer
+
+
+            If rowNumber + myLineStringsArray.Length > 10 Then
+                rowNumber = MAX_LINES - myLineStringsArray.Length
+                noDesignNextRow = True
+            End If
+
+            rowMaxHeight = MAX_LINES - myLineStringsArray.Length
+            If (rowMaxHeight <= 0) Then
+                rowMaxHeight = 1
+            End If
+            rectMaxHeight = ((baselineY - ceilingY - (myLineStringsArray.Length * lFontEm - m_rowSpacing)) / rowMaxHeight)
+
+            If myLineStringsArray.Length > 8 Then
+                If firstEmptyLine = -1 Or (lastEmptyLine > -1 And r > lastEmptyLine) Then
+                    rowTop = baselineY - lFontEm * myLineStringsArray.Length + lFontEm * r - rowNumber * rectMaxHeight + m_rowSpacing
+                ElseIf r < firstEmptyLine Then
+                    rowTop = ceilingY + (lFontEm * r) + IIf(Not (r = 0), m_rowSpacing, 0)
+                End If
+
+            Else
+                rowTop = baselineY - lFontEm * myLineStringsArray.Length + lFontEm * r - rowNumber * rectMaxHeight + m_rowSpacing * ((myLineStringsArray.Length - 1) - r)
+
+            End If
+
+            If (noDesignNextRow) Then
+                If (r = 0) Then
+                    rowTop = ceilingY
+                End If
+            End If
+
+            If rowTop < ceilingY Then rowTop = ceilingY
+            ' end of calculations
+
+            centerYOffset = lFontEm - normalFont.Height + leading + m_ascentAdjust - m_borderSize
+            tmpYpos = rowTop + centerYOffset
+
+            If AlignmentString <> "00000000000" Then
+                m_alignment = SpotAlignToNetAlign(CInt(AlignmentString.Substring(r, 1)))
+            End If
+
+            If (m_alignment = 0) Then
+                curPosX = leftMarginX
+            ElseIf (m_alignment = 2) Then
+                curPosX = (imgWidth - szText.Width) / 2
+            ElseIf (m_alignment = 1) Then
+                curPosX = imgWidth - rightMarginX - szText.Width
+            ElseIf m_alignment = 3 Then
+                curPosX = blockPosX
+            End If
+            curPosX += m_marginCentre
+            curPosX = curPosX + m_xOffset3D
+
+            boolIsItalic = False
+            isHalfBold = False
+            boolIsUnderline = False
+            tmpValueForeColor = ""
+            curPos = 0
+
+            ' Vertical color change
+            fontBrush.Color = m_fontColor
+            ' ColorString gives each row a base colour, one character per row. '0' and '7' mean
+            ' FontColor, and an unknown character keeps FontColor. It needs at least one character
+            ' per line or Substring throws.
+            Select Case (ColorString.Substring(r, 1))
+                Case "0", "7" : fontBrush.Color = m_fontColor
+                Case "1" : fontBrush.Color = Color.Red
+                Case "2" : fontBrush.Color = Color.Green
+                Case "3" : fontBrush.Color = Color.Yellow
+                Case "4" : fontBrush.Color = Color.Blue
+                Case "5" : fontBrush.Color = Color.Magenta
+                Case "6" : fontBrush.Color = Color.Cyan
+            End Select
+
+            Dim charPos As Integer
+            For charPos = 0 To myLineStringsArray(r).Length - 1
+                If (myLineStringArray(charPos) = "<") Then
+                    boolIsItalic = True
+                    tmpValueForeColor = " "
+                    normalFont = italicFont
+                    If (italicExists) Then
+                        ' '<' adds italic here, but the style resolution below replaces
+                        ' fontstylebold from the flags anyway.
+                        fontstylebold = fontstylebold Or FontStyle.Italic
+                    End If
+
+                ElseIf (myLineStringArray(charPos) = ">") Then
+                    boolIsItalic = False
+                    tmpValueForeColor = " "
+                    normalFont = newLogicalFontNormal
+                    If (regularExists) Then
+                        fontstylebold = FontStyle.Regular
+                    End If
+
+                ElseIf (myLineStringArray(charPos) = m_boldCharLeft) Then
+                    isHalfBold = True
+                    tmpValueForeColor = ""
+                    normalFont = boldFont
+                    If (boldExists) Then
+                        fontstylebold = fontstylebold Or FontStyle.Bold
+                    End If
+
+                ElseIf (myLineStringArray(charPos) = m_boldCharRight) Then
+                    isHalfBold = False
+                    tmpValueForeColor = ""
+                    normalFont = newLogicalFontNormal
+                    If (regularExists) Then
+                        fontstylebold = FontStyle.Regular
+                    End If
+
+                ElseIf (myLineStringArray(charPos) = m_karaokeCharLeft) Then
+                    ' boolKaraoke is reset only once per call. An opening karaoke marker with no
+                    ' closing one colours the following lines as well.
+                    fontBrush.Color = m_karaokeColor
+                    boolKaraoke = True
+                    tmpValueForeColor = ""
+
+                ElseIf (myLineStringArray(charPos) = m_karaokeCharRight) Then
+                    fontBrush.Color = m_fontColor
+                    boolKaraoke = False
+                    tmpValueForeColor = ""
+
+                ElseIf (myLineStringArray(charPos) = ChrW(1)) Then 'RED
+                    tmpValueForeColor = ""
+                    fontBrush.Color = Color.Red
+                ElseIf (myLineStringArray(charPos) = ChrW(2)) Then 'GRN
+                    tmpValueForeColor = ""
+                    fontBrush.Color = Color.Green
+                ElseIf (myLineStringArray(charPos) = ChrW(3)) Then 'YEL
+                    tmpValueForeColor = ""
+                    fontBrush.Color = Color.Yellow
+                ElseIf (myLineStringArray(charPos) = ChrW(4)) Then 'BLU
+                    tmpValueForeColor = ""
+                    fontBrush.Color = Color.Blue
+                ElseIf (myLineStringArray(charPos) = ChrW(5)) Then 'MAG
+                    tmpValueForeColor = ""
+                    fontBrush.Color = Color.Magenta
+                ElseIf (myLineStringArray(charPos) = ChrW(6)) Then 'CYA
+                    tmpValueForeColor = ""
+                    fontBrush.Color = Color.Cyan
+                ElseIf (myLineStringArray(charPos) = ChrW(7)) Then 'WHI
+                    tmpValueForeColor = ""
+                    fontBrush.Color = m_fontColor
+                Else
+                    ' Single text point
+                    tmpValueForeColor = myLineStringArray(charPos)
+                End If
+
+                ' While karaoke is on, its colour wins over the colour codes and over ColorString.
+                If boolKaraoke Then
+                    fontBrush.Color = m_karaokeColor
+                End If
+
+                If (isHalfBold) And Not (boolIsItalic) Then
+                    'its a half bold
+                    If (boldExists) Then
+                        fontstylebold = FontStyle.Bold
+                    End If
+                ElseIf (boolIsItalic) And Not (isHalfBold) Then
+                    'its a half italic
+                    If (italicExists) Then
+                        fontstylebold = FontStyle.Italic
+                    End If
+                ElseIf (boolIsItalic) And (isHalfBold) Then
+                    'its a half italic and bold
+                    If (italicExists) And (boldExists) Then
+                        fontstylebold = FontStyle.Bold Or FontStyle.Italic
+                    End If
+                ElseIf (regularExists) Then
+                    fontstylebold = FontStyle.Regular
+                End If
+
+                If IsItalic Then
+                    fontstylebold = fontstylebold Or FontStyle.Italic
+                End If
+                If boolIsUnderline Then
+                    fontstylebold = fontstylebold Or FontStyle.Underline
+                End If
+                If isHalfBold Then
+                    fontstylebold = fontstylebold Or FontStyle.Bold
+                End If
+
+                ' create a string format
+                charFormat = System.Drawing.StringFormat.GenericTypographic
+                charFormat.FormatFlags = System.Drawing.StringFormatFlags.FitBlackBox
+                charFormat.Alignment = StringAlignment.Near
+
+                Dim newPath = New GraphicsPath
+                newPath.AddString(tmpValueForeColor, _
+                     normalFont.FontFamily, _
+                     fontstylebold, _
+                     FontSize, _
+                     New Point(curPosX + curPos, tmpYpos), _
+                     charFormat)
+
+                outputGraphic.SmoothingMode = m_smoothingMode
+                outputGraphic.PixelOffsetMode = m_pixelOffsetMode
+                outputGraphic.InterpolationMode = m_InterpolationMode
+                outputGraphic.CompositingQuality = m_compositingQuality
+                outputGraphic.TextRenderingHint = TextRenderingHint.AntiAliasGridFit
+
+                ' The fill goes over the outline drawn in pass 1, which is why outlines must be
+                ' drawn first.
+                outputGraphic.FillPath(fontBrush, newPath)
+
+
+                szText = MeasureString(tmpValueForeColor, outputGraphic, normalFont)
+                curPosDelta = szText.Width
+                curPos += curPosDelta + m_spacing
+
+            Next
+        Next
+
+        ' The bounds take the leftmost box x, the widest box width, and the summed box heights
+        ' from the first row's top. A margin of 1.5 × RowSpacing plus 4 px is added. Example: two
+        ' 43 px boxes with RowSpacing 2 give 86 + 3 + 4 = 93.
+        TextBounds = GetTextBounds(rectVector)
+        TextBounds.Height = CInt(((TextBounds.Height) + (m_rowSpacing * 1.5)))
+        TextBounds.Height = TextBounds.Height + 4
+        ' xPos and yPos always report the bounds. outputWidth and outputHeight are the full image
+        ' size unless CroppedBitmap is set.
+        If m_cropBitmap Then m_Bitmap = Bitmaps.CropBitmap(m_Bitmap, TextBounds.X, TextBounds.Y, TextBounds.Width, TextBounds.Height)
+        ' Softening runs after cropping, so it blurs only the kept area.
+        If m_imageSoftening > 0.0F Then Bitmaps.BlurBitmap(m_Bitmap, m_imageSoftening)
+
+        ' Disposal errors are ignored so the ByRef outputs below are still set.
+        Try
+            If Not newLogicalFontNormal Is Nothing Then newLogicalFontNormal.Dispose()
+            If Not italicFont Is Nothing Then italicFont.Dispose()
+            If Not normalFont Is Nothing Then normalFont.Dispose()
+            outputGraphic.Dispose()
+            fontBrush.Dispose()
+            brushBorder.Dispose()
+            brushBox.Dispose()
+        Catch ex As Exception
+        End Try
+
+        xPos = TextBounds.X
+        yPos = TextBounds.Y
+        outputWidth = m_Bitmap.Width
+        outputHeight = m_Bitmap.Height
+    End Sub
+
+    ''' <summary>
+    ''' Uses the same transparent or magenta background as the drawing methods, so SaveBlankBitmapAs
+    ''' can key magenta in 8-bit mode.
+    ''' </summary>
+    Public Sub CreateBlankBitmap()
+        Dim bgColor As Color
+        Dim imgWidth As Integer
+        Dim imgHeight As Integer
+
+        imgWidth = m_imageWidth
+        imgHeight = m_imageHeight
+        m_BlankBitmap = New Bitmap(imgWidth, imgHeight, System.Drawing.Imaging.PixelFormat.Format32bppArgb)
+        Dim outputGraphic As Graphics = System.Drawing.Graphics.FromImage(m_BlankBitmap)
+
+        bgColor = Color.FromArgb(0, 255, 255, 255)  'transparent
+
+        outputGraphic.Clear(bgColor)
+        If m_bitDepth = 8 Then
+            Dim brushPink As SolidBrush = New SolidBrush(Color.Magenta)
+            outputGraphic.FillRectangle(brushPink, New Rectangle(0, 0, imgWidth, imgHeight))
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Same two-pass layout as DrawBitmap, with these differences. Margins and baseline are whole
+    ''' pixels. All styles are created without checking the font. Row spacing is subtracted. There
+    ''' is no AlignmentString, no karaoke or underline, and the border alpha is 245.
+    ''' </summary>
+    Public Sub DrawBitmapBorderAndShadow(Optional ByRef xPos As Integer = Nothing, _
+                                         Optional ByRef yPos As Integer = Nothing, _
+                                         Optional ByRef outputWidth As Integer = Nothing, _
+                                         Optional ByRef outputHeight As Integer = Nothing, _
+                                         Optional ByVal IsItalic As Boolean = False, _
+                                         Optional ByVal rowNumber As Integer = 0, _
+                                         Optional ByVal ColorString As String = "00000000000")
+        Dim bgColor As Color
+        Dim baselineY As Integer
+        Dim ceilingY As Integer
+        Dim imgWidth As Integer
+        Dim imgHeight As Integer
+        Dim leftMarginX As Integer
+        Dim rightMarginX As Integer
+        Dim brushBorder As System.Drawing.SolidBrush
+        Dim brushBox As System.Drawing.SolidBrush
+        Dim descentProportional As Single
+        Dim lFontEm As Single
+        Dim lFontAscent As Single
+        Dim lineSpacing As Single
+        Dim leading As Single
+        Dim italicFont As Font
+        Dim TextBounds As Rectangle
+        Dim normalFont, boldFont As Font
+        Dim rectBox As Rectangle
+        Dim rectVector() As Rectangle
+        Dim c, r, charPos As Integer
+        Dim szText As SizeF
+        Dim isHalfBold As Boolean
+        Dim boolIsItalic As Boolean
+        Dim curPos As Single
+        Dim curPosDelta As Single
+        Dim outputGraphic As Graphics
+        Dim rectBorderMargin As Rectangle
+        Dim curPosX As Integer
+        Dim blockPosX As Integer
+        Dim curLogicalWidth As Integer
+        Dim tmpYPos As Integer
+        Dim rowTop, centerYOffset As Single
+        Dim charFormat As StringFormat
+        Dim imageText As String
+        Dim tmpValueForeColor As String
+        Dim blurMatrix As Bitmaps.Matrix
+        Dim s_Alpha As Integer = 245
+
+        imgWidth = m_imageWidth
+        imgHeight = m_imageHeight
+        ' baselineY and ceilingY are Integers here, so they are rounded. Example: 518.4 becomes
+        ' 518.
+        baselineY = imgHeight * (100 - m_baseline) / 100
+        ceilingY = imgHeight * m_ceiling / 100
+        leftMarginX = m_imageWidth * m_marginLeft / 100
+        rightMarginX = m_imageWidth * m_marginRight / 100
+        Dim fontstylebold As FontStyle
+        If m_fontBold Then
+            fontstylebold = FontStyle.Bold
+        Else
+            fontstylebold = FontStyle.Regular
+        End If
+        'Set fonts according to the setting
+        normalFont = New Font(m_fontName, FontSize, fontstylebold, GraphicsUnit.Pixel)
+        Dim newLogicalFontNormal As Font = New Font(m_fontName, FontSize, fontstylebold, GraphicsUnit.Pixel)
+        italicFont = New Font(m_fontName, FontSize, FontStyle.Italic, GraphicsUnit.Pixel)
+        boldFont = New Font(m_fontName, FontSize, FontStyle.Bold, GraphicsUnit.Pixel)
+
+        Dim fontBrush As New SolidBrush(m_fontColor)
+        brushBorder = New System.Drawing.SolidBrush(Color.FromArgb(s_Alpha, m_borderColor))
+        brushBox = New System.Drawing.SolidBrush(Color.FromArgb(CInt((m_boxOpacity * 255 / 100)), Color.Black))
+        ' Box types 130 and 132 ignore BoxOpacity here as well.
+        If m_boxType = 130 Or m_boxType = 132 Then brushBox.Color = Color.FromArgb(255, Color.Black)
+
+        m_Bitmap = New Bitmap(imgWidth, imgHeight, PixelFormat.Format32bppArgb)
+
+        outputGraphic = Graphics.FromImage(m_Bitmap)
+
+        lFontEm = GetPixelsFromDesignUnits(normalFont.FontFamily.GetEmHeight(normalFont.Style), normalFont, outputGraphic.DpiY)
+        lFontAscent = GetPixelsFromDesignUnits(normalFont.FontFamily.GetCellAscent(normalFont.Style), normalFont, outputGraphic.DpiY)
+        lineSpacing = GetPixelsFromDesignUnits(normalFont.FontFamily.GetLineSpacing(normalFont.Style), normalFont, outputGraphic.DpiY)
+        descentProportional = GetPixelsFromDesignUnits(normalFont.FontFamily.GetCellDescent(normalFont.Style), normalFont, outputGraphic.DpiY)
+        leading = lineSpacing - (lFontAscent + descentProportional)
+        '=============================================================
+        bgColor = Color.FromArgb(0, 255, 255, 255)  'transparent
+        outputGraphic.Clear(bgColor)
+
+
+        If m_bitDepth = 8 Then
+            Dim brushPink As SolidBrush = New SolidBrush(Color.Magenta)
+            outputGraphic.FillRectangle(brushPink, New Rectangle(0, 0, imgWidth, imgHeight))
+        End If
+
+        outputGraphic.SmoothingMode = m_smoothingMode
+        outputGraphic.InterpolationMode = InterpolationMode.HighQualityBicubic
+        outputGraphic.CompositingQuality = CompositingQuality.HighQuality
+
+        Dim myLineStringsArray() As String
+
+        myLineStringsArray = Split(m_subtitleText, vbNewLine)
+
+        ReDim rectVector(myLineStringsArray.Length - 1)
+        curLogicalWidth = 0
+        blockPosX = 0
+        If m_alignment = 3 Then
+            For c = 0 To myLineStringsArray.Length - 1
+                Dim myLineStringArray() As Char
+                myLineStringArray = myLineStringsArray(c).ToCharArray()
+                szText = Me.GetStringSizeF(myLineStringArray, outputGraphic, normalFont, italicFont, newLogicalFontNormal)
+
+                szText.Width += (myLineStringArray.Length * m_spacing) - m_spacing
+
+                If (szText.Width > curLogicalWidth) Then
+                    curLogicalWidth = szText.Width
+                    blockPosX = CInt((imgWidth - curLogicalWidth) / 2)
+                End If
+            Next
+        End If
+
+        ' Pass 1: borders, shadows and boxes
+        For r = 0 To myLineStringsArray.Length - 1
+            Dim myLineStringArray() As Char
+            myLineStringArray = myLineStringsArray(r).ToCharArray()
+            szText = Me.GetStringSizeF(myLineStringArray, outputGraphic, normalFont, italicFont, newLogicalFontNormal)
+            szText.Width += (myLineStringArray.Length * m_spacing) - m_spacing
+            Dim noDesignNextRow As Boolean = False
+            Dim rectMaxHeight As Integer
+            Dim rowMaxHeight As Integer
+            If rowNumber + myLineStringsArray.Length > 10 Then
+                rowNumber = MAX_LINES - myLineStringsArray.Length
+                noDesignNextRow = True
+            End If
+            rowMaxHeight = MAX_LINES - myLineStringsArray.Length
+            If (rowMaxHeight <= 0) Then
+                rowMaxHeight = 1
+            End If
+            rectMaxHeight = ((baselineY - ceilingY - (myLineStringsArray.Length * lFontEm - m_rowSpacing)) / rowMaxHeight)
+            ' The spacing term is subtracted, so higher rows move up. Example with 2 lines: row 0
+            ' at 518 - 85.33 - 2 = 430.67.
+            rowTop = baselineY - lFontEm * myLineStringsArray.Length + lFontEm * r - rowNumber * rectMaxHeight - m_rowSpacing * ((myLineStringsArray.Length - 1) - r)
+            If (noDesignNextRow) Then
+                If (r = 0) Then
+                    rowTop = ceilingY
+                End If
+            End If
+
+            If (rowTop < ceilingY) Then
+                rowTop = ceilingY
+            End If
+
+            ' end of calculations
+            centerYOffset = lFontEm - normalFont.Height + leading + m_ascentAdjust - m_borderSize
+            tmpYPos = rowTop + centerYOffset
+
+            If (m_alignment = 0) Then
+                curPosX = leftMarginX
+            ElseIf (m_alignment = 2) Then
+                curPosX = (imgWidth - szText.Width) / 2
+            ElseIf (m_alignment = 1) Then
+                curPosX = imgWidth - rightMarginX - szText.Width
+            ElseIf m_alignment = 3 Then
+                curPosX = blockPosX
+            End If
+            curPosX += m_marginCentre
+            curPosX = curPosX + m_xOffset3D
+
+            If (m_drawMargins) Then
+                rectBorderMargin = New Rectangle()
+                rectBorderMargin.X = leftMarginX
+                rectBorderMargin.Y = ceilingY
+                rectBorderMargin.Width = imgWidth - (leftMarginX + rightMarginX)
+                rectBorderMargin.Height = baselineY - ceilingY
+                outputGraphic.DrawRectangle(New Pen(Color.Cyan, 1), rectBorderMargin)
+            End If
+            rectBox = New Rectangle()
+            If (m_boxType < 132) Then
+                rectBox.X = curPosX - m_boxPadLeft - m_borderSize
+                rectBox.Y = CInt(rowTop) - m_boxPadTop
+                rectBox.Width = CInt(szText.Width) + m_boxPadLeft + m_boxPadRight + (m_borderSize * 2)
+                rectBox.Height = CInt(lFontEm) + m_boxPadTop + m_boxPadBottom
+
+            ElseIf (m_boxType > 131) Then
+
+                rectBox.X = 0
+                rectBox.Y = CInt(rowTop) - m_boxPadTop
+                rectBox.Width = imgWidth
+                rectBox.Height = CInt(lFontEm) + m_boxPadTop + m_boxPadBottom
+            End If
+            If (m_xOffset3D <> 0) Then
+                rectBox.X = 0
+                rectBox.Width = imgWidth
+            End If
+            If (m_boxType > 128) And Not m_borderBlurDepth AndAlso _
+             (szText.Width - ((myLineStringArray.Length * m_spacing) - m_spacing)) > 0 Then
+                outputGraphic.FillRectangle(brushBox, rectBox)
+            End If
+
+            rectVector(r) = rectBox
+
+            boolIsItalic = False
+            isHalfBold = False
+            imageText = ""
+            curPos = 0
+
+            ' Shadows are drawn only inside this block, so BorderSize 0 also means no shadow.
+            If (m_borderSize > 0) Then
+                Dim charStartPos As Integer
+
+
+                For charStartPos = 0 To myLineStringsArray(r).Length - 1
+                    If (myLineStringArray(charStartPos) = "<") Then
+                        boolIsItalic = True
+                        imageText = " "
+                        normalFont = italicFont
+                        fontstylebold = FontStyle.Italic
+                    ElseIf (myLineStringArray(charStartPos) = ">") Then
+                        boolIsItalic = False
+                        imageText = " "
+                        normalFont = newLogicalFontNormal
+                        fontstylebold = FontStyle.Regular
+                    ElseIf (myLineStringArray(charStartPos) = m_boldCharLeft) Then
+                        isHalfBold = True
+                        imageText = ""
+                        normalFont = boldFont
+                        fontstylebold = FontStyle.Bold
+                    ElseIf (myLineStringArray(charStartPos) = m_boldCharRight) Then
+                        isHalfBold = False
+                        imageText = ""
+                        normalFont = newLogicalFontNormal
+                        fontstylebold = FontStyle.Regular
+                    ElseIf (myLineStringArray(charStartPos) = ChrW(1)) Then
+                        imageText = ""
+                    ElseIf (myLineStringArray(charStartPos) = ChrW(2)) Then
+                        imageText = ""
+                    ElseIf (myLineStringArray(charStartPos) = ChrW(3)) Then
+                        imageText = ""
+                    ElseIf (myLineStringArray(charStartPos) = ChrW(4)) Then
+                        imageText = ""
+                    ElseIf (myLineStringArray(charStartPos) = ChrW(5)) Then
+                        imageText = ""
+                    ElseIf (myLineStringArray(charStartPos) = ChrW(6)) Then
+                        imageText = ""
+                    Else
+                        ' Single text point
+                        imageText = myLineStringArray(charStartPos)
+                    End If
+
+
+                    If (isHalfBold) And Not (boolIsItalic) Then
+                        fontstylebold = FontStyle.Bold
+                    ElseIf (boolIsItalic) And Not (isHalfBold) Then
+                        fontstylebold = FontStyle.Italic
+                    ElseIf (boolIsItalic) And (isHalfBold) Then
+                        fontstylebold = FontStyle.Bold Or FontStyle.Italic
+                    Else
+                        fontstylebold = FontStyle.Regular
+                    End If
+
+
+                    If IsItalic Then
+                        fontstylebold = fontstylebold Or FontStyle.Italic
+                    End If
+                    ' create a string format
+
+                    charFormat = System.Drawing.StringFormat.GenericTypographic
+                    charFormat.FormatFlags = System.Drawing.StringFormatFlags.FitBlackBox
+                    charFormat.Alignment = StringAlignment.Near
+                    Dim outlinePaths As New GraphicsPath
+                    outlinePaths.AddString(imageText, _
+                           normalFont.FontFamily, _
+                           fontstylebold, _
+                           FontSize, _
+                           New Point(curPosX + curPos, tmpYPos), _
+                           charFormat)
+
+                    Dim outlinePen As Pen = New Pen(brushBorder, m_borderSize * 2)
+                    outlinePen.LineJoin = m_borderShape
+                    outputGraphic.SmoothingMode = m_smoothingMode
+                    outputGraphic.InterpolationMode = InterpolationMode.HighQualityBicubic
+                    outputGraphic.CompositingQuality = CompositingQuality.HighQuality
+                    outputGraphic.PixelOffsetMode = m_pixelOffsetMode
+                    outputGraphic.DrawPath(outlinePen, outlinePaths)
+                    If (ShadowX > 0) Or (ShadowY > 0) Then
+                        outlinePaths.Reset()
+                        outlinePaths.AddString(imageText, _
+                               normalFont.FontFamily, _
+                               fontstylebold, _
+                               FontSize, _
+                               New Point(curPosX + curPos + ShadowX, tmpYPos + ShadowY), _
+                               charFormat)
+
+                        outputGraphic.DrawPath(outlinePen, outlinePaths)
+                    End If
+
+                    ' Determine horizontal size of char string, add to horiz offset
+                    szText = MeasureString(imageText, outputGraphic, normalFont)
+                    curPosDelta = szText.Width
+
+                    curPos += curPosDelta + m_spacing
+                Next
+
+                curPosDelta = 0.0
+                curPos = 0.0
+            End If
+
+        Next
+
+        If m_borderBlurDepth > 0 Then
+
+            blurMatrix.SetHigh()
+            For iCount As Integer = 1 To CInt(Math.Round(m_borderBlurDepth))
+                m_Bitmap = Bitmaps.BlurBitmapSrc32(m_Bitmap, blurMatrix, 0, rectVector(0).Y, 0, 0)
+            Next
+            m_Bitmap = Bitmaps.SetAlphaLevels3(m_Bitmap, m_borderColor, s_Alpha)
+        End If
+
+        ' Pass 2: the characters themselves
+        For r = 0 To myLineStringsArray.Length - 1
+            Dim myLineStringArray() As Char
+            myLineStringArray = myLineStringsArray(r).ToCharArray()
+            szText = Me.GetStringSizeF(myLineStringArray, outputGraphic, normalFont, italicFont, newLogicalFontNormal)
+            szText.Width += (myLineStringArray.Length * m_spacing) - m_spacing
+            Dim noDesignNextRow As Boolean = False
+            Dim rectMaxHeight As Integer
+            Dim rowMaxHeight As Integer
+            If rowNumber + myLineStringsArray.Length > 10 Then
+                rowNumber = MAX_LINES - myLineStringsArray.Length
+                noDesignNextRow = True
+            End If
+            rowMaxHeight = MAX_LINES - myLineStringsArray.Length
+            If (rowMaxHeight <= 0) Then
+                rowMaxHeight = 1
+            End If
+            rectMaxHeight = ((baselineY - ceilingY - (myLineStringsArray.Length * lFontEm - m_rowSpacing)) / rowMaxHeight)
+            rowTop = baselineY - lFontEm * myLineStringsArray.Length + lFontEm * r - rowNumber * rectMaxHeight - m_rowSpacing * ((myLineStringsArray.Length - 1) - r)
+            If (noDesignNextRow) Then
+                If (r = 0) Then
+                    rowTop = ceilingY
+                End If
+            End If
+
+            If (rowTop < ceilingY) Then
+                rowTop = ceilingY
+            End If
+
+            ' end of calculations
+            centerYOffset = lFontEm - normalFont.Height + leading + m_ascentAdjust - m_borderSize
+            tmpYPos = rowTop + centerYOffset
+
+            If (m_alignment = 0) Then
+                curPosX = leftMarginX
+            ElseIf (m_alignment = 2) Then
+                curPosX = (imgWidth - szText.Width) / 2
+            ElseIf (m_alignment = 1) Then
+                curPosX = imgWidth - rightMarginX - szText.Width
+            ElseIf m_alignment = 3 Then
+                curPosX = blockPosX
+            End If
+            curPosX += m_marginCentre
+            curPosX = curPosX + m_xOffset3D
+
+            boolIsItalic = False
+            isHalfBold = False
+            tmpValueForeColor = ""
+            curPos = 0
+
+            ' Vertical color change
+            fontBrush.Color = m_fontColor
+            Select Case (ColorString.Substring(r, 1))
+                Case "0", "7" : fontBrush.Color = m_fontColor
+                Case "1" : fontBrush.Color = Color.Red
+                Case "2" : fontBrush.Color = Color.Green
+                Case "3" : fontBrush.Color = Color.Yellow
+                Case "4" : fontBrush.Color = Color.Blue
+                Case "5" : fontBrush.Color = Color.Magenta
+                Case "6" : fontBrush.Color = Color.Cyan
+            End Select
+
+
+            For charPos = 0 To myLineStringsArray(r).Length - 1
+                If (myLineStringArray(charPos) = "<") Then
+                    boolIsItalic = True
+                    tmpValueForeColor = " "
+                    normalFont = italicFont
+                    fontstylebold = fontstylebold Or FontStyle.Italic
+
+                ElseIf (myLineStringArray(charPos) = ">") Then
+                    boolIsItalic = False
+                    tmpValueForeColor = " "
+                    normalFont = newLogicalFontNormal
+                    fontstylebold = FontStyle.Regular
+
+                ElseIf (myLineStringArray(charPos) = m_boldCharLeft) Then
+                    isHalfBold = True
+                    tmpValueForeColor = ""
+                    normalFont = boldFont
+                    fontstylebold = fontstylebold Or FontStyle.Bold
+
+                ElseIf (myLineStringArray(charPos) = m_boldCharRight) Then
+                    isHalfBold = False
+                    tmpValueForeColor = ""
+                    normalFont = newLogicalFontNormal
+                    fontstylebold = FontStyle.Regular
+
+                ElseIf (myLineStringArray(charPos) = ChrW(1)) Then 'RED
+                    tmpValueForeColor = ""
+                    fontBrush.Color = Color.Red
+                ElseIf (myLineStringArray(charPos) = ChrW(2)) Then 'GRN
+                    tmpValueForeColor = ""
+                    fontBrush.Color = Color.Green
+                ElseIf (myLineStringArray(charPos) = ChrW(3)) Then 'YEL
+                    tmpValueForeColor = ""
+                    fontBrush.Color = Color.Yellow
+                ElseIf (myLineStringArray(charPos) = ChrW(4)) Then 'BLU
+                    tmpValueForeColor = ""
+                    fontBrush.Color = Color.Blue
+                ElseIf (myLineStringArray(charPos) = ChrW(5)) Then 'MAG
+                    tmpValueForeColor = ""
+                    fontBrush.Color = Color.Magenta
+                ElseIf (myLineStringArray(charPos) = ChrW(6)) Then 'CYA
+                    tmpValueForeColor = ""
+                    fontBrush.Color = Color.Cyan
+                Else
+                    ' Single text point
+                    tmpValueForeColor = myLineStringArray(charPos)
+                End If
+
+                If (isHalfBold) And Not (boolIsItalic) Then
+                    'its a half bold
+                    fontstylebold = FontStyle.Bold
+                ElseIf (boolIsItalic) And Not (isHalfBold) Then
+                    'its a half italic
+                    fontstylebold = FontStyle.Italic
+                ElseIf (boolIsItalic) And (isHalfBold) Then
+                    'its a half italic and bold
+                    fontstylebold = FontStyle.Bold Or FontStyle.Italic
+                Else
+                    fontstylebold = FontStyle.Regular
+                End If
+
+                If IsItalic Then
+                    fontstylebold = fontstylebold Or FontStyle.Italic
+                End If
+
+                ' create a string format
+                charFormat = System.Drawing.StringFormat.GenericTypographic
+                charFormat.FormatFlags = System.Drawing.StringFormatFlags.FitBlackBox
+                charFormat.Alignment = StringAlignment.Near
+                Dim newPath = New GraphicsPath
+
+                newPath.AddString(tmpValueForeColor, _
+                     normalFont.FontFamily, _
+                     fontstylebold, _
+                     FontSize, _
+                     New Point(curPosX + curPos, tmpYPos), _
+                     charFormat)
+                outputGraphic.SmoothingMode = m_smoothingMode
+                outputGraphic.InterpolationMode = InterpolationMode.HighQualityBicubic
+                outputGraphic.CompositingQuality = CompositingQuality.HighQuality
+                outputGraphic.PixelOffsetMode = m_pixelOffsetMode
+                outputGraphic.FillPath(fontBrush, newPath)
+
+                szText = MeasureString(tmpValueForeColor, outputGraphic, normalFont)
+                curPosDelta = szText.Width
+                curPos += curPosDelta + m_spacing
+
+            Next
+
+        Next
+
+        TextBounds = GetTextBounds(rectVector)
+        TextBounds.Height = CInt(((TextBounds.Height) + (m_rowSpacing * 1.5)))
+        TextBounds.Height = TextBounds.Height + 4
+        If m_cropBitmap Then m_Bitmap = Bitmaps.CropBitmap(m_Bitmap, TextBounds.X, TextBounds.Y, TextBounds.Width, TextBounds.Height)
+        If m_imageSoftening > 0.0F Then Bitmaps.BlurBitmap(m_Bitmap, m_imageSoftening)
+
+        newLogicalFontNormal.Dispose()
+        italicFont.Dispose()
+        normalFont.Dispose()
+
+        outputGraphic.Dispose()
+        fontBrush.Dispose()
+        brushBorder.Dispose()
+        brushBox.Dispose()
+
+        ' Return bitmap
+        xPos = TextBounds.X
+        yPos = TextBounds.Y
+        outputWidth = m_Bitmap.Width
+        outputHeight = m_Bitmap.Height
+    End Sub
+
+    ''' <summary>
+    ''' Each line is drawn as one string in a right-to-left format, so markup characters are drawn
+    ''' as text. The outline is drawn once, already shifted by ShadowX and ShadowY, and no softening
+    ''' is applied.
+    ''' </summary>
+    Public Sub DrawBitmapRightToLeft(Optional ByRef xPos As Integer = Nothing, _
+                                     Optional ByRef yPos As Integer = Nothing, _
+                                     Optional ByRef outputWidth As Integer = Nothing, _
+                                     Optional ByRef outputHeight As Integer = Nothing, _
+                                     Optional ByVal IsItalic As Boolean = False, _
+                                     Optional ByVal rowNumber As Integer = 0)
+        Dim bgColor As Color
+        Dim baselineY As Integer
+        Dim ceilingY As Integer
+        Dim imgWidth As Integer
+        Dim imgHeight As Integer
+        Dim leftMarginX As Integer
+        Dim rightMarginX As Integer
+        Dim brushBorder As System.Drawing.SolidBrush
+        Dim brushBox As System.Drawing.SolidBrush
+        Dim descentProportional As Single
+        Dim lFontEm As Single
+        Dim lFontAscent As Single
+        Dim lineSpacing As Single
+        Dim leading As Single
+        Dim italicFont As Font
+        Dim normalFont As Font
+        Dim TextBounds As Rectangle
+        Dim rectBox As Rectangle
+        Dim rectVector() As Rectangle
+        Dim c, r As Integer
+        Dim szText As SizeF
+        Dim outputGraphic As Graphics
+        Dim rectBorderMargin As Rectangle
+        Dim curPosX As Integer
+        Dim blockPosX As Integer
+        Dim curLogicalWidth As Integer
+        Dim tmpYPos As Integer
+        Dim rowTop, centerYOffset As Single
+        Dim boolIsItalic As Boolean
+        Dim tmpValue As String
+        Dim newPosChar As String
+        Dim curPos As Single
+        Dim blurMatrix As Bitmaps.Matrix
+        Dim s_Alpha As Integer = 245
+
+        imgWidth = m_imageWidth
+        imgHeight = m_imageHeight
+        baselineY = imgHeight * (100 - m_baseline) / 100
+        ceilingY = imgHeight * m_ceiling / 100
+        leftMarginX = m_imageWidth * m_marginLeft / 100
+        rightMarginX = m_imageWidth * m_marginRight / 100
+
+        'Set fonts according to the setting
+        Dim fontstylebold As FontStyle
+        If m_fontBold Then
+            fontstylebold = FontStyle.Bold
+        Else
+            fontstylebold = FontStyle.Regular
+        End If
+        normalFont = New Font(m_fontName, FontSize, fontstylebold, GraphicsUnit.Pixel)
+        Dim newLogicalFontNormal As Font = New Font(m_fontName, FontSize, fontstylebold, GraphicsUnit.Pixel)
+        italicFont = New Font(m_fontName, FontSize, FontStyle.Italic, GraphicsUnit.Pixel)
+
+        Dim fontBrush As New SolidBrush(m_fontColor)
+        brushBorder = New System.Drawing.SolidBrush(Color.FromArgb(s_Alpha, m_borderColor))
+        brushBox = New System.Drawing.SolidBrush(Color.FromArgb(CInt((m_boxOpacity * 255 / 100)), Color.Black))
+        If m_boxType = 130 Or m_boxType = 132 Then brushBox.Color = Color.FromArgb(255, Color.Black)
+
+        m_Bitmap = New Bitmap(imgWidth, imgHeight, PixelFormat.Format32bppArgb)
+
+        outputGraphic = Graphics.FromImage(m_Bitmap)
+
+        lFontEm = GetPixelsFromDesignUnits(normalFont.FontFamily.GetEmHeight(normalFont.Style), normalFont, outputGraphic.DpiY)
+        lFontAscent = GetPixelsFromDesignUnits(normalFont.FontFamily.GetCellAscent(normalFont.Style), normalFont, outputGraphic.DpiY)
+        lineSpacing = GetPixelsFromDesignUnits(normalFont.FontFamily.GetLineSpacing(normalFont.Style), normalFont, outputGraphic.DpiY)
+        descentProportional = GetPixelsFromDesignUnits(normalFont.FontFamily.GetCellDescent(normalFont.Style), normalFont, outputGraphic.DpiY)
+        leading = lineSpacing - (lFontAscent + descentProportional)
+        '=============================================================
+        bgColor = Color.FromArgb(0, 255, 255, 255)  'transparent
+        outputGraphic.Clear(bgColor)
+
+
+        If m_bitDepth = 8 Then
+            Dim brushPink As SolidBrush = New SolidBrush(Color.Magenta)
+            outputGraphic.FillRectangle(brushPink, New Rectangle(0, 0, imgWidth, imgHeight))
+        End If
+
+        outputGraphic.SmoothingMode = m_smoothingMode
+        outputGraphic.InterpolationMode = InterpolationMode.HighQualityBicubic
+        outputGraphic.CompositingQuality = CompositingQuality.HighQuality
+
+        Dim myLineStringsArray() As String
+
+        myLineStringsArray = Split(m_subtitleText, vbNewLine)
+
+        ReDim rectVector(myLineStringsArray.Length - 1)
+        curLogicalWidth = 0
+        blockPosX = 0
+        If m_alignment = 3 Then
+            For c = 0 To myLineStringsArray.Length - 1
+                Dim myLineStringArray() As Char
+                myLineStringArray = myLineStringsArray(c).ToCharArray()
+                szText = Me.GetStringSizeF(myLineStringArray, outputGraphic, normalFont, italicFont, newLogicalFontNormal)
+
+                szText.Width += (myLineStringArray.Length * m_spacing) - m_spacing
+
+                If (szText.Width > curLogicalWidth) Then
+                    curLogicalWidth = szText.Width
+                    blockPosX = CInt((imgWidth - curLogicalWidth) / 2)
+                End If
+            Next
+        End If
+
+        ' Pass 1: borders and boxes
+        For r = 0 To myLineStringsArray.Length - 1
+            Dim myLineStringArray() As Char
+            myLineStringArray = myLineStringsArray(r).ToCharArray()
+            ' Width is the plain measured line with no CharacterSpacing added. The box test below
+            ' still subtracts spacing gaps.
+            szText = MeasureString(myLineStringsArray(r), outputGraphic, normalFont)
+
+            Dim noDesignNextRow As Boolean = False
+            Dim rectMaxHeight As Integer
+            Dim rowMaxHeight As Integer
+            If rowNumber + myLineStringsArray.Length > 10 Then
+                rowNumber = MAX_LINES - myLineStringsArray.Length
+                noDesignNextRow = True
+            End If
+            rowMaxHeight = MAX_LINES - myLineStringsArray.Length
+            If (rowMaxHeight <= 0) Then
+                rowMaxHeight = 1
+            End If
+            rectMaxHeight = ((baselineY - ceilingY - (myLineStringsArray.Length * lFontEm - m_rowSpacing)) / rowMaxHeight)
+            rowTop = baselineY - lFontEm * myLineStringsArray.Length + lFontEm * r - rowNumber * rectMaxHeight - m_rowSpacing * ((myLineStringsArray.Length - 1) - r)
+            If (noDesignNextRow) Then
+                If (r = 0) Then
+                    rowTop = ceilingY
+                End If
+            End If
+
+            If (rowTop < ceilingY) Then
+                rowTop = ceilingY
+            End If
+
+            ' end of calculations
+            centerYOffset = lFontEm - normalFont.Height + leading + m_ascentAdjust - m_borderSize
+            tmpYPos = rowTop + centerYOffset
+
+            If (m_alignment = 0) Then
+                curPosX = leftMarginX
+            ElseIf (m_alignment = 2) Then
+                curPosX = (imgWidth - szText.Width) / 2
+            ElseIf (m_alignment = 1) Then
+                curPosX = imgWidth - rightMarginX - szText.Width
+            ElseIf m_alignment = 3 Then
+                curPosX = blockPosX
+            End If
+            curPosX += m_marginCentre
+            curPosX = curPosX + m_xOffset3D
+
+            If (m_drawMargins) Then
+                rectBorderMargin = New Rectangle()
+                rectBorderMargin.X = leftMarginX
+                rectBorderMargin.Y = ceilingY
+                rectBorderMargin.Width = imgWidth - (leftMarginX + rightMarginX)
+                rectBorderMargin.Height = baselineY - ceilingY
+                outputGraphic.DrawRectangle(New Pen(Color.Cyan, 1), rectBorderMargin)
+
+            End If
+            rectBox = New Rectangle()
+            If (m_boxType < 132) Then
+                rectBox.X = curPosX - m_boxPadLeft - m_borderSize
+                rectBox.Y = CInt(rowTop) - m_boxPadTop
+                rectBox.Width = CInt(szText.Width) + m_boxPadLeft + m_boxPadRight + (m_borderSize * 2)
+                rectBox.Height = CInt(lFontEm) + m_boxPadTop + m_boxPadBottom
+
+            ElseIf (m_boxType > 131) Then
+                rectBox.X = 0
+                rectBox.Y = CInt(rowTop) - m_boxPadTop
+                rectBox.Width = imgWidth
+                rectBox.Height = CInt(lFontEm) + m_boxPadTop + m_boxPadBottom
+            End If
+            If (m_xOffset3D <> 0) Then
+                rectBox.X = 0
+                rectBox.Width = imgWidth
+            End If
+            If (m_boxType > 128) And Not m_borderBlurDepth AndAlso _
+             (szText.Width - ((myLineStringArray.Length * m_spacing) - m_spacing)) > 0 Then
+                outputGraphic.FillRectangle(brushBox, rectBox)
+            End If
+
+            rectVector(r) = rectBox
+
+            boolIsItalic = False
+            tmpValue = ""
+            curPos = 0
+
+            If (m_borderSize > 0) Then
+                ' create a right-to-left string format
+                Dim charFormat As StringFormat = System.Drawing.StringFormat.GenericTypographic
+                charFormat.LineAlignment = StringAlignment.Near
+                charFormat.Alignment = StringAlignment.Far
+                ' Right-to-left direction with far alignment makes the layout point anchor the
+                ' line's reading start.
+                charFormat.FormatFlags = System.Drawing.StringFormatFlags.DirectionRightToLeft Or System.Drawing.StringFormatFlags.FitBlackBox Or System.Drawing.StringFormatFlags.NoClip
+
+                Dim outlinePaths As New GraphicsPath
+                outlinePaths.AddString(myLineStringsArray(r), _
+                       normalFont.FontFamily, _
+                       fontstylebold, _
+                       FontSize, _
+                       New Point(curPosX + m_shadowX, tmpYPos + m_shadowY), _
+                       charFormat)
+
+                Dim outlinePen As Pen = New Pen(brushBorder, m_borderSize * 2)
+                outlinePen.LineJoin = m_borderShape
+                outputGraphic.TextRenderingHint = TextRenderingHint.AntiAlias
+                outputGraphic.PixelOffsetMode = m_pixelOffsetMode
+                outputGraphic.DrawPath(outlinePen, outlinePaths)
+
+            End If
+
+        Next
+
+        If m_borderBlurDepth > 0 Then
+            blurMatrix.SetHigh()
+            For iCount As Integer = 1 To CInt(Math.Round(m_borderBlurDepth))
+                m_Bitmap = Bitmaps.BlurBitmapSrc32(m_Bitmap, blurMatrix, 0, rectVector(0).Y, 0, 0)
+            Next
+            m_Bitmap = Bitmaps.SetAlphaLevels3(m_Bitmap, m_borderColor, s_Alpha)
+        End If
+
+        ' Pass 2: the text itself
+        For r = 0 To myLineStringsArray.Length - 1
+            Dim myLineStringArray() As Char
+            myLineStringArray = myLineStringsArray(r).ToCharArray()
+            szText = MeasureString(myLineStringsArray(r), outputGraphic, normalFont)
+
+            Dim noDesignNextRow As Boolean = False
+            Dim rectMaxHeight As Integer
+            Dim rowMaxHeight As Integer
+
+            If rowNumber + myLineStringsArray.Length > 10 Then
+                rowNumber = MAX_LINES - myLineStringsArray.Length
+                noDesignNextRow = True
+            End If
+            rowMaxHeight = MAX_LINES - myLineStringsArray.Length
+            If (rowMaxHeight <= 0) Then
+                rowMaxHeight = 1
+            End If
+            rectMaxHeight = ((baselineY - ceilingY - (myLineStringsArray.Length * lFontEm - m_rowSpacing)) / rowMaxHeight)
+            rowTop = baselineY - lFontEm * myLineStringsArray.Length + lFontEm * r - rowNumber * rectMaxHeight - m_rowSpacing * ((myLineStringsArray.Length - 1) - r)
+            If (noDesignNextRow) Then
+                If (r = 0) Then
+                    rowTop = ceilingY
+                End If
+            End If
+
+            If (rowTop < ceilingY) Then
+                rowTop = ceilingY
+            End If
+
+            ' end of calculations
+            centerYOffset = lFontEm - normalFont.Height + leading + m_ascentAdjust - m_borderSize
+            tmpYPos = rowTop + centerYOffset
+
+            If (m_alignment = 0) Then
+                curPosX = leftMarginX
+            ElseIf (m_alignment = 2) Then
+                curPosX = (imgWidth - szText.Width) / 2
+            ElseIf (m_alignment = 1) Then
+                curPosX = imgWidth - rightMarginX - szText.Width
+            ElseIf m_alignment = 3 Then
+                curPosX = blockPosX
+            End If
+            curPosX += m_marginCentre
+            curPosX = curPosX + m_xOffset3D
+
+            boolIsItalic = False
+            newPosChar = ""
+            curPos = 0
+
+            fontBrush.Color = m_fontColor
+            Dim szTextSubstring As SizeF = MeasureString(newPosChar, outputGraphic, normalFont)
+            Dim charFormat2 As StringFormat = System.Drawing.StringFormat.GenericTypographic
+            charFormat2.LineAlignment = StringAlignment.Near
+            charFormat2.Alignment = StringAlignment.Far
+            charFormat2.FormatFlags = System.Drawing.StringFormatFlags.DirectionRightToLeft Or System.Drawing.StringFormatFlags.FitBlackBox Or System.Drawing.StringFormatFlags.NoClip
+            Dim newPath2 = New GraphicsPath
+
+            outputGraphic.PixelOffsetMode = m_pixelOffsetMode
+            outputGraphic.SmoothingMode = m_smoothingMode
+            outputGraphic.InterpolationMode = InterpolationMode.HighQualityBicubic
+            outputGraphic.CompositingQuality = CompositingQuality.HighQuality
+            outputGraphic.TextRenderingHint = TextRenderingHint.AntiAlias
+            ' The text is drawn unshifted while the outline above carries the shadow offset.
+            outputGraphic.DrawString(myLineStringsArray(r), normalFont, fontBrush, New Point(curPosX, tmpYPos), charFormat2)
+
+        Next
+
+        TextBounds = GetTextBounds(rectVector)
+        TextBounds.Height = CInt(((TextBounds.Height) + (m_rowSpacing * 1.5)))
+        TextBounds.Height = TextBounds.Height + 4
+        If m_cropBitmap Then m_Bitmap = Bitmaps.CropBitmap(m_Bitmap, TextBounds.X, TextBounds.Y, TextBounds.Width, TextBounds.Height)
+
+        newLogicalFontNormal.Dispose()
+        italicFont.Dispose()
+        normalFont.Dispose()
+        outputGraphic.Dispose()
+        fontBrush.Dispose()
+        brushBorder.Dispose()
+        brushBox.Dispose()
+
+        ' Return bitmap
+        xPos = TextBounds.X
+        yPos = TextBounds.Y
+        outputWidth = m_Bitmap.Width
+        outputHeight = m_Bitmap.Height
+    End Sub
+
+    ''' <summary>
+    ''' The preview gets its own copy, so later draws or disposals of m_Bitmap leave the PictureBox
+    ''' image intact. If nothing has been drawn, an empty transparent image of ImageWidth ×
+    ''' ImageHeight is created and stored in m_Bitmap.
+    ''' </summary>
+    Public Sub PreviewBitmap()
+        Try
+            If m_Bitmap Is Nothing Then
+                m_Bitmap = New Bitmap(m_imageWidth, m_imageHeight, PixelFormat.Format32bppArgb)
+            End If
+            Dim outputBitmap As Bitmap
+            Dim dimension As Rectangle
+            dimension = New Rectangle(0, 0, m_Bitmap.Width, m_Bitmap.Height)
+            outputBitmap = m_Bitmap.Clone(dimension, m_Bitmap.PixelFormat)
+            pbPreview.Image = outputBitmap
+        Catch ex As Exception
+
+        End Try
+
+    End Sub
+
+    ''' <summary>
+    ''' m_Bitmap is left pointing at the disposed image, so the null checks in SaveBitmap and
+    ''' PreviewBitmap pass until the next draw.
+    ''' </summary>
+    Public Sub DisposeBitmap()
+        m_Bitmap.Dispose()
+    End Sub
+
+    Public Sub DisposeBlankBitmap()
+        m_BlankBitmap.Dispose()
+    End Sub
+
+
+    ''' <summary>
+    ''' Trailing spaces are measured so that a single space, and '&lt;' or '&gt;' drawn as one,
+    ''' still advances the pen. The width limit of Integer.MaxValue keeps the string on one line.
+    ''' </summary>
+    Private Function MeasureString(ByVal szText As String, ByVal g As Graphics, ByVal f As Font) As SizeF
+        Dim lCharFormat As StringFormat
+
+        lCharFormat = System.Drawing.StringFormat.GenericTypographic
+        lCharFormat.FormatFlags = System.Drawing.StringFormatFlags.FitBlackBox Or _
+           System.Drawing.StringFormatFlags.MeasureTrailingSpaces Or _
+           System.Drawing.StringFormatFlags.LineLimit Or _
+           System.Drawing.StringFormatFlags.NoClip
+
+        Return g.MeasureString(szText, f, Integer.MaxValue, lCharFormat)
+
+
+    End Function
+
+    ''' <summary>
+    ''' Expects the boxes in top-to-bottom order and at least one entry. The result starts at the
+    ''' first box's top, and its height is the sum of box heights, ignoring gaps between rows. 99999
+    ''' is only a starting value for the minimum x.
+    ''' </summary>
+    Private Function GetTextBounds(ByVal rects() As Rectangle) As Rectangle
+        Dim maxX As Integer = 99999
+        Dim maxWidth As Integer = 0
+        Dim returnRect As Rectangle
+        Dim i As Integer
+        Dim curY As Integer = 0
+
+        returnRect.Y = rects(0).Y
+
+        For i = 0 To rects.Length - 1
+            If (rects(i).X < maxX) Then
+                maxX = rects(i).X
+            End If
+            If (rects(i).Width > maxWidth) Then
+                maxWidth = rects(i).Width
+
+            End If
+            curY += rects(i).Height
+        Next i
+
+        returnRect.X = maxX
+        returnRect.Width = maxWidth
+        returnRect.Height = curY
+
+        Return returnRect
+    End Function
+
+    ''' <summary>
+    ''' '&lt;' and '&gt;' are measured as a space in the italic or normal font. All other
+    ''' characters, bold and colour markers included, are measured as themselves. Height is that of
+    ''' the first character in the font in effect after the loop.
+    ''' </summary>
+    Private Function GetStringSizeF(ByVal chars() As Char, ByVal g As Graphics, _
+                                    ByVal fontBase As Font, ByVal fontItalic As Font, _
+                                    ByVal fontNormal As Font) As SizeF
+        Dim bool_isItalic As Boolean = False
+        Dim returnSize As New SizeF
+        Dim curChar As String = ""
+        Dim i As Integer
+
+
+        'If we don't have any characters, just return an empty size
+        If chars.Length = 0 Then Return returnSize
+        For i = 0 To chars.Length - 1
+            If (chars(i) = "<") Then
+                bool_isItalic = True
+                curChar = " "
+                fontBase = fontItalic
+            ElseIf (chars(i) = ">") Then
+                bool_isItalic = False
+                curChar = " "
+                fontBase = fontNormal
+            Else
+                curChar = chars(i)
+            End If
+
+            'Set the width by adding the width of the current string
+            returnSize.Width += Me.MeasureString(curChar, g, fontBase).Width
+
+        Next i
+        'Set the height to the height of the first character
+        returnSize.Height = Me.MeasureString(chars(0), g, fontBase).Height
+
+        Return returnSize
+
+    End Function
+
+    Private Function GetPixelsFromPoints(ByVal points As Single, _
+                                 ByVal dpi As Single) As Single
+        ' There are 72 points per inch. Example: 12 points at 96 dpi is 16 pixels.
+        Return dpi * points / 72
+    End Function
+
+    ''' <summary>
+    ''' Pixels per design unit equal the em size in pixels divided by the em height in design units.
+    ''' </summary>
+    Private Function GetPixelsFromDesignUnits(ByVal designUnits As Single, _
+                                              ByVal font As Font, _
+                                              ByVal dpi As Single) As Single
+
+        'Get the pixels per design units
+        Dim pixelsPerDesignUnits As Single = _
+            GetPixelsFromPoints(font.Size, dpi) / _
+            font.FontFamily.GetEmHeight(font.Style)
+
+        'Return the pixels
+        Return designUnits * pixelsPerDesignUnits
+
+    End Function
+
+    Private Sub CentrePictureBox()
+        pbPreview.Left = (Me.Width - pbPreview.Width) / 2
+        pbPreview.Top = (Me.Top - pbPreview.Top) / 2
+    End Sub
+
+    ''' <summary>
+    ''' The preview is sized to the image size times zoomValue, then rebuilt. Example: 720×576 at
+    ''' 1.5 gives 1080×864.
+    ''' </summary>
+    Public Sub Zoom(ByVal zoomValue As Single)
+        pbPreview.Width = m_imageWidth * zoomValue
+        pbPreview.Height = m_imageHeight * zoomValue
+        PreviewBitmap()
+    End Sub
+
+    ''' <summary>
+    ''' Returns -1 when no line is empty.
+    ''' </summary>
+    Public Function StringArrayFirstEmptyLine(ByVal lines() As String) As Integer
+        Dim i As Integer
+        For i = 0 To lines.Length - 1
+            If (lines(i).Length = 0) Then Return i
+
+        Next
+        Return -1
+    End Function
+
+    ''' <summary>
+    ''' Returns -1 when no line is empty. Otherwise it returns the highest index of an empty line.
+    ''' </summary>
+    Public Function StringArrayLastEmptyLine(ByVal lines() As String) As Integer
+        Dim i As Integer
+        For i = lines.Length - 1 To 0 Step -1
+            If (lines(i).Length = 0) Then Return i
+        Next
+        Return -1
+    End Function
+
+End Class
