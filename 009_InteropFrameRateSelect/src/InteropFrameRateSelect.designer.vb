@@ -151,6 +151,7 @@ Partial Class InteropFrameRateSelect
         '
         'mnu48
         '
+        Me.mnu48.CheckOnClick = True
         Me.mnu48.Name = "mnu48"
         Me.mnu48.Size = New System.Drawing.Size(173, 22)
         Me.mnu48.Text = "HFR (48 fps)"

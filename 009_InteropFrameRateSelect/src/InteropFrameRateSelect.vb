@@ -3,7 +3,6 @@ Imports System.ComponentModel
 Imports System.Runtime.InteropServices
 
 #Region "UserControl class"
-<ClassInterface(ClassInterfaceType.None)> _
 <ComClass(InteropFrameRateSelect.ClassId, InteropFrameRateSelect.InterfaceId, InteropFrameRateSelect.EventsId)> _
 Partial Public Class InteropFrameRateSelect
     Inherits System.Windows.Forms.UserControl

@@ -1,0 +1,37 @@
+Public Class FrameRateSelectTests
+
+    Private Shared ReadOnly Names As String() = {"mnu15", "mnu23", "mnu24", "mnu25", "mnu29", "mnu30", "mnu48", "mnu50", "mnu59", "mnu60"}
+
+    <Fact>
+    Public Sub PickingEachRateChecksOnlyItAndSetsTheCaption()
+        Dim selector = TestUi.Show(New InteropFrameRateSelect.InteropFrameRateSelect())
+        Dim menu = TestUi.Field(Of ToolStripMenuItem)(selector, "ToolStripMenuItem1")
+        Dim clicked As New List(Of Integer)
+        AddHandler selector.Clicked, Sub(i) clicked.Add(i)
+        For i As Integer = 0 To Names.Length - 1
+            Dim item = TestUi.Field(Of ToolStripMenuItem)(selector, Names(i))
+            menu.ShowDropDown()
+            Application.DoEvents()
+            TestUi.ClickItem(item)
+            Assert.Equal(Names(i), selector.GetSelectedIndex())
+            Assert.Equal(item.Text, selector.menuText)
+            Assert.Equal(1, Names.Count(Function(n) selector.menuChecked(n)))
+        Next
+        Assert.Equal(Enumerable.Range(0, 10), clicked)
+    End Sub
+
+    <Fact>
+    Public Sub SetSelectedIndexChecksTheNamedRateAndClearCheckedItemsClearsAll()
+        Dim selector = New InteropFrameRateSelect.InteropFrameRateSelect()
+        selector.SetSelectedIndex("mnu25")
+        Assert.Equal("mnu25", selector.GetSelectedIndex())
+        Assert.Equal("PAL (25 fps)", selector.menuText)
+        selector.SetSelectedIndex("unknown")
+        Assert.Null(selector.GetSelectedIndex())
+        Assert.Equal("PAL (25 fps)", selector.menuText)
+        selector.menuChecked("mnu48") = True
+        selector.ClearCheckedItems()
+        Assert.Null(selector.GetSelectedIndex())
+    End Sub
+
+End Class
