@@ -1,11 +1,9 @@
 Imports System.IO
 
 ''' <summary>
-''' ClassInterfaceType.None plus ComClass exposes only the generated interfaces. The Guid here must
-''' equal ClassId.
+''' ComClass gives the class its GUID (ClassId) and exposes only the generated interfaces.
 ''' </summary>
-<System.Runtime.InteropServices.ClassInterface(System.Runtime.InteropServices.ClassInterfaceType.None)> _
-<System.Runtime.InteropServices.Guid("6d2548ba-e7fc-4338-a815-90b50e1ab379"), Microsoft.VisualBasic.ComClass(InteropAudioLevel.ClassId, InteropAudioLevel.InterfaceId, InteropAudioLevel.EventsId)> _
+<Microsoft.VisualBasic.ComClass(InteropAudioLevel.ClassId, InteropAudioLevel.InterfaceId, InteropAudioLevel.EventsId)> _
 Public Class InteropAudioLevel
     Inherits UserControl
 

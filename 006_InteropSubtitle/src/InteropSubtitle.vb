@@ -385,19 +385,19 @@ Public Class InteropSubtitle
 
     Public Property CharsLineTwoBackColor() As Integer
         Get
-            Return GetOleColorFromColor(labelCPS.BackColor)
+            Return GetOleColorFromColor(labelCharsLineTwo.BackColor)
         End Get
         Set(ByVal value As Integer)
-            labelCPS.BackColor = GetColorFromOleColor(value)
+            labelCharsLineTwo.BackColor = GetColorFromOleColor(value)
         End Set
     End Property
 
     Public Property CPSBackColor() As Integer
         Get
-            Return GetOleColorFromColor(labelCharsLineTwo.BackColor)
+            Return GetOleColorFromColor(labelCPS.BackColor)
         End Get
         Set(ByVal value As Integer)
-            labelCharsLineTwo.BackColor = GetColorFromOleColor(value)
+            labelCPS.BackColor = GetColorFromOleColor(value)
         End Set
     End Property
 
@@ -557,7 +557,7 @@ Public Class InteropSubtitle
 #Region "Integer Properties"
     Public Property TextWidth() As Integer
         Get
-            Return CInt(txtSubtitle.TextAlign)
+            Return txtSubtitle.Width
         End Get
         Set(ByVal value As Integer)
             ' Equal padding on both sides centres a text area of the given width. With panel width

@@ -2,7 +2,7 @@ Imports System.ComponentModel
 Imports System.Security.Permissions
 Imports System.Runtime.InteropServices
 
-<ComClass(ClassId, InterfaceId, EventsId)> _
+<ComClass(InteropReportToolbar.ClassId, InteropReportToolbar.InterfaceId, InteropReportToolbar.EventsId)> _
 Public Class InteropReportToolbar
     Inherits System.Windows.Forms.UserControl
 

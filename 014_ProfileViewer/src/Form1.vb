@@ -278,15 +278,16 @@ Public Class Form1
 
             row(0) = "Link profile to display settings"
             row(1) = CStr(.LinkProfileToDisplay)
+            newItem = New ListViewItem(row)
             If .LinkProfileToDisplay Then
                 If Not IO.File.Exists(Trim(.LinkProfileToDisplayFilename)) Then
                     issue = True
+                    newItem.UseItemStyleForSubItems = False
                     newItem.SubItems(1).BackColor = Color.Firebrick
                     newItem.SubItems(1).ForeColor = Color.White
 
                 End If
             End If
-            newItem = New ListViewItem(row)
             lvCurrentProfile.Items.Add(newItem)
             lvCurrentProfile.Groups("Other").Items.Add(newItem)
 

@@ -240,8 +240,11 @@ Public Class InteropUserControl
         ' subclassed button are skipped. Typing as Object makes Name and Checked late-bound calls.
         For Each button In ToolStripIndex.Items()
             If button.GetType() Is GetType(ToolStripButton) Then
-                If button.Name <> sender.name Then
+                If button.Name <> e.ClickedItem.Name Then
                     button.Checked = False
+                Else
+                    ' A CheckOnClick button is checked by its own click, which runs after this.
+                    button.Checked = Not button.CheckOnClick
                 End If
             End If
         Next

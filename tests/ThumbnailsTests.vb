@@ -1,0 +1,103 @@
+Imports System.IO
+Imports InteropThumbnails
+
+Public Class ThumbnailsTests
+
+    ' A 5 s clip at 25 frames a second, so frame k after 2.0 s lies at 2.0 + k * 0.04 s.
+    Private Shared ReadOnly Clip As String = MakeClip()
+
+    Private Shared Function MakeClip() As String
+        Dim file = Path.Combine(Path.GetTempPath(), "thumbs-" & Guid.NewGuid().ToString("N") & ".mp4")
+        Process.Start(New ProcessStartInfo("ffmpeg", "-nostdin -loglevel error -y -f lavfi -i testsrc=d=5:s=320x240:r=25 " & file) With {.UseShellExecute = False}).WaitForExit()
+        Return file
+    End Function
+
+    Private Function Strip() As InteropThumbnails.InteropThumbnails
+        Dim thumbs = TestUi.Show(New InteropThumbnails.InteropThumbnails())
+        Assert.True(thumbs.OpenFile(Clip))
+        Return thumbs
+    End Function
+
+    ''' <summary>Grabs from pos and pumps messages until BitmapsReady has selected the middle panel.</summary>
+    Private Function Grab(ByVal thumbs As InteropThumbnails.InteropThumbnails, ByVal pos As Double) As List(Of ImagePanel)
+        thumbs.GetBitmaps(pos)
+        Dim deadline = DateTime.Now.AddSeconds(30)
+        Do While thumbs.selected <> 10 AndAlso DateTime.Now < deadline
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        Loop
+        Return TestUi.Field(Of List(Of ImagePanel))(thumbs, "picPanel")
+    End Function
+
+    Private Function Pixels(ByVal image As Image) As String
+        Using ms As New MemoryStream()
+            image.Save(ms, Imaging.ImageFormat.Bmp)
+            Return Convert.ToBase64String(ms.ToArray())
+        End Using
+    End Function
+
+    <Fact>
+    Public Sub OpenFileAcceptsAClipAndRefusesAMissingFile()
+        Dim thumbs = Strip()
+        Assert.False(thumbs.OpenFile(Path.Combine(Path.GetTempPath(), "no-such-clip.mp4")))
+    End Sub
+
+    <Fact>
+    Public Sub GetBitmapsFillsEveryPanelWithItsOwnFrameAndSelectsTheMiddle()
+        Dim panels = Grab(Strip(), 2.0)
+        Assert.Equal(21, panels.Count)
+        Assert.Equal(21, panels.Select(Function(p) Pixels(p.BackgroundImage)).Distinct().Count())
+        Assert.Equal({10}, Enumerable.Range(0, 21).Where(Function(i) panels(i).isSelected))
+    End Sub
+
+    <Fact>
+    Public Sub GrabNearTheEndFillsOnlyTheFramesLeft()
+        Dim panels = Grab(Strip(), 4.5)
+        Assert.Equal(12, panels.Where(Function(p) p.BackgroundImage IsNot Nothing).Count())
+        Assert.Equal(4.52, panels(0).SampleTime, 3)
+        Assert.Equal(4.96, panels(11).SampleTime, 3)
+    End Sub
+
+    <Fact>
+    Public Sub MouseDownOnAPanelRaisesThumbClickWithThatFramesTimes()
+        Dim thumbs = Strip()
+        Dim panels = Grab(thumbs, 2.0)
+        Dim clicks As New List(Of String)
+        AddHandler thumbs.ThumbClick, Sub(index, sampleTime, seconds, left) clicks.Add(String.Format(Globalization.CultureInfo.InvariantCulture, "{0} {1:0.00} {2:0.00} {3}", index, sampleTime, seconds, left))
+        TestUi.ClickAt(panels(4), New Point(5, 5))
+        TestUi.ClickAt(panels(20), New Point(5, 5), MouseButtons.Right)
+        Assert.Equal({"4 2.16 2.16 True", "20 2.80 2.80 False"}, clicks)
+        Assert.Equal(20, thumbs.selected)
+
+        ' Before a file is opened, clicks are ignored.
+        Dim unopened = TestUi.Show(New InteropThumbnails.InteropThumbnails())
+        AddHandler unopened.ThumbClick, Sub(index, sampleTime, seconds, left) clicks.Add("unopened")
+        TestUi.ClickAt(TestUi.Field(Of List(Of ImagePanel))(unopened, "picPanel")(0), New Point(5, 5))
+        Assert.Equal(2, clicks.Count)
+    End Sub
+
+    <Fact>
+    Public Sub GetPositionReadsWhatSetPositionSet()
+        Dim thumbs = New InteropThumbnails.InteropThumbnails()
+        Assert.Equal(0.0, thumbs.GetPosition())
+        Assert.True(thumbs.OpenFile(Clip))
+        thumbs.SetPosition(3.5)
+        Assert.Equal(3.5, thumbs.GetPosition())
+    End Sub
+
+    <Fact>
+    Public Sub ClearAndDestroyEmptyTheStrip()
+        For Each empty As Action(Of InteropThumbnails.InteropThumbnails) In {Sub(t) t.Clear(), Sub(t) t.Destroy()}
+            Dim thumbs = Strip()
+            Grab(thumbs, 2.0)
+            empty(thumbs)
+            Dim panels = TestUi.Field(Of List(Of ImagePanel))(thumbs, "picPanel")
+            Assert.Equal(21, panels.Count)
+            Assert.All(panels, Sub(p)
+                                   Assert.Null(p.BackgroundImage)
+                                   Assert.False(p.isSelected)
+                               End Sub)
+        Next
+    End Sub
+
+End Class
