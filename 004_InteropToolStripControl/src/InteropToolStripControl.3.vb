@@ -143,33 +143,6 @@ Partial Public Class InteropToolStripControl
         End Set
     End Property
 
-    ''' <summary>
-    ''' The getter matches normal, split and dropdown buttons, and returns False when none matches.
-    ''' The setter changes only normal and split buttons, so dropdown buttons are left unchanged.
-    ''' </summary>
-    Public Property ButtonVisible(ByVal buttonName As String) As Boolean
-        Get
-            For Each ctlMenuControl As Object In Me.ToolStripMain.Items
-                If (ctlMenuControl.GetType() Is GetType(System.Windows.Forms.ToolStripButton) Or ctlMenuControl.GetType() Is GetType(System.Windows.Forms.ToolStripSplitButton) Or ctlMenuControl.GetType() Is GetType(System.Windows.Forms.ToolStripDropDownButton)) And ctlMenuControl.Name = buttonName Then
-                    ' ToolStripItem.Visible also reports False while the toolbar itself is hidden,
-                    ' so this can be False right after the item was set visible.
-                    Return ctlMenuControl.Visible
-                End If
-            Next
-        End Get
-        Set(ByVal value As Boolean)
-            For Each ctlMenuControl As Object In Me.ToolStripMain.Items
-                Select Case ctlMenuControl.GetType()
-                    Case GetType(System.Windows.Forms.ToolStripButton), GetType(System.Windows.Forms.ToolStripSplitButton)
-                        If ctlMenuControl.Name = buttonName Then
-                            ctlMenuControl.Visible = value
-                        End If
-                    Case GetType(System.Windows.Forms.ToolStripDropDownButton)
-                        Continue For
-                End Select
-            Next
-        End Set
-    End Property
 #End Region
 #End Region
 End Class

@@ -270,27 +270,27 @@ Partial Public Class InteropToolStripControl
         End If
 
     End Sub
-    Private Sub FileOpen_ButtonClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub FileOpen_ButtonClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles FileOpen.ButtonClick
         RaiseEvent OpenButtonClicked()
 
     End Sub
-    Private Sub FileOpen_DropDownItemClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs)
+    Private Sub FileOpen_DropDownItemClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles cmFiles.ItemClicked
         ' The index is the position within cmFiles, counted in the order the items were added.
         Dim index As Integer = cmFiles.Items.IndexOf(e.ClickedItem)
         ToolStripMain.Capture = False
         RaiseEvent OpenDropDownClicked(e.ClickedItem.Name, index)
     End Sub
 
-    Private Sub FileImport_ButtonClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub FileImport_ButtonClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles FileImport.ButtonClick
         ToolStripMain.Capture = False
         RaiseEvent ImportButtonClicked()
 
     End Sub
-    Private Sub FileImport_DropDownItemClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs)
+    Private Sub FileImport_DropDownItemClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles cmImport.ItemClicked
         RaiseEvent ImportDropDownClicked(e.ClickedItem.Name)
     End Sub
 
-    Private Sub FileExport_ButtonClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub FileExport_ButtonClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles FileExport.ButtonClick
         Try
             ToolStripMain.Capture = False
             RaiseEvent ExportButtonClicked()
@@ -298,50 +298,50 @@ Partial Public Class InteropToolStripControl
 
         End Try
     End Sub
-    Private Sub FileExport_DropDownItemClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs)
+    Private Sub FileExport_DropDownItemClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles cmExport.ItemClicked
         RaiseEvent ExportDropDownClicked(e.ClickedItem.Name)
     End Sub
 
-    Private Sub FileBackups_ButtonClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub FileBackups_ButtonClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles FileBackups.ButtonClick
         ToolStripMain.Capture = False
         RaiseEvent BackupButtonClicked()
 
     End Sub
-    Private Sub FileBackups_DropDownItemClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs)
+    Private Sub FileBackups_DropDownItemClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles cmBackups.ItemClicked
         RaiseEvent BackupDropDownClicked(e.ClickedItem.Name)
     End Sub
 
-    Private Sub ProfileButton_ButtonClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ProfileButton_ButtonClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles ProfileButton.ButtonClick
         ToolStripMain.Capture = False
         RaiseEvent ButtonClicked("ProfileButton")
 
     End Sub
-    Private Sub ProfileButton_DropDownItemClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs)
+    Private Sub ProfileButton_DropDownItemClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles cmProfile.ItemClicked
         RaiseEvent ProfileDropDownClicked(e.ClickedItem.Name)
     End Sub
 
-    Private Sub DisplaySettings_DropDownItemClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs)
+    Private Sub DisplaySettings_DropDownItemClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles cmDisplay.ItemClicked
         ToolStripMain.Capture = False
         RaiseEvent DisplaySettingsDropDownClicked(e.ClickedItem.Name)
     End Sub
 
-    Private Sub TargetVideoFormatItem_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TargetVideoFormatItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles PAL720X57643ToolStripMenuItem.Click, NTSC720X48043ToolStripMenuItem.Click, ULTECH720X512ToolStripMenuItem.Click, HD1280X720ToolStripMenuItem.Click, HD1920X1080ToolStripMenuItem.Click, KFlat1998X1080ToolStripMenuItem.Click, KScope2048X858ToolStripMenuItem.Click, PAL720X57654ToolStripMenuItem.Click, NTSC720X48064ToolStripMenuItem.Click, KFlat3996X2160ToolStripMenuItem.Click, KScope1714X4096ToolStripMenuItem.Click
         ToolStripMain.Capture = False
         DisplaySettings.ToolTipText = "Display settings - " & CType(sender, ToolStripMenuItem).Text
     End Sub
 
-    Private Sub FileClean_ButtonClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub FileClean_ButtonClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles FileClean.ButtonClick
         RaiseEvent FileCleanSettingsClicked()
     End Sub
-    Private Sub CleanFileToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub CleanFileToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles CleanFileToolStripMenuItem.Click
         RaiseEvent FileCleanClicked()
     End Sub
 
-    Private Sub VideoAspectRatio__DropDownItemClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs)
+    Private Sub VideoAspectRatio__DropDownItemClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles VideoAspectRatio.DropDownItemClicked
         RaiseEvent AspectDropDownClicked(e.ClickedItem.Name)
     End Sub
 
-    Private Sub VideoFormat_DropDownItemClicked(ByVal sender As Object, ByVal e As ToolStripItemClickedEventArgs)
+    Private Sub VideoFormat_DropDownItemClicked(ByVal sender As Object, ByVal e As ToolStripItemClickedEventArgs) Handles VideoFormat.DropDownItemClicked
         ToolStripMain.Capture = False
         ' Unlike the other drop-downs, this one reports the item Text, not its Name.
         RaiseEvent VideoFormatDropDownClicked(e.ClickedItem.Text)
@@ -355,26 +355,26 @@ Partial Public Class InteropToolStripControl
         
     End Sub
 
-    Private Sub DisplaySettings_ButtonClick_1(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub DisplaySettings_ButtonClick_1(ByVal sender As Object, ByVal e As System.EventArgs) Handles DisplaySettings.ButtonClick
         RaiseEvent DisplaySettingsClicked()
     End Sub
 
-    Private Sub Checks_ButtonClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub Checks_ButtonClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles Checks.ButtonClick
         ToolStripMain.Capture = False
         RaiseEvent ChecksButtonClicked()
     End Sub
-    Private Sub Checks_DropDownItemClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs)
+    Private Sub Checks_DropDownItemClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles cmChecks.ItemClicked
         ToolStripMain.Capture = False
         RaiseEvent ChecksDropDownClicked()
     End Sub
 
-    Private Sub CheckPunctuation_ButtonClick(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub CheckPunctuation_ButtonClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles CheckPunctuation.ButtonClick
 
         ToolStripMain.Capture = False
         RaiseEvent PunctuationSettingsClicked()
     End Sub
 
-    Private Sub CheckPunctuation_DropDownItemClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs)
+    Private Sub CheckPunctuation_DropDownItemClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles cmPunctuation.ItemClicked
 
         ToolStripMain.Capture = False
         RaiseEvent CheckPunctuationButtonClicked()
@@ -416,7 +416,7 @@ Partial Public Class InteropToolStripControl
     Private Sub ToolStripMain_MouseDown(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles ToolStripMain.MouseDown
     End Sub
 
-    Private Sub AddOrRemoveButtonsToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub AddOrRemoveButtonsToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles AddOrRemoveButtonsToolStripMenuItem.Click
 
         RaiseEvent AddOrRemoveButtonsClicked()
 
@@ -504,12 +504,12 @@ Partial Public Class InteropToolStripControl
         Next
     End Sub
 
-    Private Sub DefaultLayoutToolStripMenuItem_Click(sender As Object, e As EventArgs)
+    Private Sub DefaultLayoutToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles DefaultLayoutToolStripMenuItem.Click
         DefaultLayout()
         RaiseEvent DefaultLayoutButtonClicked()
     End Sub
 
-    Private Sub FileClean_MouseDown(sender As Object, e As MouseEventArgs)
+    Private Sub FileClean_MouseDown(sender As Object, e As MouseEventArgs) Handles FileClean.MouseDown
 
         ' A click past ButtonBounds.Width lands on the split button's arrow. The menu opens at the
         ' button's bottom left, one pixel up so it overlaps the button edge.
@@ -523,7 +523,7 @@ Partial Public Class InteropToolStripControl
 
     End Sub
 
-    Private Sub FileBackups_MouseDown(sender As Object, e As MouseEventArgs)
+    Private Sub FileBackups_MouseDown(sender As Object, e As MouseEventArgs) Handles FileBackups.MouseDown
         If (e.X > FileBackups.ButtonBounds.Width) Then
             Dim controlPosition As New Drawing.Point(FileBackups.Bounds.X, FileBackups.Bounds.Y)
             Dim screenLocation As Drawing.Point = ToolStripMain.PointToScreen(controlPosition)
@@ -533,7 +533,7 @@ Partial Public Class InteropToolStripControl
         End If
     End Sub
 
-    Private Sub FileImport_MouseDown(sender As Object, e As MouseEventArgs)
+    Private Sub FileImport_MouseDown(sender As Object, e As MouseEventArgs) Handles FileImport.MouseDown
         If (e.X > FileImport.ButtonBounds.Width) Then
             Dim controlPosition As New Drawing.Point(FileImport.Bounds.X, FileImport.Bounds.Y)
             Dim screenLocation As Drawing.Point = ToolStripMain.PointToScreen(controlPosition)
@@ -543,7 +543,7 @@ Partial Public Class InteropToolStripControl
         End If
     End Sub
 
-    Private Sub FileExport_MouseDown(sender As Object, e As MouseEventArgs)
+    Private Sub FileExport_MouseDown(sender As Object, e As MouseEventArgs) Handles FileExport.MouseDown
         If (e.X > FileExport.ButtonBounds.Width) Then
             Dim controlPosition As New Drawing.Point(FileExport.Bounds.X, FileExport.Bounds.Y)
             Dim screenLocation As Drawing.Point = ToolStripMain.PointToScreen(controlPosition)
@@ -553,7 +553,7 @@ Partial Public Class InteropToolStripControl
         End If
     End Sub
 
-    Private Sub ProfileButton_MouseDown(sender As Object, e As MouseEventArgs)
+    Private Sub ProfileButton_MouseDown(sender As Object, e As MouseEventArgs) Handles ProfileButton.MouseDown
         If (e.X > ProfileButton.ButtonBounds.Width) Then
             Dim controlPosition As New Drawing.Point(ProfileButton.Bounds.X, ProfileButton.Bounds.Y)
             Dim screenLocation As Drawing.Point = ToolStripMain.PointToScreen(controlPosition)
@@ -563,7 +563,7 @@ Partial Public Class InteropToolStripControl
         End If
     End Sub
 
-    Private Sub Checks_MouseDown(sender As Object, e As MouseEventArgs)
+    Private Sub Checks_MouseDown(sender As Object, e As MouseEventArgs) Handles Checks.MouseDown
         If (e.X > Checks.ButtonBounds.Width) Then
             Dim controlPosition As New Drawing.Point(Checks.Bounds.X, Checks.Bounds.Y)
             Dim screenLocation As Drawing.Point = ToolStripMain.PointToScreen(controlPosition)
@@ -573,7 +573,7 @@ Partial Public Class InteropToolStripControl
         End If
     End Sub
 
-    Private Sub CheckPunctuation_MouseDown(sender As Object, e As MouseEventArgs)
+    Private Sub CheckPunctuation_MouseDown(sender As Object, e As MouseEventArgs) Handles CheckPunctuation.MouseDown
         If (e.X > CheckPunctuation.ButtonBounds.Width) Then
             Dim controlPosition As New Drawing.Point(CheckPunctuation.Bounds.X, CheckPunctuation.Bounds.Y)
             Dim screenLocation As Drawing.Point = ToolStripMain.PointToScreen(controlPosition)
@@ -582,7 +582,7 @@ Partial Public Class InteropToolStripControl
 
         End If
     End Sub
-    Private Sub DisplaySettings_MouseDown(sender As Object, e As MouseEventArgs)
+    Private Sub DisplaySettings_MouseDown(sender As Object, e As MouseEventArgs) Handles DisplaySettings.MouseDown
         If (e.X > DisplaySettings.ButtonBounds.Width) Then
             Dim controlPosition As New Drawing.Point(DisplaySettings.Bounds.X, DisplaySettings.Bounds.Y)
             Dim screenLocation As Drawing.Point = ToolStripMain.PointToScreen(controlPosition)
@@ -592,7 +592,7 @@ Partial Public Class InteropToolStripControl
         End If
     End Sub
 
-    Private Sub FileOpen_MouseDown(sender As Object, e As MouseEventArgs)
+    Private Sub FileOpen_MouseDown(sender As Object, e As MouseEventArgs) Handles FileOpen.MouseDown
         If (e.X > FileOpen.ButtonBounds.Width) Then
             Dim controlPosition As New Drawing.Point(FileOpen.Bounds.X, FileOpen.Bounds.Y)
             Dim screenLocation As Drawing.Point = ToolStripMain.PointToScreen(controlPosition)
@@ -627,7 +627,7 @@ Partial Public Class InteropToolStripControl
         Dim webMinorVersion As Integer = 0
         Dim webRevisionNumber As Integer = 0
 
-        versionUrl = "https://www.vendor.example/downloads/app6/version.txt"
+        versionUrl = My.Settings.UpdateVersionUrl
         ' This setting applies to the whole process, so every later web request made in the host
         ' process uses it too.
         System.Net.ServicePointManager.SecurityProtocol = System.Net.SecurityProtocolType.Tls12

@@ -42,7 +42,7 @@ Partial Public Class InteropToolStripControl
     ''' Each failure step shows a message box before returning.
     ''' </summary>
     Public Function GetWebChangesFile() As String
-        Dim url As String = "http://www.updates.example/downloads/app6/changes.txt"
+        Dim url As String = My.Settings.UpdateChangesUrl
 
         Dim readTotal As Integer
         Dim toRead As Integer

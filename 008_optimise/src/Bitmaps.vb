@@ -44,6 +44,17 @@ Public Module Bitmaps
     End Function
 
     ''' <summary>
+    ''' A new 32bpp ARGB bitmap of the rectangle x, y, w, h of b, cut to the part that lies inside
+    ''' b. Disposes b.
+    ''' </summary>
+    Public Function CropBitmap(ByVal b As Bitmap, ByVal x As Integer, ByVal y As Integer, ByVal w As Integer, ByVal h As Integer) As Bitmap
+        Dim rect As Rectangle = Rectangle.Intersect(New Rectangle(x, y, w, h), New Rectangle(0, 0, b.Width, b.Height))
+        Dim result As Bitmap = b.Clone(rect, PixelFormat.Format32bppArgb)
+        b.Dispose()
+        Return result
+    End Function
+
+    ''' <summary>
     ''' Weights for a 3x3 convolution. Each preset sets Factor to the weight sum so a flat area
     ''' keeps its value; SetAllEqual sums to 1+4+1+4+16+4+1+4+1 = 36. Offset is added after the
     ''' division.
@@ -233,6 +244,62 @@ Public Module Bitmaps
 
     End Function
 
+    ''' <summary>
+    ''' The 32bpp form of BlurBitmapSrc, for images with transparency: the same window and weights
+    ''' over alpha as well, with each colour weighted by its pixel's alpha so that transparent
+    ''' pixels lend it nothing. Filters b in place and returns it. The start and end are kept inside
+    ''' the image; an end of zero means the last row or column.
+    ''' </summary>
+    Public Function BlurBitmapSrc32(ByVal b As Bitmap, ByVal m As Matrix, Optional ByVal xStart As Integer = 0, Optional ByVal yStart As Integer = 0, Optional ByVal xEnd As Integer = 0, Optional ByVal yEnd As Integer = 0) As Bitmap
+        Dim data As BitmapData = b.LockBits(New Rectangle(0, 0, b.Width, b.Height), ImageLockMode.ReadWrite, PixelFormat.Format32bppArgb)
+        Dim ps As Integer = data.Stride
+        Dim nOffset As Integer = b.Height * ps
+        Dim src As Byte() = New Byte(nOffset - 1) {}
+        Marshal.Copy(data.Scan0, src, 0, nOffset)
+        Dim dst As Byte() = CType(src.Clone(), Byte())
+        Dim weights As Integer() = {m.TopLeft, m.TopMid, m.TopRight, m.MidLeft, m.Pixel, m.MidRight, m.BottomLeft, m.BottomMid, m.BottomRight}
+        Dim nWidth As Integer = If(xEnd > 0, Math.Min(xEnd, b.Width - 2), b.Width - 2)
+        Dim nHeight As Integer = If(yEnd > 0, Math.Min(yEnd, b.Height - 2), b.Height - 2)
+        SyncLock SyncLockBitmaps
+            For y = Math.Max(yStart, 0) To nHeight - 1
+                For x = Math.Max(xStart, 0) To nWidth - 1
+                    Dim a As Integer = 0, blue As Integer = 0, green As Integer = 0, red As Integer = 0
+                    For k = 0 To 8
+                        Dim j As Integer = (y + k \ 3) * ps + (x + k Mod 3) * 4
+                        Dim wa As Integer = weights(k) * src(j + 3)
+                        a += wa
+                        blue += wa * src(j)
+                        green += wa * src(j + 1)
+                        red += wa * src(j + 2)
+                    Next
+                    ' As in BlurBitmapSrc, the window at x, y writes the pixel one row down and one right.
+                    Dim i As Integer = (y + 1) * ps + (x + 1) * 4
+                    If a > 0 Then
+                        dst(i) = CByte(Math.Min(255, Math.Max(0, CInt(blue / a + m.Offset))))
+                        dst(i + 1) = CByte(Math.Min(255, Math.Max(0, CInt(green / a + m.Offset))))
+                        dst(i + 2) = CByte(Math.Min(255, Math.Max(0, CInt(red / a + m.Offset))))
+                    End If
+                    dst(i + 3) = CByte(Math.Min(255, Math.Max(0, CInt(a / m.Factor + m.Offset))))
+                Next
+            Next
+            Marshal.Copy(dst, 0, data.Scan0, nOffset)
+        End SyncLock
+        b.UnlockBits(data)
+        Return b
+    End Function
+
+    ''' <summary>
+    ''' Softens b in place: one SetAllEqual pass of BlurBitmapSrc32 for each started unit of amount,
+    ''' so 0.5 gives one pass and 2 gives two.
+    ''' </summary>
+    Public Sub BlurBitmap(ByVal b As Bitmap, ByVal amount As Single)
+        Dim m As Matrix
+        m.SetAllEqual()
+        For pass = 1 To CInt(Math.Ceiling(amount))
+            BlurBitmapSrc32(b, m)
+        Next
+    End Sub
+
     Private Declare Function GetTickCount Lib "Kernel32" () As Integer
 
     ''' <summary>
@@ -289,6 +356,32 @@ Public Module Bitmaps
 
         Runtime.InteropServices.Marshal.Copy(rgbValues, 0, p, bytes)
 
+        b.UnlockBits(data)
+        Return b
+
+    End Function
+
+    ''' <summary>
+    ''' Follows BlurBitmapSrc32: every partly transparent pixel, that is the softened outline, takes
+    ''' colour clr and has its alpha capped at AlphaLevel. Transparent and opaque pixels are kept.
+    ''' Modifies b in place.
+    ''' </summary>
+    Public Function SetAlphaLevels3(b As Bitmap, clr As Color, AlphaLevel As Integer) As Bitmap
+        Dim data As System.Drawing.Imaging.BitmapData = b.LockBits(New Rectangle(0, 0, b.Width, b.Height), System.Drawing.Imaging.ImageLockMode.ReadWrite, Imaging.PixelFormat.Format32bppArgb)
+        Dim bytes As Integer = data.Stride * b.Height
+        Dim rgbValues(bytes - 1) As Byte
+        Runtime.InteropServices.Marshal.Copy(data.Scan0, rgbValues, 0, bytes)
+
+        For i = 0 To bytes - 4 Step 4
+            If rgbValues(i + 3) > 0 AndAlso rgbValues(i + 3) < 255 Then
+                rgbValues(i) = clr.B 'blue
+                rgbValues(i + 1) = clr.G 'green
+                rgbValues(i + 2) = clr.R 'red
+                If rgbValues(i + 3) > AlphaLevel Then rgbValues(i + 3) = CByte(AlphaLevel)
+            End If
+        Next
+
+        Runtime.InteropServices.Marshal.Copy(rgbValues, 0, data.Scan0, bytes)
         b.UnlockBits(data)
         Return b
 

@@ -180,7 +180,7 @@ Public Class InteropBitmapRender
     Private m_imageHeight As Integer
     Private m_fileExtension As String = ".png"
     Private m_imageFormat As ImageFormat = ImageFormat.Png
-    Private m_bitDepth As PixelFormat = PixelFormat.Format32bppArgb
+    Private m_bitDepth As Integer = 32
     Private m_subtitleText As String = ""
     Private m_fontName As String = "Arial"
     Private m_fontSizePixels As Integer = 32
@@ -707,6 +707,7 @@ Public Class InteropBitmapRender
         ' Only BitDepth values 32 and 8 write a file. Any other value returns without saving.
         If (m_bitDepth = 32) Then
             m_Bitmap.Save(bitmapName, m_imageFormat)
+            RaiseEvent BitmapSaved()
         ElseIf (m_bitDepth = 8) Then
             Dim trans As Byte()
             Dim freeBitmap As FIBITMAP
@@ -754,20 +755,23 @@ Public Class InteropBitmapRender
             FreeImage.SetTransparencyTable(freeBitmap, trans)
             FreeImage.SaveEx(freeBitmap, bitmapName, FREE_IMAGE_FORMAT.FIF_PNG)
             FreeImage.Unload(freeBitmap)
+            RaiseEvent BitmapSaved()
         End If
     End Sub
 
 
     ''' <summary>
-    ''' param must hold a Bitmap at index 0 and a string at index 1. The bitmap is disposed, so the
-    ''' caller must not use it afterwards.
+    ''' param must hold a Bitmap at index 0 and a string at index 1. The bitmap is saved to that file
+    ''' in FileExtension's format and disposed, so the caller must not use it afterwards.
     ''' </summary>
     Public Sub SaveTheBitmap(ByVal param As Object)
         Dim fileName As String
         Dim bm As Bitmap
         bm = param(0)
         fileName = param(1)
+        bm.Save(fileName, m_imageFormat)
         bm.Dispose()
+        RaiseEvent BitmapSaved()
     End Sub
 
     Public Sub SaveBlankBitmapAs(ByVal bitmapName As String)
@@ -775,6 +779,7 @@ Public Class InteropBitmapRender
 
         If (m_bitDepth = 32) Then
             m_BlankBitmap.Save(bitmapName, m_imageFormat)
+            RaiseEvent BitmapSaved()
         ElseIf (m_bitDepth = 8) Then
             Dim trans As Byte()
             Dim freeBitmap As FIBITMAP
@@ -810,19 +815,22 @@ Public Class InteropBitmapRender
             FreeImage.SetTransparencyTable(freeBitmap, trans)
             FreeImage.SaveEx(freeBitmap, bitmapName, FREE_IMAGE_FORMAT.FIF_PNG)
             FreeImage.Unload(freeBitmap)
+            RaiseEvent BitmapSaved()
         End If
     End Sub
 
     ''' <summary>
-    ''' param must hold a Bitmap at index 0 and a string at index 1. The bitmap is disposed, so the
-    ''' caller must not use it afterwards.
+    ''' param must hold a Bitmap at index 0 and a string at index 1. The bitmap is saved to that file
+    ''' in FileExtension's format and disposed, so the caller must not use it afterwards.
     ''' </summary>
     Public Sub SaveBlankBitmap(ByVal param As Object)
         Dim fileName As String
         Dim bm As Bitmap
         bm = param(0)
         fileName = param(1)
+        bm.Save(fileName, m_imageFormat)
         bm.Dispose()
+        RaiseEvent BitmapSaved()
     End Sub
 
     ''' <summary>
@@ -919,7 +927,7 @@ Public Class InteropBitmapRender
             normalFont = New Font(m_fontName, FontSize, fontstylebold, GraphicsUnit.Pixel)
             newLogicalFontNormal = New Font(m_fontName, FontSize, fontstylebold, GraphicsUnit.Pixel)
             fontstylebold = FontStyle.Regular
-        ElseIf fontstylebold = FontStyle.Regular And boldExists Then
+        ElseIf boldExists Then
             normalFont = New Font(m_fontName, FontSize, FontStyle.Bold, GraphicsUnit.Pixel)
             newLogicalFontNormal = New Font(m_fontName, FontSize, FontStyle.Bold, GraphicsUnit.Pixel)
             fontstylebold = FontStyle.Bold
@@ -1241,7 +1249,7 @@ Public Class InteropBitmapRender
                             fontstylebold = FontStyle.Bold Or FontStyle.Italic
                         End If
                     ElseIf (regularExists) Then
-                        fontstylebold = FontStyle.Regular
+                        fontstylebold = newLogicalFontNormal.Style
                     End If
                     If IsItalic Then
                         fontstylebold = fontstylebold Or FontStyle.Italic
@@ -1506,7 +1514,7 @@ Public Class InteropBitmapRender
                         fontstylebold = FontStyle.Bold Or FontStyle.Italic
                     End If
                 ElseIf (regularExists) Then
-                    fontstylebold = FontStyle.Regular
+                    fontstylebold = newLogicalFontNormal.Style
                 End If
 
                 If IsItalic Then
@@ -1578,6 +1586,7 @@ Public Class InteropBitmapRender
         yPos = TextBounds.Y
         outputWidth = m_Bitmap.Width
         outputHeight = m_Bitmap.Height
+        RaiseEvent BitmapDrawn()
     End Sub
 
     ''' <summary>
@@ -1860,7 +1869,7 @@ Public Class InteropBitmapRender
                     ElseIf (boolIsItalic) And (isHalfBold) Then
                         fontstylebold = FontStyle.Bold Or FontStyle.Italic
                     Else
-                        fontstylebold = FontStyle.Regular
+                        fontstylebold = newLogicalFontNormal.Style
                     End If
 
 
@@ -2042,7 +2051,7 @@ Public Class InteropBitmapRender
                     'its a half italic and bold
                     fontstylebold = FontStyle.Bold Or FontStyle.Italic
                 Else
-                    fontstylebold = FontStyle.Regular
+                    fontstylebold = newLogicalFontNormal.Style
                 End If
 
                 If IsItalic Then
@@ -2095,6 +2104,7 @@ Public Class InteropBitmapRender
         yPos = TextBounds.Y
         outputWidth = m_Bitmap.Width
         outputHeight = m_Bitmap.Height
+        RaiseEvent BitmapDrawn()
     End Sub
 
     ''' <summary>
@@ -2416,6 +2426,7 @@ Public Class InteropBitmapRender
         yPos = TextBounds.Y
         outputWidth = m_Bitmap.Width
         outputHeight = m_Bitmap.Height
+        RaiseEvent BitmapDrawn()
     End Sub
 
     ''' <summary>
