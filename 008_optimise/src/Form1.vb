@@ -39,6 +39,8 @@ Public Class Form1
 
         Dim Args() As String
 
+        ' Mono raises Load again when setting ShowInTaskbar below recreates the handle.
+        If Me.ShowInTaskbar Then Exit Sub
         Args = Environment.GetCommandLineArgs()
 
         If Args.Length < 2 Then 'No info on source bitmap file path and name
@@ -150,7 +152,7 @@ Public Class Form1
                         ' Only the file name from column 0 is kept, joined to the folder of the
                         ' .sbs file. For example, "sub\a.bmp" listed in C:\x\list.sbs becomes
                         ' C:\x\a.bmp.
-                        bsi(F).FileName = System.IO.Path.GetDirectoryName(FileName) & "\" & System.IO.Path.GetFileName(CurrentRow(0))
+                        bsi(F).FileName = System.IO.Path.Combine(System.IO.Path.GetDirectoryName(FileName), System.IO.Path.GetFileName(CurrentRow(0).Replace("\", "/")))
                         InTime = CInt(CurrentRow(1))
                         OutTime = CInt(CurrentRow(2))
                         ' The digits are grouped in pairs from the right, so 1234567 becomes

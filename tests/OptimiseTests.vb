@@ -1,0 +1,85 @@
+Imports System.Drawing.Imaging
+Imports System.IO
+
+''' <summary>008_optimise: the built program run as its caller runs it, on bitmaps and a .sbs list made here.</summary>
+Public Class OptimiseTests
+
+    Private ReadOnly Folder As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())).FullName
+    Private ReadOnly List As String = Path.Combine(Folder, "list.sbs")
+
+    ''' <summary>Saves a 32bpp bitmap filled with the colours as equal vertical stripes.</summary>
+    Private Function MakeBitmap(ByVal name As String, ByVal w As Integer, ByVal h As Integer, ByVal ParamArray colours As Color()) As String
+        Using b As New Bitmap(w, h, PixelFormat.Format32bppArgb)
+            For x As Integer = 0 To w - 1
+                For y As Integer = 0 To h - 1
+                    b.SetPixel(x, y, colours(x * colours.Length \ w))
+                Next
+            Next
+            b.Save(Path.Combine(Folder, name), ImageFormat.Bmp)
+        End Using
+        Return Path.Combine(Folder, name)
+    End Function
+
+    ''' <summary>A frame row: file, in and out time, position, outline flag 0.</summary>
+    Private Shared Function Row(ByVal name As String, ByVal x As Integer, ByVal y As Integer) As String
+        Return String.Join(vbTab, name, "100", "200", x, y, "0")
+    End Function
+
+    Private Sub Run(ByVal ParamArray args As String())
+        Dim exe As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "optimise.exe")
+        Dim info As New ProcessStartInfo("mono", """" & exe & """ " & String.Join(" ", args)) With {.UseShellExecute = False, .WorkingDirectory = Folder}
+        Using p As Process = Process.Start(info)
+            ' A message box would keep it open: that counts as a failure.
+            If Not p.WaitForExit(30000) Then p.Kill() : Assert.Fail("optimise did not finish")
+        End Using
+    End Sub
+
+    Private Function Result(ByVal name As String) As Bitmap
+        Return New Bitmap(Path.Combine(Folder, name))
+    End Function
+
+    <Fact>
+    Public Sub ListRunHalvesEveryListedBitmap()
+        MakeBitmap("a.bmp", 64, 48, Color.Red)
+        MakeBitmap("b.bmp", 40, 30, Color.Red)
+        File.WriteAllLines(List, {"// frames", "**" & vbTab & "320" & vbTab & "240", Row("a.bmp", 10, 20), Row("sub\b.bmp", 0, 0)})
+        Run(List, "1", "7", "0", "1")
+        Using a As Bitmap = Result("a.bmp"), b As Bitmap = Result("b.bmp")
+            Assert.Equal(New Size(32, 24), a.Size)
+            Assert.Equal(New Size(20, 15), b.Size)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub HeaderMinusOnePlacesEachFrameAtItsPositionOnTheCanvas()
+        MakeBitmap("a.bmp", 64, 48, Color.Red)
+        File.WriteAllLines(List, {"**" & vbTab & "320" & vbTab & "240" & vbTab & "-1", Row("a.bmp", 100, 50)})
+        Run(List, "1", "7", "0", "1")
+        Using a As Bitmap = Result("a.bmp")
+            Assert.Equal(New Size(320, 240), a.Size)
+            Assert.Equal(Color.Red.ToArgb(), a.GetPixel(116, 62).ToArgb())
+            Assert.NotEqual(Color.Red.ToArgb(), a.GetPixel(50, 25).ToArgb())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub OneArgumentRunTurnsListedBitmapsInto1bpp()
+        MakeBitmap("m.bmp", 48, 8, Color.White, Color.Red, Color.DimGray)
+        File.WriteAllLines(List, {Row("m.bmp", 0, 0)})
+        Run(List)
+        Using m As Bitmap = Result("m.bmp")
+            Assert.Equal(PixelFormat.Format1bppIndexed, m.PixelFormat)
+            ' Only pixels brighter than half turn white; pure red is exactly half.
+            Assert.Equal({Color.White.ToArgb(), Color.Black.ToArgb(), Color.Black.ToArgb()}, {m.GetPixel(8, 4).ToArgb(), m.GetPixel(24, 4).ToArgb(), m.GetPixel(40, 4).ToArgb()})
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SingleBitmapRunHalvesThatBitmap()
+        Run(MakeBitmap("one.bmp", 64, 48, Color.Red), "1", "7", "0", "1")
+        Using one As Bitmap = Result("one.bmp")
+            Assert.Equal(New Size(32, 24), one.Size)
+        End Using
+    End Sub
+
+End Class
