@@ -317,7 +317,7 @@ Public Class InteropComboBox
         If e.Alt Then
             ' The key code is sent as a character, so Alt+A gives Chr(65), "A", whether or not
             ' Shift is held.
-            RaiseEvent AltPressed(Chr(e.KeyValue))
+            RaiseEvent AltPressed(Chr(e.KeyCode))
         End If
         If e.KeyCode = Windows.Forms.Keys.Enter Then
             RaiseEvent EnterPressed()
