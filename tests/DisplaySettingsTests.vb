@@ -25,7 +25,7 @@ Public Class DisplaySettingsTests
 
     <Fact>
     Public Sub ForegroundColorDecodesTheOleSystemColourForm()
-        Dim bar = New InteropDisplaySettings.InteropDisplaySettings()
+        Dim bar = TestUi.Show(New InteropDisplaySettings.InteropDisplaySettings())
         bar.ForegroundColor = &H80000000 Or 13 ' COLOR_HIGHLIGHT
         Dim highlight As Color = SystemColors.Highlight
         Assert.Equal(Color.FromArgb(255, highlight.R, highlight.G, highlight.B), bar.ForeColor)

@@ -22,7 +22,7 @@ Public Class FrameRateSelectTests
 
     <Fact>
     Public Sub SetSelectedIndexChecksTheNamedRateAndClearCheckedItemsClearsAll()
-        Dim selector = New InteropFrameRateSelect.InteropFrameRateSelect()
+        Dim selector = TestUi.Show(New InteropFrameRateSelect.InteropFrameRateSelect())
         selector.SetSelectedIndex("mnu25")
         Assert.Equal("mnu25", selector.GetSelectedIndex())
         Assert.Equal("PAL (25 fps)", selector.menuText)

@@ -1,4 +1,8 @@
 Imports System.Reflection
+Imports Xunit.Sdk
+
+<Assembly: DisposeForms>
+
 
 ''' <summary>What the tests share: hosting a control on a shown form, and real mouse input.</summary>
 Public Module TestUi
@@ -38,3 +42,20 @@ Public Module TestUi
     End Function
 
 End Module
+
+''' <summary>
+''' Disposes every form a test left open once it ends, so that no control is left to a finalizer
+''' (Mono's finalizers dispose a ToolStrip's items after their images and throw).
+''' </summary>
+<AttributeUsage(AttributeTargets.Assembly Or AttributeTargets.Class Or AttributeTargets.Method)>
+Public Class DisposeFormsAttribute
+    Inherits BeforeAfterTestAttribute
+
+    Public Overrides Sub After(ByVal methodUnderTest As MethodInfo)
+        For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
+            f.Dispose()
+        Next
+        Application.DoEvents()
+    End Sub
+
+End Class
