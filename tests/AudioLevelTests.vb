@@ -20,12 +20,7 @@ Public Class AudioLevelTests
 
     ''' <summary>Pumps the UI thread, where the worker reports, until done.</summary>
     Private Shared Sub WaitFor(ByVal done As Func(Of Boolean))
-        Dim until As Date = Now.AddSeconds(30)
-        While Not done() AndAlso Now < until
-            Application.DoEvents()
-            Threading.Thread.Sleep(10)
-        End While
-        Assert.True(done())
+        Assert.True(TestUi.PumpUntil(done, 30))
     End Sub
 
     Private Shared Function Started(ByVal events As List(Of String)) As InteropAudioLevel

@@ -71,11 +71,7 @@ Public Class ComboBoxTests
         Using p As Process = Process.Start(New ProcessStartInfo("xdotool", args) With {.UseShellExecute = False})
             p.WaitForExit(5000)
         End Using
-        Dim until As Date = Date.Now.AddMilliseconds(300)
-        Do While Date.Now < until
-            Application.DoEvents()
-            Threading.Thread.Sleep(10)
-        Loop
+        TestUi.PumpUntil(Function() False, 0.3) ' lets the X server's key events arrive
     End Sub
 
     <Fact>

@@ -1,5 +1,3 @@
-Imports System.Reflection
-
 Public Class SubtitleTests
 
     Private Shared Function Card() As InteropSubtitle.InteropSubtitle
@@ -84,7 +82,7 @@ Public Class SubtitleTests
         AddHandler c.GapToLastGotFocus, Sub() events.Add("GapToLastGotFocus")
         AddHandler c.DurationGotFocus, Sub() events.Add("DurationGotFocus")
         Dim label = Part(Of Label)(c, "txtSubtitle")
-        GetType(Control).GetMethod("OnClick", BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(label, New Object() {EventArgs.Empty})
+        TestUi.Raise(label, "OnClick", EventArgs.Empty)
         c.FindForm().Activate()
         Part(Of MaskedTextBox)(c, "mskGapToLast").Focus()
         Part(Of MaskedTextBox)(c, "mskDuration").Focus()

@@ -16,9 +16,20 @@ Public Module TestUi
         Return control
     End Function
 
-    Private Sub Raise(ByVal target As Control, ByVal handler As String, ByVal e As MouseEventArgs)
-        target.GetType().GetMethod(handler, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public, Nothing, New Type() {GetType(MouseEventArgs)}, Nothing).Invoke(target, New Object() {e})
+    ''' <summary>Calls a control's protected On... handler, as the window system's message would.</summary>
+    Public Sub Raise(ByVal target As Control, ByVal handler As String, ByVal e As EventArgs)
+        target.GetType().GetMethod(handler, BindingFlags.Instance Or BindingFlags.NonPublic Or BindingFlags.Public, Nothing, New Type() {e.GetType()}, Nothing).Invoke(target, New Object() {e})
     End Sub
+
+    ''' <summary>Pumps the UI thread until done is True or the seconds have passed; returns done.</summary>
+    Public Function PumpUntil(ByVal done As Func(Of Boolean), ByVal seconds As Double) As Boolean
+        Dim deadline As Date = Date.Now.AddSeconds(seconds)
+        Do While Not done() AndAlso Date.Now < deadline
+            Application.DoEvents()
+            Threading.Thread.Sleep(10)
+        Loop
+        Return done()
+    End Function
 
     ''' <summary>A left click at a point of a control: mouse down, then up.</summary>
     Public Sub ClickAt(ByVal target As Control, ByVal p As Point, Optional ByVal button As MouseButtons = MouseButtons.Left)

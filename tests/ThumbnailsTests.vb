@@ -21,11 +21,7 @@ Public Class ThumbnailsTests
     ''' <summary>Grabs from pos and pumps messages until BitmapsReady has selected the middle panel.</summary>
     Private Function Grab(ByVal thumbs As InteropThumbnails.InteropThumbnails, ByVal pos As Double) As List(Of ImagePanel)
         thumbs.GetBitmaps(pos)
-        Dim deadline = DateTime.Now.AddSeconds(30)
-        Do While thumbs.selected <> 10 AndAlso DateTime.Now < deadline
-            Application.DoEvents()
-            Threading.Thread.Sleep(10)
-        Loop
+        TestUi.PumpUntil(Function() thumbs.selected = 10, 30)
         Return TestUi.Field(Of List(Of ImagePanel))(thumbs, "picPanel")
     End Function
 

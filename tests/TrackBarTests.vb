@@ -1,4 +1,3 @@
-Imports System.Reflection
 Imports InteropUserControlLibrary1
 
 Public Class TrackBarTests
@@ -13,7 +12,7 @@ Public Class TrackBarTests
 
     ' Mouse input on the slider control, as the window system delivers it.
     Private Sub Mouse(ByVal target As Control, ByVal handler As String, ByVal button As MouseButtons, ByVal p As Point)
-        target.GetType().GetMethod(handler, BindingFlags.Instance Or BindingFlags.NonPublic).Invoke(target, New Object() {New MouseEventArgs(button, 1, p.X, p.Y, 0)})
+        TestUi.Raise(target, handler, New MouseEventArgs(button, 1, p.X, p.Y, 0))
         Application.DoEvents()
     End Sub
 

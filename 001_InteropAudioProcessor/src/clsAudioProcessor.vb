@@ -122,8 +122,9 @@ Public Class clsAudioProcessor
                 m_process.Kill()
                 Return
             End If
-            If GetProgress() <> progress Then
-                progress = GetProgress()
+            Dim percent As Integer = GetProgress()
+            If percent <> progress Then
+                progress = percent
                 m_worker.ReportProgress(progress)
             End If
         Loop
