@@ -7,9 +7,11 @@ Public Class OptimiseTests
     Private ReadOnly Folder As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())).FullName
     Private ReadOnly List As String = Path.Combine(Folder, "list.sbs")
 
-    ''' <summary>Saves a 32bpp bitmap filled with the colours as equal vertical stripes.</summary>
+    Private Shared ReadOnly LightGrey As Color = Color.FromArgb(243, 243, 243)
+
+    ''' <summary>Saves a 24-bit bitmap filled with the colours as equal vertical stripes.</summary>
     Private Function MakeBitmap(ByVal name As String, ByVal w As Integer, ByVal h As Integer, ByVal ParamArray colours As Color()) As String
-        Using b As New Bitmap(w, h, PixelFormat.Format32bppArgb)
+        Using b As New Bitmap(w, h, PixelFormat.Format24bppRgb)
             For x As Integer = 0 To w - 1
                 For y As Integer = 0 To h - 1
                     b.SetPixel(x, y, colours(x * colours.Length \ w))
@@ -58,7 +60,28 @@ Public Class OptimiseTests
         Using a As Bitmap = Result("a.bmp")
             Assert.Equal(New Size(320, 240), a.Size)
             Assert.Equal(Color.Red.ToArgb(), a.GetPixel(116, 62).ToArgb())
-            Assert.NotEqual(Color.Red.ToArgb(), a.GetPixel(50, 25).ToArgb())
+            ' With no 6th argument the empty canvas is grey 50 (at alpha 0).
+            Assert.Equal(Color.FromArgb(50, 50, 50).ToArgb(), Color.FromArgb(255, a.GetPixel(50, 25)).ToArgb())
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub MagentaRunFillsTheCanvasWithMagentaAndItsPngKeepsTheLineWork()
+        File.WriteAllLines(List, {"**" & vbTab & "320" & vbTab & "240" & vbTab & "-1", Row("a.bmp", 100, 50)})
+        MakeBitmap("a.bmp", 64, 48, LightGrey, Color.Black, LightGrey)
+        Run(List, "1", "7", "0", "1", "m")
+        Using a As Bitmap = Result("a.bmp")
+            Assert.Equal(Color.Magenta.ToArgb(), Color.FromArgb(255, a.GetPixel(50, 25)).ToArgb())
+        End Using
+
+        ' p writes a.png beside it: transparent where the canvas is empty, the black line kept.
+        MakeBitmap("a.bmp", 64, 48, LightGrey, Color.Black, LightGrey)
+        Run(List, "1", "7", "0", "1", "m", "p")
+        Using a As Bitmap = Result("a.png")
+            Assert.Equal(0, a.GetPixel(50, 25).A)
+            Dim line As Color = a.GetPixel(116, 62)
+            Assert.Equal({0, 0, 0}, {line.R, line.G, line.B})
+            Assert.True(line.A > 128)
         End Using
     End Sub
 

@@ -6,15 +6,15 @@ Public Class ThumbnailsTests
     ' A 5 s clip at 25 frames a second, so frame k after 2.0 s lies at 2.0 + k * 0.04 s.
     Private Shared ReadOnly Clip As String = MakeClip()
 
-    Private Shared Function MakeClip() As String
-        Dim file = Path.Combine(Path.GetTempPath(), "thumbs-" & Guid.NewGuid().ToString("N") & ".mp4")
-        Process.Start(New ProcessStartInfo("ffmpeg", "-nostdin -loglevel error -y -f lavfi -i testsrc=d=5:s=320x240:r=25 " & file) With {.UseShellExecute = False}).WaitForExit()
+    Private Shared Function MakeClip(Optional ByVal options As String = "", Optional ByVal extension As String = ".mp4") As String
+        Dim file = Path.Combine(Path.GetTempPath(), "thumbs-" & Guid.NewGuid().ToString("N") & extension)
+        Process.Start(New ProcessStartInfo("ffmpeg", "-nostdin -loglevel error -y -f lavfi -i testsrc=d=5:s=320x240:r=25 " & options & file) With {.UseShellExecute = False}).WaitForExit()
         Return file
     End Function
 
-    Private Function Strip() As InteropThumbnails.InteropThumbnails
+    Private Function Strip(Optional ByVal file As String = Nothing) As InteropThumbnails.InteropThumbnails
         Dim thumbs = TestUi.Show(New InteropThumbnails.InteropThumbnails())
-        Assert.True(thumbs.OpenFile(Clip))
+        Assert.True(thumbs.OpenFile(If(file, Clip)))
         Return thumbs
     End Function
 
@@ -47,9 +47,15 @@ Public Class ThumbnailsTests
     End Sub
 
     <Fact>
-    Public Sub GrabNearTheEndFillsOnlyTheFramesLeft()
-        Dim panels = Grab(Strip(), 4.5)
+    Public Sub GrabNearTheEndAfterAFullOneFillsOnlyTheFramesLeft()
+        Dim thumbs = Strip()
+        Dim panels = Grab(thumbs, 2.0)
+        thumbs.GetBitmaps(4.5)
+        ' The frames of the first grab are disposed: until the new ones are in, no panel shows one.
+        Assert.All(panels, Sub(p) Assert.Null(p.BackgroundImage))
+        TestUi.PumpUntil(Function() panels(10).isSelected, 30)
         Assert.Equal(12, panels.Where(Function(p) p.BackgroundImage IsNot Nothing).Count())
+        Assert.All(panels.Skip(12), Sub(p) Assert.Null(p.BackgroundImage))
         Assert.Equal(4.52, panels(0).SampleTime, 3)
         Assert.Equal(4.96, panels(11).SampleTime, 3)
     End Sub
@@ -70,6 +76,14 @@ Public Class ThumbnailsTests
         AddHandler unopened.ThumbClick, Sub(index, sampleTime, seconds, left) clicks.Add("unopened")
         TestUi.ClickAt(TestUi.Field(Of List(Of ImagePanel))(unopened, "picPanel")(0), New Point(5, 5))
         Assert.Equal(2, clicks.Count)
+    End Sub
+
+    <Fact>
+    Public Sub TimesCountFromTheStartOfAClipWhoseTimestampsStartLater()
+        ' An MPEG-TS file's timestamps start at about 1.4 s.
+        Dim panels = Grab(Strip(MakeClip("-c:v mpeg2video ", ".ts")), 2.0)
+        Assert.Equal(2.0, panels(0).SampleTime, 3)
+        Assert.Equal(2.0, panels(0).CurrentPosition, 3)
     End Sub
 
     <Fact>

@@ -19,7 +19,7 @@ Public Class Capture
     Public isLocked As Boolean
     Public wantBitmaps As Boolean
     Public listBitmaps As New List(Of Bitmap)
-    ''' <summary>Seconds, one entry per frame.</summary>
+    ''' <summary>Seconds from the start of the media, one entry per frame.</summary>
     Public listSampleTimes As New List(Of Double)
     ''' <summary>100-ns units, one entry per frame.</summary>
     Public listPositions As New List(Of Long)
@@ -67,7 +67,7 @@ Public Class Capture
     Private Sub Grab()
         Dim times As New List(Of Double)
         Try
-            Dim args = String.Format(CultureInfo.InvariantCulture, "-hide_banner -nostdin -copyts -ss {0} -i {1} -an -sn -frames:v {2} -vf showinfo -f image2pipe -c:v bmp -", m_position, Quote(m_fileName), m_count)
+            Dim args = String.Format(CultureInfo.InvariantCulture, "-hide_banner -nostdin -copyts -start_at_zero -ss {0} -i {1} -an -sn -frames:v {2} -vf showinfo -f image2pipe -c:v bmp -", m_position, Quote(m_fileName), m_count)
             Dim info = NewStartInfo("ffmpeg", args)
             info.RedirectStandardError = True
             m_process = Process.Start(info)

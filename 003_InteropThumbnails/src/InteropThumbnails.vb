@@ -381,6 +381,8 @@ Flags:=System.Security.Permissions.SecurityPermissionFlag.UnmanagedCode)> _
         End If
 
         m_grabbing = True
+        ' The panels let go of the frames disposed below; those that get no new frame stay blank.
+        Clear()
         Try
             For i = 0 To graph.listBitmaps.Count - 1
                 graph.listBitmaps(i).Dispose()

@@ -444,10 +444,8 @@ Public Module Bitmaps
             End If
         Next
 
-        Runtime.InteropServices.Marshal.Copy(rgbValues, 0, p, bytes)
-
         b.UnlockBits(data)
-        Return b
+        Return CopyToNewBitmap(b, rgbValues)
 
     End Function
 
@@ -472,11 +470,23 @@ Public Module Bitmaps
             End If
         Next
 
-        Runtime.InteropServices.Marshal.Copy(rgbValues, 0, p, bytes)
-
         b.UnlockBits(data)
-        Return b
+        Return CopyToNewBitmap(b, rgbValues)
 
+    End Function
+
+    ''' <summary>
+    ''' A new 32bpp bitmap of b's size holding the bytes rgbValues; disposes b. Under Mono, GDI+
+    ''' drops the colour of alpha 0 pixels in a bitmap that a Graphics has drawn on, so the
+    ''' background colours are written into a bitmap that nothing has drawn on.
+    ''' </summary>
+    Private Function CopyToNewBitmap(b As Bitmap, rgbValues As Byte()) As Bitmap
+        Dim result As New Bitmap(b.Width, b.Height, PixelFormat.Format32bppArgb)
+        Dim data As BitmapData = result.LockBits(New Rectangle(0, 0, b.Width, b.Height), ImageLockMode.WriteOnly, PixelFormat.Format32bppArgb)
+        Runtime.InteropServices.Marshal.Copy(rgbValues, 0, data.Scan0, rgbValues.Length)
+        result.UnlockBits(data)
+        b.Dispose()
+        Return result
     End Function
 
     Public Function Make8BitPNG(ByVal b As Bitmap) As Bitmap

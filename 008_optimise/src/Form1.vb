@@ -378,7 +378,7 @@ Public Class Form1
             LocalBitmap = New Bitmap(FileName)
             LocalBitmap2 = New Bitmap(LocalBitmap.Width, LocalBitmap.Height, Imaging.PixelFormat.Format32bppArgb)
 
-            LocalBitmap2 = Bitmaps.MakeMonoBitmap(LocalBitmap)
+            LocalBitmap2 = Bitmaps.MakeMonoBitmap(Bitmaps.Make32BitARGB(LocalBitmap))
             ' Must be disposed before the save below, which writes to the path this bitmap holds
             ' locked.
             LocalBitmap.Dispose()
