@@ -31,6 +31,8 @@ Public Class ToolStripControlTests
             TestUi.ClickItem(Item(bar, name))
         Next
         Assert.Equal({"Button FileNew", "Open", "Export", "Backup", "CleanSettings", "Checks", "Display", "Button ProfileButton"}, seen)
+        ' A face is not the arrow: no menu opens.
+        Assert.All({"cmFiles", "cmExport", "cmBackups", "cmClean", "cmChecks", "cmDisplay", "cmProfile"}, Sub(menu) Assert.False(TestUi.Field(Of ContextMenuStrip)(bar, menu).Visible, menu))
     End Sub
 
     <Fact>
@@ -108,10 +110,19 @@ Public Class ToolStripControlTests
         Assert.False(bar.ButtonChecked("Checks"))
     End Sub
 
+    ''' <summary>The control's My.Settings.</summary>
+    Private Function Settings(ByVal bar As Object) As System.Configuration.ApplicationSettingsBase
+        Return CType(bar.GetType().Assembly.GetType("InteropToolStripControl.My.MySettings").GetProperty("Default").GetValue(Nothing), System.Configuration.ApplicationSettingsBase)
+    End Function
+
     <Fact>
     Public Sub LayoutIsSavedRestoredAndReset()
         Dim bar = Toolbar()
         Dim strip = TestUi.Field(Of ToolStrip)(bar, "ToolStripMain")
+        ' With nothing saved yet (test.sh starts from an empty settings folder), LoadLayout gives
+        ' the default layout, with Update last.
+        bar.LoadLayout()
+        Assert.Equal({"Options", "Update"}, strip.Items.Cast(Of ToolStripItem)().Skip(strip.Items.Count - 2).Select(Function(i) i.Name))
         strip.Items.Insert(0, Item(bar, "Options"))
         bar.SaveLayout()
         Dim other = Toolbar()
@@ -158,9 +169,8 @@ Public Class ToolStripControlTests
                                          End Try
                                      End While
                                  End Sub)
-        Dim settings = CType(bar.GetType().Assembly.GetType("InteropToolStripControl.My.MySettings").GetProperty("Default").GetValue(Nothing), System.Configuration.ApplicationSettingsBase)
-        settings("UpdateVersionUrl") = url & "version.txt"
-        settings("UpdateChangesUrl") = url & "changes.txt"
+        Settings(bar)("UpdateVersionUrl") = url & "version.txt"
+        Settings(bar)("UpdateChangesUrl") = url & "changes.txt"
         Return server
     End Function
 

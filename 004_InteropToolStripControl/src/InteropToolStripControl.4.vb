@@ -511,9 +511,11 @@ Partial Public Class InteropToolStripControl
 
     Private Sub FileClean_MouseDown(sender As Object, e As MouseEventArgs) Handles FileClean.MouseDown
 
-        ' A click past ButtonBounds.Width lands on the split button's arrow. The menu opens at the
-        ' button's bottom left, one pixel up so it overlaps the button edge.
-        If (e.X > FileClean.ButtonBounds.Width) Then
+        ' A click right of ButtonBounds lands on the split button's arrow; e.X and ButtonBounds are
+        ' in the item's coordinates under .NET and in the toolbar's under Mono, so Right serves
+        ' both. The menu opens at the button's bottom left, one pixel up so it overlaps the button
+        ' edge.
+        If (e.X > FileClean.ButtonBounds.Right) Then
             Dim controlPosition As New Drawing.Point(FileClean.Bounds.X, FileClean.Bounds.Y)
             Dim screenLocation As Drawing.Point = ToolStripMain.PointToScreen(controlPosition)
 
@@ -524,7 +526,7 @@ Partial Public Class InteropToolStripControl
     End Sub
 
     Private Sub FileBackups_MouseDown(sender As Object, e As MouseEventArgs) Handles FileBackups.MouseDown
-        If (e.X > FileBackups.ButtonBounds.Width) Then
+        If (e.X > FileBackups.ButtonBounds.Right) Then
             Dim controlPosition As New Drawing.Point(FileBackups.Bounds.X, FileBackups.Bounds.Y)
             Dim screenLocation As Drawing.Point = ToolStripMain.PointToScreen(controlPosition)
 
@@ -534,7 +536,7 @@ Partial Public Class InteropToolStripControl
     End Sub
 
     Private Sub FileImport_MouseDown(sender As Object, e As MouseEventArgs) Handles FileImport.MouseDown
-        If (e.X > FileImport.ButtonBounds.Width) Then
+        If (e.X > FileImport.ButtonBounds.Right) Then
             Dim controlPosition As New Drawing.Point(FileImport.Bounds.X, FileImport.Bounds.Y)
             Dim screenLocation As Drawing.Point = ToolStripMain.PointToScreen(controlPosition)
 
@@ -544,7 +546,7 @@ Partial Public Class InteropToolStripControl
     End Sub
 
     Private Sub FileExport_MouseDown(sender As Object, e As MouseEventArgs) Handles FileExport.MouseDown
-        If (e.X > FileExport.ButtonBounds.Width) Then
+        If (e.X > FileExport.ButtonBounds.Right) Then
             Dim controlPosition As New Drawing.Point(FileExport.Bounds.X, FileExport.Bounds.Y)
             Dim screenLocation As Drawing.Point = ToolStripMain.PointToScreen(controlPosition)
 
@@ -554,7 +556,7 @@ Partial Public Class InteropToolStripControl
     End Sub
 
     Private Sub ProfileButton_MouseDown(sender As Object, e As MouseEventArgs) Handles ProfileButton.MouseDown
-        If (e.X > ProfileButton.ButtonBounds.Width) Then
+        If (e.X > ProfileButton.ButtonBounds.Right) Then
             Dim controlPosition As New Drawing.Point(ProfileButton.Bounds.X, ProfileButton.Bounds.Y)
             Dim screenLocation As Drawing.Point = ToolStripMain.PointToScreen(controlPosition)
 
@@ -564,7 +566,7 @@ Partial Public Class InteropToolStripControl
     End Sub
 
     Private Sub Checks_MouseDown(sender As Object, e As MouseEventArgs) Handles Checks.MouseDown
-        If (e.X > Checks.ButtonBounds.Width) Then
+        If (e.X > Checks.ButtonBounds.Right) Then
             Dim controlPosition As New Drawing.Point(Checks.Bounds.X, Checks.Bounds.Y)
             Dim screenLocation As Drawing.Point = ToolStripMain.PointToScreen(controlPosition)
 
@@ -574,7 +576,7 @@ Partial Public Class InteropToolStripControl
     End Sub
 
     Private Sub CheckPunctuation_MouseDown(sender As Object, e As MouseEventArgs) Handles CheckPunctuation.MouseDown
-        If (e.X > CheckPunctuation.ButtonBounds.Width) Then
+        If (e.X > CheckPunctuation.ButtonBounds.Right) Then
             Dim controlPosition As New Drawing.Point(CheckPunctuation.Bounds.X, CheckPunctuation.Bounds.Y)
             Dim screenLocation As Drawing.Point = ToolStripMain.PointToScreen(controlPosition)
 
@@ -583,7 +585,7 @@ Partial Public Class InteropToolStripControl
         End If
     End Sub
     Private Sub DisplaySettings_MouseDown(sender As Object, e As MouseEventArgs) Handles DisplaySettings.MouseDown
-        If (e.X > DisplaySettings.ButtonBounds.Width) Then
+        If (e.X > DisplaySettings.ButtonBounds.Right) Then
             Dim controlPosition As New Drawing.Point(DisplaySettings.Bounds.X, DisplaySettings.Bounds.Y)
             Dim screenLocation As Drawing.Point = ToolStripMain.PointToScreen(controlPosition)
 
@@ -593,7 +595,7 @@ Partial Public Class InteropToolStripControl
     End Sub
 
     Private Sub FileOpen_MouseDown(sender As Object, e As MouseEventArgs) Handles FileOpen.MouseDown
-        If (e.X > FileOpen.ButtonBounds.Width) Then
+        If (e.X > FileOpen.ButtonBounds.Right) Then
             Dim controlPosition As New Drawing.Point(FileOpen.Bounds.X, FileOpen.Bounds.Y)
             Dim screenLocation As Drawing.Point = ToolStripMain.PointToScreen(controlPosition)
 

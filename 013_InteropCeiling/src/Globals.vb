@@ -1,5 +1,6 @@
 ''' <summary>
-''' The timecode settings the host keeps for the whole program; Utils reads them.
+''' The timecode settings that Utils reads. Like Utils, the module is Friend, so only this
+''' library's own code reaches them.
 ''' </summary>
 Module Globals
     ''' <summary>Nominal frames per second of the timecode. Utils divides by it, so it is never 0.</summary>

@@ -55,7 +55,7 @@ Module Host
         If t.GetMethods().Any(Function(m) m.Name = name) Then
             Dim result As Object = CallByName(control, name, CallType.Method, values)
             If result IsNot Nothing Then Console.WriteLine(name & " returned " & result.ToString())
-        ElseIf values.Length = 0 OrElse t.GetProperty(name).GetIndexParameters().Length = values.Length Then
+        ElseIf values.Length = 0 OrElse If(t.GetProperty(name, BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.DeclaredOnly), t.GetProperty(name)).GetIndexParameters().Length = values.Length Then
             Console.WriteLine(name & " = " & Convert.ToString(CallByName(control, name, CallType.Get, values)))
         Else
             CallByName(control, name, CallType.Let, values)
