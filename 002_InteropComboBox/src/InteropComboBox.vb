@@ -326,6 +326,13 @@ Public Class InteropComboBox
             e.Handled = True
             e.SuppressKeyPress = True
         End If
+        ' Esc is caught here, as Enter is, and not in KeyPress: Mono posts no KeyPress for Esc
+        ' when X has no input method.
+        If e.KeyCode = Windows.Forms.Keys.Escape Then
+            e.Handled = True
+            e.SuppressKeyPress = True
+            RaiseEvent EscPressed()
+        End If
 
         Dim virtualKey As UInteger = e.KeyCode
         Dim uiMapChar As UInteger = MapVirtualKey(virtualKey, MapType.MAPVK_VK_TO_CHAR)
@@ -455,9 +462,6 @@ Public Class InteropComboBox
 
     Private Sub ComboBox1_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles ComboBox1.KeyPress
         If e.KeyChar = ControlChars.Cr Then
-        ElseIf e.KeyChar = Chr(27) Then
-            e.Handled = True
-            RaiseEvent EscPressed()
         End If
 
     End Sub
