@@ -460,12 +460,6 @@ Public Class InteropComboBox
         MAPVK_VSC_TO_VK_EX = 3
     End Enum
 
-    Private Sub ComboBox1_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles ComboBox1.KeyPress
-        If e.KeyChar = ControlChars.Cr Then
-        End If
-
-    End Sub
-
 #End Region
 
 #Region "Event Mappings "
