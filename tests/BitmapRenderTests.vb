@@ -170,6 +170,17 @@ Public Class BitmapRenderTests
     End Sub
 
     <Fact>
+    Public Sub AnAlignmentStringAlignsOnlyItsOwnDraw()
+        Dim r = Renderer("Centred")
+        Dim centred, left, after As Integer
+        r.DrawBitmap(centred)
+        r.DrawBitmap(left, AlignmentString:="11111111111")
+        r.DrawBitmap(after)
+        Assert.True(left < centred)
+        Assert.Equal(centred, after)
+    End Sub
+
+    <Fact>
     Public Sub PreviewShowsACopyOfTheDrawnBitmap()
         Dim r = Renderer()
         r.DrawBitmap()

@@ -167,8 +167,8 @@ Public Class InteropComboBox
 
             ' A cancelled validation puts focus back on the active child and Validated is not
             ' raised.
-            If ce.Cancel AndAlso ActiveControl IsNot Nothing Then
-                ActiveControl.Focus()
+            If ce.Cancel Then
+                If ActiveControl IsNot Nothing Then ActiveControl.Focus()
             Else
                 OnValidated(e)
             End If
@@ -515,6 +515,8 @@ Public Class InteropComboBox
             ' Flags 0 lets ToUnicodeEx update the keyboard's dead-key state. The full keyboard
             ' state passed in carries Shift, Caps Lock and AltGr into the result.
             bufferLength = ToUnicodeEx(virtualKey, uiScanCode, keyboardState, unicodeBuilder, 5, 0, keyboardLayout)
+            ' Only the returned count of characters is valid; -1 (a dead key) keeps its character.
+            If bufferLength >= 0 AndAlso bufferLength < unicodeBuilder.Length Then unicodeBuilder.Length = bufferLength
 
             Return unicodeBuilder.ToString
         End If

@@ -22,6 +22,7 @@ Public Class Form1
                     ' GetDirectoryName returns the folder without a trailing separator, so one is
                     ' appended here.
                     profiles.RoamingAppPath = IO.Path.GetDirectoryName(findDat.FileName) & "\"
+                    findDat.Dispose()
                     ' After browsing, loading starts over from the chosen folder. A wrong pick
                     ' brings the prompt back, and it ends only when a load succeeds, the user
                     ' answers No, or the dialog is cancelled.

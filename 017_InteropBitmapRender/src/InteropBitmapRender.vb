@@ -157,8 +157,8 @@ Public Class InteropBitmapRender
         If Me.CausesValidation Then
             Dim validationArgs As New CancelEventArgs()
             Me.OnValidating(validationArgs)
-            If validationArgs.Cancel AndAlso Me.ActiveControl IsNot Nothing Then
-                Me.ActiveControl.Focus()
+            If validationArgs.Cancel Then
+                If Me.ActiveControl IsNot Nothing Then Me.ActiveControl.Focus()
             Else
                 Me.OnValidated(e)
             End If
@@ -925,18 +925,26 @@ Public Class InteropBitmapRender
         'Set fonts according to the setting
         If fontstylebold = FontStyle.Regular And regularExists Then
             normalFont = New Font(m_fontName, FontSize, fontstylebold, GraphicsUnit.Pixel)
-            newLogicalFontNormal = New Font(m_fontName, FontSize, fontstylebold, GraphicsUnit.Pixel)
+            newLogicalFontNormal = normalFont
             fontstylebold = FontStyle.Regular
         ElseIf boldExists Then
             normalFont = New Font(m_fontName, FontSize, FontStyle.Bold, GraphicsUnit.Pixel)
-            newLogicalFontNormal = New Font(m_fontName, FontSize, FontStyle.Bold, GraphicsUnit.Pixel)
+            newLogicalFontNormal = normalFont
             fontstylebold = FontStyle.Bold
+        Else
+            normalFont = New Font(m_fontName, FontSize, FontStyle.Regular, GraphicsUnit.Pixel)
+            newLogicalFontNormal = normalFont
+            fontstylebold = FontStyle.Regular
         End If
         If italicExists Then
             italicFont = New Font(m_fontName, FontSize, FontStyle.Italic, GraphicsUnit.Pixel)
+        Else
+            italicFont = newLogicalFontNormal
         End If
         If boldExists Then
             boldFont = New Font(m_fontName, FontSize, FontStyle.Bold, GraphicsUnit.Pixel)
+        Else
+            boldFont = newLogicalFontNormal
         End If
         If underlineExists Then
             underlineFont = New Font(m_fontName, FontSize, FontStyle.Underline, GraphicsUnit.Pixel)
@@ -975,6 +983,7 @@ Public Class InteropBitmapRender
         If m_bitDepth = 8 Then
             Dim brushPink As SolidBrush = New SolidBrush(Color.Magenta)
             outputGraphic.FillRectangle(brushPink, New Rectangle(0, 0, imgWidth, imgHeight))
+            brushPink.Dispose()
         End If
 
         outputGraphic.SmoothingMode = m_smoothingMode
@@ -1013,8 +1022,7 @@ Public Class InteropBitmapRender
         Dim lastEmptyLine As Integer = StringArrayLastEmptyLine(myLineStringsArray)
         boolKaraoke = False
         szText = System.Drawing.Size.Empty
-        m_isKaraokeSubtitle = True
-        m_alignment = Alignment
+        Dim userAlignment As Integer = m_alignment
 
         ' Pass 1: borders, shadows and boxes
         For r = 0 To myLineStringsArray.Length - 1
@@ -1094,8 +1102,8 @@ Public Class InteropBitmapRender
 
             ' AlignmentString holds one digit per row: 1 left, 2 centre, 3 right. The all-zero
             ' default keeps Alignment. Any other string must have at least as many characters as
-            ' lines, and digits only, or Substring or CInt throws. The last row's value stays in
-            ' m_alignment after the call.
+            ' lines, and digits only, or Substring or CInt throws. Alignment is set back at the
+            ' end of the call.
             If AlignmentString <> "00000000000" Then
                 m_alignment = SpotAlignToNetAlign(CInt(AlignmentString.Substring(r, 1)))
             End If
@@ -1302,6 +1310,8 @@ Public Class InteropBitmapRender
 
                         outputGraphic.DrawPath(outlinePen, outlinePaths)
                     End If
+                    outlinePen.Dispose()
+                    outlinePaths.Dispose()
 
                     ' Determine horizontal size of char string, add to horiz offset
                     szText = MeasureString(imageText, outputGraphic, normalFont)
@@ -1549,6 +1559,7 @@ Public Class InteropBitmapRender
                 ' The fill goes over the outline drawn in pass 1, which is why outlines must be
                 ' drawn first.
                 outputGraphic.FillPath(fontBrush, newPath)
+                newPath.Dispose()
 
 
                 szText = MeasureString(tmpValueForeColor, outputGraphic, normalFont)
@@ -1575,12 +1586,15 @@ Public Class InteropBitmapRender
             If Not newLogicalFontNormal Is Nothing Then newLogicalFontNormal.Dispose()
             If Not italicFont Is Nothing Then italicFont.Dispose()
             If Not normalFont Is Nothing Then normalFont.Dispose()
+            If Not boldFont Is Nothing Then boldFont.Dispose()
+            If Not underlineFont Is Nothing Then underlineFont.Dispose()
             outputGraphic.Dispose()
             fontBrush.Dispose()
             brushBorder.Dispose()
             brushBox.Dispose()
         Catch ex As Exception
         End Try
+        m_alignment = userAlignment
 
         xPos = TextBounds.X
         yPos = TextBounds.Y
@@ -1609,7 +1623,9 @@ Public Class InteropBitmapRender
         If m_bitDepth = 8 Then
             Dim brushPink As SolidBrush = New SolidBrush(Color.Magenta)
             outputGraphic.FillRectangle(brushPink, New Rectangle(0, 0, imgWidth, imgHeight))
+            brushPink.Dispose()
         End If
+        outputGraphic.Dispose()
     End Sub
 
     ''' <summary>
@@ -1705,6 +1721,7 @@ Public Class InteropBitmapRender
         If m_bitDepth = 8 Then
             Dim brushPink As SolidBrush = New SolidBrush(Color.Magenta)
             outputGraphic.FillRectangle(brushPink, New Rectangle(0, 0, imgWidth, imgHeight))
+            brushPink.Dispose()
         End If
 
         outputGraphic.SmoothingMode = m_smoothingMode
@@ -1907,6 +1924,8 @@ Public Class InteropBitmapRender
 
                         outputGraphic.DrawPath(outlinePen, outlinePaths)
                     End If
+                    outlinePen.Dispose()
+                    outlinePaths.Dispose()
 
                     ' Determine horizontal size of char string, add to horiz offset
                     szText = MeasureString(imageText, outputGraphic, normalFont)
@@ -2075,6 +2094,7 @@ Public Class InteropBitmapRender
                 outputGraphic.CompositingQuality = CompositingQuality.HighQuality
                 outputGraphic.PixelOffsetMode = m_pixelOffsetMode
                 outputGraphic.FillPath(fontBrush, newPath)
+                newPath.Dispose()
 
                 szText = MeasureString(tmpValueForeColor, outputGraphic, normalFont)
                 curPosDelta = szText.Width
@@ -2193,6 +2213,7 @@ Public Class InteropBitmapRender
         If m_bitDepth = 8 Then
             Dim brushPink As SolidBrush = New SolidBrush(Color.Magenta)
             outputGraphic.FillRectangle(brushPink, New Rectangle(0, 0, imgWidth, imgHeight))
+            brushPink.Dispose()
         End If
 
         outputGraphic.SmoothingMode = m_smoothingMode
@@ -2327,6 +2348,8 @@ Public Class InteropBitmapRender
                 outputGraphic.TextRenderingHint = TextRenderingHint.AntiAlias
                 outputGraphic.PixelOffsetMode = m_pixelOffsetMode
                 outputGraphic.DrawPath(outlinePen, outlinePaths)
+                outlinePen.Dispose()
+                outlinePaths.Dispose()
 
             End If
 
@@ -2443,7 +2466,9 @@ Public Class InteropBitmapRender
             Dim dimension As Rectangle
             dimension = New Rectangle(0, 0, m_Bitmap.Width, m_Bitmap.Height)
             outputBitmap = m_Bitmap.Clone(dimension, m_Bitmap.PixelFormat)
+            Dim oldPreview As Image = pbPreview.Image
             pbPreview.Image = outputBitmap
+            If oldPreview IsNot Nothing Then oldPreview.Dispose()
         Catch ex As Exception
 
         End Try
@@ -2451,15 +2476,17 @@ Public Class InteropBitmapRender
     End Sub
 
     ''' <summary>
-    ''' m_Bitmap is left pointing at the disposed image, so the null checks in SaveBitmap and
-    ''' PreviewBitmap pass until the next draw.
+    ''' m_Bitmap is cleared, so SaveBitmap saves nothing and PreviewBitmap shows an empty image until
+    ''' the next draw.
     ''' </summary>
     Public Sub DisposeBitmap()
         m_Bitmap.Dispose()
+        m_Bitmap = Nothing
     End Sub
 
     Public Sub DisposeBlankBitmap()
         m_BlankBitmap.Dispose()
+        m_BlankBitmap = Nothing
     End Sub
 
 
