@@ -92,8 +92,10 @@ Public Class AudioLevelTests
     <InlineData("10-70", 5, 30, 2, 1, "10-40 42-70")>
     <InlineData("10-30 35-60", 5, 100, 8, 1, "10-27 35-60")>
     <InlineData("10-30 35-60", 5, 100, 2, 10, "10-60")>
+    <InlineData("10-30 35-40", 10, 100, 2, 1, "10-30 35-46")>
     Public Sub ActivityDetectorRules(ByVal sound As String, ByVal minDur As Integer, ByVal maxDur As Integer, ByVal minInt As Integer, ByVal invalid As Integer, ByVal expected As String)
-        ' short sound held for minDuration; long sound cut at maxDuration; gap widened to minInterval; gap under invalidThreshold merged
+        ' short sound held for minDuration; long sound cut at maxDuration; gap widened to minInterval; gap under invalidThreshold merged;
+        ' a short sound soon after another, with none close behind it, kept
         Dim found = New ActivityDetector(minDur, maxDur, minInt, 3, 500, invalid).process(Envelope(sound))
         Assert.Equal(expected, String.Join(" ", found.Select(Function(s) s.inTime & "-" & s.outTime)))
     End Sub

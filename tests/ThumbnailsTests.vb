@@ -87,6 +87,28 @@ Public Class ThumbnailsTests
     End Sub
 
     <Fact>
+    Public Sub FramesReachThePanelsOnTheControlsThread()
+        ' Where cross-thread calls are checked, as under a debugger, a panel touched from the
+        ' grabbing thread throws.
+        Control.CheckForIllegalCrossThreadCalls = True
+        Try
+            Dim panels = Grab(Strip(), 2.0)
+            Assert.Equal(2.0, panels(0).CurrentPosition, 3)
+            Assert.Equal(2.8, panels(20).CurrentPosition, 3)
+        Finally
+            Control.CheckForIllegalCrossThreadCalls = False
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub AResizeReleasesThePanelsItReplaces()
+        Dim thumbs = TestUi.Show(New InteropThumbnails.InteropThumbnails())
+        Dim first = TestUi.Field(Of List(Of ImagePanel))(thumbs, "picPanel")(0)
+        thumbs.Width += 21
+        Assert.True(first.IsDisposed)
+    End Sub
+
+    <Fact>
     Public Sub GetPositionReadsWhatSetPositionSet()
         Dim thumbs = New InteropThumbnails.InteropThumbnails()
         Assert.Equal(0.0, thumbs.GetPosition())

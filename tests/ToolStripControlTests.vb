@@ -148,6 +148,27 @@ Public Class ToolStripControlTests
         Assert.Equal("FileNew", TestUi.Field(Of ToolStrip)(third, "ToolStripMain").Items(0).Name)
     End Sub
 
+    <Fact>
+    Public Sub LoadLayoutKeepsTheItemsWhenNoSavedNameMatches()
+        Dim bar = Toolbar()
+        Dim strip = TestUi.Field(Of ToolStrip)(bar, "ToolStripMain")
+        Dim count = strip.Items.Count
+        Dim saved = Settings(bar)("ToolbarItems")
+        Try
+            ' An empty list keeps the toolbar; a name no item has any more is skipped.
+            Settings(bar)("ToolbarItems") = New Specialized.StringCollection()
+            bar.LoadLayout()
+            Assert.Equal(count, strip.Items.Count)
+            Dim names As New Specialized.StringCollection()
+            names.AddRange({"Find", "FindAgain", "FileNew"})
+            Settings(bar)("ToolbarItems") = names
+            bar.LoadLayout()
+            Assert.Equal({"Find", "FileNew"}, strip.Items.Cast(Of ToolStripItem)().Select(Function(i) i.Name))
+        Finally
+            Settings(bar)("ToolbarItems") = saved
+        End Try
+    End Sub
+
     ''' <summary>Serves the given text for every request on 127.0.0.1 and points both update settings at it.</summary>
     Private Function Serve(ByVal bar As Object, ByVal answer As Func(Of String, String)) As HttpListener
         Dim probe As New Sockets.TcpListener(IPAddress.Loopback, 0)
@@ -187,6 +208,8 @@ Public Class ToolStripControlTests
             version = "4" & vbCrLf & "20"
             Assert.False(bar.CheckForUpdates(5, 12))
             Assert.Equal("No updates are currently available", Item(bar, "Update").ToolTipText)
+            version = "six" & vbCrLf & "3"
+            Assert.False(bar.CheckForUpdates(5, 12))
             Assert.Equal("Fixed the ruler." & vbCrLf, bar.GetWebChangesFile())
         Finally
             server.Stop()

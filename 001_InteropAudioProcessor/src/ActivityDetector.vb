@@ -73,10 +73,11 @@ Public Class ActivityDetector
                         ' Returns -1 when no two consecutive quiet frames are found or the window
                         ' would pass the array end.
                         currentBlockEnd = EndOfCurrentBlock(audioData, blockStart, minDuration)
-                        nextBlockStart = StartOfNextBlock(audioData, blockStart + currentBlockEnd, minDuration)
+                        nextBlockStart = If(currentBlockEnd = -1, -1, StartOfNextBlock(audioData, currentBlockEnd, minDuration))
                         ' A following block within speechGap of this end marks the onset as a
-                        ' false start; the For loop retries from the next frame.
-                        If ((nextBlockStart - currentBlockEnd) <= speechGap) Then
+                        ' false start; the For loop retries from the next frame. Without an end or
+                        ' a following block the onset stands.
+                        If (nextBlockStart <> -1 AndAlso (nextBlockStart - currentBlockEnd) <= speechGap) Then
                             Continue For
                         End If
                     End If
@@ -97,8 +98,8 @@ Public Class ActivityDetector
                         End If
 
                         ' A quiet frame ends the block only after minDuration, and only if none of
-                        ' the next speechGap frames rises by speechGap or more above it.
-                        If ((audioData(blockStart) <= thresholdLevel) And (blockStart - segmentStart > minDuration)) AndAlso Not NextFramesAreWithinSpeechGap(audioData, blockStart, speechGap) Then
+                        ' the next speechGap frames is above thresholdLevel.
+                        If ((audioData(blockStart) <= thresholdLevel) And (blockStart - segmentStart > minDuration)) AndAlso Not NextFramesAreNotBlank(audioData, blockStart, speechGap) Then
                             Exit While
                         End If
 

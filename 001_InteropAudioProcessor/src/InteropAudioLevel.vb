@@ -381,6 +381,7 @@ Public Class InteropAudioLevel
             m_speechGap = speechGap
             m_volumeThreshold = volumeThreshold
             m_invalidThreshold = invalidThreshold
+            m_speechDataFileName = Nothing
 
             Log("Run")
             BackgroundWorker1.WorkerReportsProgress = True
@@ -419,7 +420,9 @@ Public Class InteropAudioLevel
                 RaiseEvent FailedAsyncEvent(errMsg + vbNewLine + errStrace)
             End If
         Catch oo As Exception
-
+            ' A processor that throws fails the run the same way.
+            e.Cancel = True
+            RaiseEvent FailedAsyncEvent(oo.Message + vbNewLine + oo.StackTrace)
         End Try
     End Sub
 
@@ -463,7 +466,7 @@ Public Class InteropAudioLevel
         Label1.Text = ""
 
         'release resources
-        audio.Dispose()
+        If audio IsNot Nothing Then audio.Dispose()
         ' Processor and worker are released after every run, successful or cancelled.
         BackgroundWorker1.Dispose()
 
@@ -490,6 +493,7 @@ Public Class InteropAudioLevel
 
                     Next
                 Catch exp As Exception
+                    m_speechDataFileName = ""
                 End Try
             End Using
         End Using
@@ -516,7 +520,7 @@ Public Class InteropAudioLevel
 
                     Next
                 Catch exp As Exception
-
+                    m_speechDataFileName = ""
                 End Try
             End Using
         End Using

@@ -78,9 +78,13 @@ Public Class ImagePanel
     Public Overridable Sub MyPanel_Paint(ByVal sender As Object, ByVal e As PaintEventArgs) Handles Me.Paint
         Try
             If m_selected Then
-                e.Graphics.DrawRectangle(New Pen(m_borderColor, m_Width), Me.ClientRectangle)
+                Using borderPen As New Pen(m_borderColor, m_Width)
+                    e.Graphics.DrawRectangle(borderPen, Me.ClientRectangle)
+                End Using
             Else
-                e.Graphics.DrawRectangle(New Pen(Color.FromArgb(58, 65, 72), m_Width), Me.ClientRectangle)
+                Using borderPen As New Pen(Color.FromArgb(58, 65, 72), m_Width)
+                    e.Graphics.DrawRectangle(borderPen, Me.ClientRectangle)
+                End Using
             End If
         Catch ex As Exception
 

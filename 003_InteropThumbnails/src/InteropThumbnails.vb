@@ -283,13 +283,16 @@ Flags:=System.Security.Permissions.SecurityPermissionFlag.UnmanagedCode)> _
 
     ''' <summary>
     ''' Rebuilds every panel, so images, times and selection are lost. At the designer width of
-    ''' 1094, each panel is CInt(1094 / 21 - 2) = 50 wide and is placed at x = 1, 54, 107 and so on.
+    ''' 1094, each panel is 1094 \ 21 - 3 = 49 wide and is placed at x = 1, 53, 105 and so on.
     ''' </summary>
     Public Sub ResetLayout()
         Dim pos As Integer
         Dim posY As Integer
         Dim space As Integer
         Try
+            For Each oldPanel In picPanel
+                oldPanel.Dispose()
+            Next
             picPanel.Clear()
             panelMain.Controls.Clear()
         Catch ex As Exception
@@ -300,7 +303,7 @@ Flags:=System.Security.Permissions.SecurityPermissionFlag.UnmanagedCode)> _
         Try
             For i = 0 To m_totalThumbs - 1
                 Dim myPanel As New ImagePanel
-                myPanel.Size = New Size(CInt(panelMain.Width / m_totalThumbs - 2), m_thumbHeight - 1)
+                myPanel.Size = New Size(panelMain.Width \ m_totalThumbs - space, m_thumbHeight - 1)
                 If i = 0 Then
                     pos = 1
                 Else
@@ -361,6 +364,11 @@ Flags:=System.Security.Permissions.SecurityPermissionFlag.UnmanagedCode)> _
 
     Public Function OpenFile(ByVal videoFilename As String) As Boolean
         Dim myType As String = ""
+        ' The previous file's frames leave the panels with its graph.
+        If Not graph Is Nothing Then
+            Clear()
+            graph.Dispose()
+        End If
         ' The graph is assigned even when opening fails.
         graph = New Capture(videoFilename, m_totalThumbs, myType)
         Return Not (graph.failed = True)
@@ -418,6 +426,14 @@ Flags:=System.Security.Permissions.SecurityPermissionFlag.UnmanagedCode)> _
 
 
     Private Sub graph_BitmapsReady() Handles graph.BitmapsReady
+        ' Raised on the grabbing thread; the panels are filled on the control's own thread.
+        If InvokeRequired Then
+            Try
+                Invoke(New Windows.Forms.MethodInvoker(AddressOf graph_BitmapsReady))
+            Catch ex As Exception
+            End Try
+            Exit Sub
+        End If
         For i = 0 To graph.listBitmaps.Count - 1
             Try
                 ' Invoke blocks until the delegate has run, so the lambda reads the current i

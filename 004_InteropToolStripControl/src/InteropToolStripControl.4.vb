@@ -179,7 +179,7 @@ Partial Public Class InteropToolStripControl
     Public Sub RemoveMenuItem(ByVal menuItemName As String)
 
         Try
-            For Each mItem As ToolStripItem In cmFiles.Items
+            For Each mItem As ToolStripItem In cmFiles.Items.Cast(Of ToolStripItem)().ToArray()
                 If mItem.Name = menuItemName Then
                     cmFiles.Items.Remove(mItem)
                 End If
@@ -401,9 +401,13 @@ Partial Public Class InteropToolStripControl
             fName = FontDialog.Font.Name
             fSize = FontDialog.Font.Size
             fBold = FontDialog.Font.Bold
+            InitFont.Dispose()
+            FontDialog.Dispose()
             Return True
         End If
 
+        InitFont.Dispose()
+        FontDialog.Dispose()
         Return False
 
     End Function
@@ -454,7 +458,8 @@ Partial Public Class InteropToolStripControl
 
     Public Sub LoadLayout()
 
-        If My.Settings.ToolbarItems.ToString <> String.Empty Then
+        ' With no saved names (Nothing or an empty list) the toolbar keeps its items.
+        If My.Settings.ToolbarItems IsNot Nothing AndAlso My.Settings.ToolbarItems.Count > 0 Then
 
             Dim fvToolbar As New Dictionary(Of String, ToolStripItem)
 
@@ -467,9 +472,8 @@ Partial Public Class InteropToolStripControl
 
             For Each fv As String In My.Settings.ToolbarItems
 
-                If fv <> String.Empty Then
-                    ' Every saved name must still belong to a toolbar item. An unknown name throws
-                    ' KeyNotFoundException after the toolbar has already been cleared.
+                ' A saved name that no toolbar item has any more is skipped.
+                If fv <> String.Empty AndAlso fvToolbar.ContainsKey(fv) Then
                     ToolStripMain.Items.Add(fvToolbar(fv))
 
                 End If
@@ -664,28 +668,36 @@ Partial Public Class InteropToolStripControl
                 Application.DoEvents()
             Loop
         Catch ex As Exception
+            responseStream.Close()
             MsgBox("Cannot read from server: " & ex.Message, MsgBoxStyle.Critical)
             Return False
         End Try
 
+        Dim fileStream As System.IO.FileStream = Nothing
         Try
             tempFile = System.IO.Path.GetTempPath() & "\version.txt"
             ' FileMode.Create replaces any version.txt left by an earlier check.
-            Dim fileStream As New System.IO.FileStream(tempFile, System.IO.FileMode.Create, System.IO.FileAccess.Write)
+            fileStream = New System.IO.FileStream(tempFile, System.IO.FileMode.Create, System.IO.FileAccess.Write)
             fileStream.Write(buffer, 0, bytesRead)
             responseStream.Close()
             fileStream.Close()
         Catch ex As Exception
+            responseStream.Close()
+            If fileStream IsNot Nothing Then fileStream.Close()
             MsgBox("Cannot save temporary version file to disk: " & ex.Message, MsgBoxStyle.Critical)
             Return False
         End Try
 
-        Using reader As New System.IO.StreamReader(tempFile)
-            ' The first line holds the minor version and the second the revision. A line that is
-            ' not a number throws InvalidCastException, which is not caught in this function.
-            webMinorVersion = CInt(reader.ReadLine())
-            webRevisionNumber = CInt(reader.ReadLine())
-        End Using
+        Try
+            Using reader As New System.IO.StreamReader(tempFile)
+                ' The first line holds the minor version and the second the revision. A line that
+                ' is not a number fails the check.
+                webMinorVersion = CInt(reader.ReadLine())
+                webRevisionNumber = CInt(reader.ReadLine())
+            End Using
+        Catch ex As Exception
+            Return False
+        End Try
 
         ' An update is offered when the web minor version is higher, or when the minor version is
         ' at least equal and the revision is higher. With current 5 and 12: web 6 and 3 gives

@@ -63,7 +63,7 @@ Partial Public Class InteropToolStripControl
             ' The third MsgBox argument is the title, so the exception message shows as the
             ' caption here, not in the body text.
             MsgBox("Cannot connect to server", MsgBoxStyle.Critical, ex.Message)
-            Return False
+            Return ""
         End Try
 
         ' Each read takes up to 8192 bytes (indices 0 to 8191).
@@ -91,8 +91,9 @@ Partial Public Class InteropToolStripControl
                 tempBuffer = received.ToArray()
             End Using
         Catch ex As Exception
+            versionStream.Close()
             MsgBox("Cannot read from server: " & ex.Message, MsgBoxStyle.Critical)
-            Return False
+            Return ""
         End Try
 
 
@@ -110,8 +111,10 @@ Partial Public Class InteropToolStripControl
             versionStream.Close()
             toStream.Close()
         Catch ex As Exception
+            versionStream.Close()
+            If toStream IsNot Nothing Then toStream.Close()
             MsgBox("Cannot save temporary version file to disk: " & ex.Message, MsgBoxStyle.Critical)
-            Return False
+            Return ""
         End Try
 
         Dim changes = ""
