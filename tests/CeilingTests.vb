@@ -1,6 +1,6 @@
 Imports InteropCeiling
 
-''' <summary>Utils' timecode maths follows the host's globals gbTCFrameRate and gbDropFrame.</summary>
+''' <summary>Utils' timecode maths follows the host's globals gbTCFrameRate and gbDropFrame; its word deletion.</summary>
 Public Class CeilingTests
 
     <Fact>
@@ -18,6 +18,16 @@ Public Class CeilingTests
             Globals.gbTCFrameRate = 25
             Globals.gbDropFrame = False
         End Try
+    End Sub
+
+    <Fact>
+    Public Sub DeleteWordTakesSpacesRunningToTheEndOfTheText()
+        Dim tb As New TextBox With {.Text = "cd ab  ", .SelectionStart = 3}
+        Utils.DeleteWord(tb, 3)
+        Assert.Equal("cd ", tb.Text)
+        Dim rtb As New RichTextBox With {.Text = "cd ab  ", .SelectionStart = 3}
+        Utils.DeleteWord(rtb, 3)
+        Assert.Equal("cd ", rtb.Text)
     End Sub
 
 End Class

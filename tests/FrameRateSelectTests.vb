@@ -34,4 +34,27 @@ Public Class FrameRateSelectTests
         Assert.Null(selector.GetSelectedIndex())
     End Sub
 
+    <Fact>
+    Public Sub OnlyEnterRaisesEnterPressed()
+        Dim selector = TestUi.Show(New InteropFrameRateSelect.InteropFrameRateSelect())
+        Dim pressed As Integer
+        AddHandler selector.EnterPressed, Sub() pressed += 1
+        Dim typed As New KeyPressEventArgs("a"c)
+        TestUi.Raise(selector, "OnKeyPress", typed)
+        Assert.Equal(0, pressed)
+        Assert.False(typed.Handled)
+        TestUi.Raise(selector, "OnKeyPress", New KeyPressEventArgs(ChrW(Keys.Return)))
+        Assert.Equal(1, pressed)
+    End Sub
+
+    <Fact>
+    Public Sub ABorderStyleChangeKeepsTheControl()
+        Dim selector = TestUi.Show(New InteropFrameRateSelect.InteropFrameRateSelect())
+        selector.BorderStyle = BorderStyle.FixedSingle ' recreates the window handle
+        Application.DoEvents()
+        Assert.False(selector.IsDisposed)
+        selector.SetSelectedIndex("mnu25")
+        Assert.Equal("mnu25", selector.GetSelectedIndex())
+    End Sub
+
 End Class

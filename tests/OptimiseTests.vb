@@ -6,6 +6,7 @@ Public Class OptimiseTests
 
     Private ReadOnly Folder As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())).FullName
     Private ReadOnly List As String = Path.Combine(Folder, "list.sbs")
+    Private RunIn As String = Folder
 
     Private Shared ReadOnly LightGrey As Color = Color.FromArgb(243, 243, 243)
 
@@ -29,7 +30,7 @@ Public Class OptimiseTests
 
     Private Sub Run(ByVal ParamArray args As String())
         Dim exe As String = Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "optimise.exe")
-        Dim info As New ProcessStartInfo("mono", """" & exe & """ " & String.Join(" ", args)) With {.UseShellExecute = False, .WorkingDirectory = Folder}
+        Dim info As New ProcessStartInfo("mono", """" & exe & """ " & String.Join(" ", args)) With {.UseShellExecute = False, .WorkingDirectory = RunIn}
         Using p As Process = Process.Start(info)
             ' A message box would keep it open: that counts as a failure.
             If Not p.WaitForExit(30000) Then p.Kill() : Assert.Fail("optimise did not finish")
@@ -49,6 +50,17 @@ Public Class OptimiseTests
         Using a As Bitmap = Result("a.bmp"), b As Bitmap = Result("b.bmp")
             Assert.Equal(New Size(32, 24), a.Size)
             Assert.Equal(New Size(20, 15), b.Size)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ListRunFromAFolderItCannotWriteInStillConvertsTheFrames()
+        MakeBitmap("a.bmp", 64, 48, Color.Red)
+        File.WriteAllLines(List, {Row("a.bmp", 0, 0)})
+        RunIn = "/proc"
+        Run(List, "1", "7", "0", "1")
+        Using a As Bitmap = Result("a.bmp")
+            Assert.Equal(New Size(32, 24), a.Size)
         End Using
     End Sub
 
@@ -102,6 +114,32 @@ Public Class OptimiseTests
         Run(MakeBitmap("one.bmp", 64, 48, Color.Red), "1", "7", "0", "1")
         Using one As Bitmap = Result("one.bmp")
             Assert.Equal(New Size(32, 24), one.Size)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub BlurFromAStartRowAndColumnFiltersTheSamePixelsAsAWholeBlur()
+        ' Width 101 gives 24-bit rows of 303 bytes padded to 304; every column differs.
+        Dim columns As Color() = Enumerable.Range(0, 101).Select(Function(x) Color.FromArgb(x * x Mod 256, x, 0)).ToArray()
+        Dim whole As New Bitmap(MakeBitmap("whole.bmp", 101, 6, columns))
+        Dim part As New Bitmap(MakeBitmap("part.bmp", 101, 6, columns))
+        Dim m As optimise.Bitmaps.Matrix
+        m.SetLow()
+        optimise.Bitmaps.BlurBitmapSrc(whole, m)
+        optimise.Bitmaps.BlurBitmapSrc(part, m, 30, 1)
+        For y As Integer = 2 To 4
+            For x As Integer = 31 To 99
+                Assert.Equal(whole.GetPixel(x, y), part.GetPixel(x, y))
+            Next
+        Next
+    End Sub
+
+    <Fact>
+    Public Sub Make8BitPNGGivesAn8BitBitmapOfTheSameColours()
+        Dim b As New Bitmap(MakeBitmap("two.bmp", 20, 10, Color.Red, Color.White))
+        Using result As Bitmap = optimise.Bitmaps.Make8BitPNG(b)
+            Assert.Equal(PixelFormat.Format8bppIndexed, result.PixelFormat)
+            Assert.Equal({Color.Red.ToArgb(), Color.White.ToArgb()}, {result.GetPixel(5, 5).ToArgb(), result.GetPixel(15, 5).ToArgb()})
         End Using
     End Sub
 

@@ -175,8 +175,8 @@ Public Class InteropSubtitle
             If Not Me.ContainsFocus Then OnEnter(New EventArgs())
         ElseIf m.Msg = 2 Then   'WM_DESTROY (Interop UserControl issue workaround)
             ' The guard keeps Dispose from running again while the control is already disposing or
-            ' disposed.
-            If Not Me.IsDisposed AndAlso Not Me.Disposing Then Dispose()
+            ' disposed, and from running while the handle is only being recreated.
+            If Not Me.IsDisposed AndAlso Not Me.Disposing AndAlso Not Me.RecreatingHandle Then Dispose()
         End If
         ' The base handler still runs for every message, including WM_DESTROY after Dispose has
         ' been called.

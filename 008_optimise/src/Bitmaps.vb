@@ -195,17 +195,19 @@ Public Module Bitmaps
         Dim buffer2 As Byte() = New Byte(nOffset - 1) {}
         Marshal.Copy(sl1, buffer1, 0, nOffset)
         Marshal.Copy(sl2, buffer2, 0, nOffset)
-        ' Bytes left to the start of the next row once the inner loop has stepped over Width - 2
-        ' pixels; e.g. Width 100 with stride 300 gives 300 - 294 = 6.
-        Dim nStride As Integer = ps1 - (b.Width - 2) * 3
+        ' Bytes left to xStart of the next row once the inner loop has stepped over Width - 2 -
+        ' xStart pixels; e.g. Width 100 with stride 300 and xStart 0 gives 300 - 294 = 6.
+        Dim nStride As Integer = ps1 - (b.Width - 2 - xStart) * 3
         Dim nWidth As Integer = b.Width - 2
         Dim nHeight As Integer = b.Height - 2
-        Dim i As Integer = yStart * b.Width * 3 + xStart * 3
+        Dim i As Integer = yStart * ps1 + xStart * 3
         Dim x As Integer
         Dim y As Integer
         Dim res As Integer
         ' A positive yEnd replaces the last row bound; zero keeps Height - 2.
         If yEnd > 0 Then nHeight = yEnd
+        ' A positive xEnd likewise replaces the last column bound, and the row step follows it.
+        If xEnd > 0 Then nWidth = xEnd : nStride = ps1 - (nWidth - xStart) * 3
         ' The filter loop and the copy back run under one module-wide lock, so only one call at a
         ' time does this part.
         SyncLock SyncLockBitmaps
@@ -397,7 +399,7 @@ Public Module Bitmaps
         Dim rgbValues(bytes - 1) As Byte
         Runtime.InteropServices.Marshal.Copy(p, rgbValues, 0, bytes)
 
-        For i = 0 To bytes - 1 - 4 Step 4
+        For i = 0 To bytes - 4 Step 4
             ' Runs for every pixel, letting the UI process messages during the loop.
             Application.DoEvents()
             Dim clr As Color = Color.FromArgb(rgbValues(i + 3), rgbValues(i + 2), rgbValues(i + 1), rgbValues(i))
@@ -489,11 +491,24 @@ Public Module Bitmaps
         Return result
     End Function
 
+    ''' <summary>
+    ''' No Graphics can draw on an indexed bitmap, so each pixel of b takes the index of the nearest
+    ''' colour in the new bitmap's palette. Disposes b.
+    ''' </summary>
     Public Function Make8BitPNG(ByVal b As Bitmap) As Bitmap
         Dim result As New Bitmap(b.Width, b.Height, PixelFormat.Format8bppIndexed)
-        Dim g As Graphics = Graphics.FromImage(result)
-        g.DrawImage(b, 0, 0, b.Width, b.Height)
-        g.Dispose()
+        Dim entries As Color() = result.Palette.Entries
+        Dim data As BitmapData = result.LockBits(New Rectangle(0, 0, b.Width, b.Height), ImageLockMode.WriteOnly, PixelFormat.Format8bppIndexed)
+        Dim indexes(data.Stride * b.Height - 1) As Byte
+        For y = 0 To b.Height - 1
+            For x = 0 To b.Width - 1
+                Dim c As Color = b.GetPixel(x, y)
+                Dim distance As Func(Of Integer, Integer) = Function(k) (CInt(entries(k).R) - c.R) ^ 2 + (CInt(entries(k).G) - c.G) ^ 2 + (CInt(entries(k).B) - c.B) ^ 2
+                indexes(y * data.Stride + x) = CByte(Enumerable.Range(0, entries.Length).Aggregate(Function(best, k) If(distance(k) < distance(best), k, best)))
+            Next
+        Next
+        Marshal.Copy(indexes, 0, data.Scan0, indexes.Length)
+        result.UnlockBits(data)
         b.Dispose()
         Return result
     End Function

@@ -272,7 +272,7 @@ Public Class Form1
 
             'The actual Scaling from Source to Target canvas is do on blitting the Rescaled bitmap to a bigger bitmap
             'This is being set up s that the canvas properties of the Source bitmap actually match the bitmap when converted. NOT the original Symbian Svg Canvas or RTF Band Canvas
-            Bitmap2.Save("C:\Temp\AfterRescale.png", System.Drawing.Imaging.ImageFormat.Png)
+            Bitmap2.Save(System.IO.Path.Combine(System.IO.Path.GetTempPath(), "AfterRescale.png"), System.Drawing.Imaging.ImageFormat.Png)
 
             ' The frame is placed at its xPos, yPos on a TargetWidth by TargetHeight canvas.
             If CroppedToFull Then Bitmap2 = Bitmaps.BlitToFullBitmap(Bitmap2, TargetWidth, TargetHeight, bsi(Bitmap).xPos, bsi(Bitmap).yPos)
@@ -287,7 +287,7 @@ Public Class Form1
                 Bitmap2 = Bitmaps.SetDarkBG(Bitmap2)
             End If
 
-            Bitmap2.Save("C:\Temp\AfterSetBg.png", System.Drawing.Imaging.ImageFormat.Png)
+            Bitmap2.Save(System.IO.Path.Combine(System.IO.Path.GetTempPath(), "AfterSetBg.png"), System.Drawing.Imaging.ImageFormat.Png)
             'Make pixel 1,1 of Bitmap2 transparent
             If Is32BitPNG Then
                 ' Pixel (1,1) is taken as the background colour, and every pixel of that colour

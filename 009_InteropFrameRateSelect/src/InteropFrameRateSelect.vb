@@ -144,9 +144,10 @@ Partial Public Class InteropFrameRateSelect
                 MyBase.OnEnter(New System.EventArgs)
             End If
         ElseIf m.Msg = &H2 Then
-            ' The guard makes teardown run once even if this message arrives again. The message
-            ' still reaches MyBase.WndProc after Dispose.
-            If Not Me.IsDisposed AndAlso Not Me.Disposing Then
+            ' The guard makes teardown run once even if this message arrives again, and not when
+            ' the handle is only being recreated. The message still reaches MyBase.WndProc after
+            ' Dispose.
+            If Not Me.IsDisposed AndAlso Not Me.Disposing AndAlso Not Me.RecreatingHandle Then
                 Dispose()
                 GC.Collect()
             End If
@@ -376,10 +377,11 @@ Partial Public Class InteropFrameRateSelect
     ' Raise EnterPressed on key press
     '-----------------------------------------------------------------------------------
     Private Sub InteropFrameRateSelect_KeyPress(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles MyBase.KeyPress
-        ' This fires for every key press, not only Enter, and marks the key handled so the control
-        ' does no further processing of it.
-        RaiseEvent EnterPressed()
-        e.Handled = True
+        ' Only Enter raises EnterPressed and is marked handled; other keys go on as usual.
+        If e.KeyChar = ChrW(Keys.Return) Then
+            RaiseEvent EnterPressed()
+            e.Handled = True
+        End If
     End Sub
 #End Region
 

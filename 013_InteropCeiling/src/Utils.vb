@@ -797,10 +797,11 @@ Module Utils
                     If tb.SelectionLength = 0 Then tb.SelectionLength = 1
                     Exit For
                 Case 32
-                    ' Deletes the word plus the whole run of spaces after it. Example: "ab  cd"
-                    ' with CurPos 0 selects 4 characters, "ab  ".
+                    ' Deletes the word plus the whole run of spaces after it, to the end of the
+                    ' text if the run reaches it. Example: "ab  cd" with CurPos 0 selects 4
+                    ' characters, "ab  ".
                     For lnext2 As Long = 1 To Len(tb.Text)
-                        If Asc(Mid(tb.Text, lNext + lnext2, 1)) = 32 Then Continue For
+                        If Mid(tb.Text, lNext + lnext2, 1) = " " Then Continue For
                         tb.SelectionLength = lNext + lnext2 - CurPos - 1
                         Exit For
                     Next
@@ -838,7 +839,7 @@ Module Utils
                     Exit For
                 Case 32
                     For lnext2 As Long = 1 To Len(tb.Text)
-                        If Asc(Mid(tb.Text, lNext + lnext2, 1)) = 32 Then Continue For
+                        If Mid(tb.Text, lNext + lnext2, 1) = " " Then Continue For
                         tb.SelectionLength = lNext + lnext2 - CurPos - 1
                         Exit For
                     Next
