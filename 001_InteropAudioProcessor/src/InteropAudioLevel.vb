@@ -273,7 +273,7 @@ Public Class InteropAudioLevel
             Me.OnEnter(New System.EventArgs())
         ElseIf m.Msg = WM_PARENTNOTIFY AndAlso (m.WParam.ToInt32() = WM_LBUTTONDOWN OrElse m.WParam.ToInt32() = WM_RBUTTONDOWN) AndAlso Not Me.ContainsFocus Then
             Me.OnEnter(New System.EventArgs())
-        ElseIf m.Msg = WM_DESTROY AndAlso Not Me.IsDisposed AndAlso Not Me.Disposing Then
+        ElseIf m.Msg = WM_DESTROY AndAlso Not Me.IsDisposed AndAlso Not Me.Disposing AndAlso Not Me.RecreatingHandle Then
             ' Dispose of the control when its window is destroyed, otherwise the control stays in memory
             Me.Dispose()
             GC.Collect()

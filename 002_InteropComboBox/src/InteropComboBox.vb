@@ -141,7 +141,7 @@ Public Class InteropComboBox
 
         ' The control disposes itself when its window is destroyed. The guards keep a Dispose
         ' already in progress from being re-entered.
-        If m.Msg = WM_DESTROY AndAlso Not IsDisposed AndAlso Not Disposing Then
+        If m.Msg = WM_DESTROY AndAlso Not IsDisposed AndAlso Not Disposing AndAlso Not RecreatingHandle Then
             'We need this code in the ActiveX version in order to get the control to clean itself up.
             Me.Dispose()
             GC.Collect()

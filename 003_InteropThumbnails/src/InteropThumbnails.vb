@@ -158,7 +158,7 @@ Flags:=System.Security.Permissions.SecurityPermissionFlag.UnmanagedCode)> _
             ' WM_DESTROY message is sent when the window is being destroyed
         ElseIf m.Msg = &H2 Then
             ' Dispose the control
-            If IsDisposed = False AndAlso Disposing = False Then
+            If IsDisposed = False AndAlso Disposing = False AndAlso RecreatingHandle = False Then
                 ' The guard stops a second Dispose while one is already in progress.
                 Me.Dispose()
             End If

@@ -125,7 +125,7 @@ Partial Public Class InteropToolStripControl
             Case WM_DESTROY
                 ' The guard stops a second Dispose when WM_DESTROY arrives during or after
                 ' disposal.
-                If Not Me.IsDisposed AndAlso Not Me.Disposing Then
+                If Not Me.IsDisposed AndAlso Not Me.Disposing AndAlso Not Me.RecreatingHandle Then
                     Me.Dispose()
                     GC.Collect()
                 End If

@@ -193,7 +193,7 @@ Public Class InteropTrackBar
                 ' Containers do not always automatically run a complete set of DisposeControls
                 ' when destroyed via Application.Exit. So we need to dispose of our controls here
                 ' Fixes problems involving Scrollbars and Textboxes
-                If (Not IsDisposed) AndAlso (Not Disposing) Then
+                If (Not IsDisposed) AndAlso (Not Disposing) AndAlso (Not RecreatingHandle) Then
                     Me.Dispose()
                     GC.Collect()
                 End If

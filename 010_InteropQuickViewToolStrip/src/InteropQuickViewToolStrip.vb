@@ -155,7 +155,7 @@ Public Class InteropQuickViewToolStrip
         If (m.Msg = 2) Then ' WM_DESTROY
             ' The guard stops Dispose from running again when the window is destroyed as part of
             ' disposing. The base WndProc still receives WM_DESTROY below.
-            If (Not IsDisposed AndAlso Not Disposing) Then
+            If (Not IsDisposed AndAlso Not Disposing AndAlso Not RecreatingHandle) Then
                 Dispose()
                 System.GC.Collect()
             End If

@@ -154,7 +154,7 @@ Public Class InteropReportToolbar
                 Me.OnEnter(New System.EventArgs())
             End If
 
-        ElseIf m.Msg = WM_DESTROY AndAlso Not Me.IsDisposed AndAlso Not Me.Disposing Then
+        ElseIf m.Msg = WM_DESTROY AndAlso Not Me.IsDisposed AndAlso Not Me.Disposing AndAlso Not Me.RecreatingHandle Then
             Me.Dispose()
             System.GC.Collect()
         End If

@@ -157,7 +157,7 @@ Protected Overrides Sub WndProc(ByRef m As System.Windows.Forms.Message)
         End Select
     ElseIf m.Msg = 2 Then
         'WM_DESTROY
-        If Not (IsDisposed OrElse Disposing) Then
+        If Not (IsDisposed OrElse Disposing OrElse RecreatingHandle) Then
             ' This check keeps Dispose from running again if it triggers a second WM_DESTROY.
             ' The message still goes to MyBase.WndProc afterwards.
             Me.Dispose()

@@ -178,7 +178,7 @@ Public Class InteropUserControl
         ElseIf m.Msg = 2 Then
             ' The guard stops Dispose from running on a control already disposed or disposing. The
             ' base WndProc still receives the message afterwards.
-            If Not Me.IsDisposed AndAlso Not Me.Disposing Then
+            If Not Me.IsDisposed AndAlso Not Me.Disposing AndAlso Not Me.RecreatingHandle Then
                 Me.Dispose()
                 GC.Collect()
             End If

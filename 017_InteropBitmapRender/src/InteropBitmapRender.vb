@@ -117,7 +117,7 @@ Public Class InteropBitmapRender
     ''' <summary>
     ''' COM hosts do not raise Enter. It is raised on WM_SETFOCUS, and on a mouse button press over
     ''' a child when focus is outside the control. WM_DESTROY disposes the control unless disposal
-    ''' is already under way.
+    ''' is already under way or the handle is only being recreated.
     ''' </summary>
     <SecurityPermission(SecurityAction.LinkDemand, Flags:=SecurityPermissionFlag.UnmanagedCode)> _
     Protected Overrides Sub WndProc(ByRef m As Message)
@@ -134,7 +134,7 @@ Public Class InteropBitmapRender
             If Not Me.ContainsFocus Then
                 Me.OnEnter(New EventArgs())
             End If
-        ElseIf m.Msg = WM_DESTROY AndAlso Not Me.IsDisposed AndAlso Not Me.Disposing Then
+        ElseIf m.Msg = WM_DESTROY AndAlso Not Me.IsDisposed AndAlso Not Me.Disposing AndAlso Not Me.RecreatingHandle Then
             ' Make sure the host cleans the control up
             Me.Dispose()
         End If

@@ -165,7 +165,7 @@ Public Class InteropDisplaySettings
                     ' then force focus from the .NET message.
                     OnEnter(New EventArgs)
                 End If
-            ElseIf m.Msg = WM_DESTROY AndAlso Not (Me.IsDisposed OrElse Me.Disposing) Then
+            ElseIf m.Msg = WM_DESTROY AndAlso Not (Me.IsDisposed OrElse Me.Disposing OrElse Me.RecreatingHandle) Then
                 'User didn't trigger our Dispose() override
                 Dispose()
                 'Call the add-in's Garbage Collector on the
