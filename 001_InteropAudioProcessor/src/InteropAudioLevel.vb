@@ -301,8 +301,8 @@ Public Class InteropAudioLevel
             Me.OnValidating(c)
             ' A cancelled validation puts focus back on the active child so the user stays in the
             ' control.
-            If c.Cancel AndAlso Me.ActiveControl IsNot Nothing Then
-                Me.ActiveControl.Focus()
+            If c.Cancel Then
+                If Me.ActiveControl IsNot Nothing Then Me.ActiveControl.Focus()
             Else
                 Me.OnValidated(e)
             End If

@@ -160,8 +160,8 @@ Partial Public Class InteropToolStripControl
             OnValidating(ea)
             ' A cancelled Validating puts focus back on the active child, and Validated is then
             ' skipped.
-            If ea.Cancel AndAlso Me.ActiveControl IsNot Nothing Then
-                Me.ActiveControl.Focus()
+            If ea.Cancel Then
+                If Me.ActiveControl IsNot Nothing Then Me.ActiveControl.Focus()
             Else
                 OnValidated(e)
             End If

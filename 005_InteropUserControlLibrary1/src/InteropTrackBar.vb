@@ -236,10 +236,10 @@ Public Class InteropTrackBar
         If CausesValidation Then
             Dim cancelArgs As New System.ComponentModel.CancelEventArgs()
             OnValidating(cancelArgs)
-            ' A cancelled Validating returns focus to the inner active control. With no active
-            ' control, the cancel has no effect and Validated is still raised.
-            If cancelArgs.Cancel AndAlso ActiveControl IsNot Nothing Then
-                ActiveControl.Focus()
+            ' A cancelled Validating returns focus to the inner active control, if any, and Validated
+            ' is not raised.
+            If cancelArgs.Cancel Then
+                If ActiveControl IsNot Nothing Then ActiveControl.Focus()
             Else
                 OnValidated(e)
             End If

@@ -205,8 +205,8 @@ Public Class InteropSubtitle
             ' is not raised.
             OnValidating(ce)
 
-            If ce.Cancel AndAlso Not me.ActiveControl Is Nothing Then
-                me.ActiveControl.Focus()
+            If ce.Cancel Then
+                If Not me.ActiveControl Is Nothing Then me.ActiveControl.Focus()
             Else
                 OnValidated(e)
             End If

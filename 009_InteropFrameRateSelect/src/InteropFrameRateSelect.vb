@@ -189,10 +189,10 @@ Partial Public Class InteropFrameRateSelect
         If Me.CausesValidation Then
             Dim validationArgs As New System.ComponentModel.CancelEventArgs()
             Me.OnValidating(validationArgs)
-            ' A cancelled Validating returns focus to the active child. If there is no active
-            ' child, Validated is raised even though Validating was cancelled.
-            If validationArgs.Cancel AndAlso Me.ActiveControl IsNot Nothing Then
-                Me.ActiveControl.Focus()
+            ' A cancelled Validating returns focus to the active child, if any, and Validated is
+            ' not raised.
+            If validationArgs.Cancel Then
+                If Me.ActiveControl IsNot Nothing Then Me.ActiveControl.Focus()
             Else
                 Me.OnValidated(e)
             End If

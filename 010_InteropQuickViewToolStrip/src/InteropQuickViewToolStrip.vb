@@ -198,10 +198,9 @@ Public Class InteropQuickViewToolStrip
         If CausesValidation Then
             Dim cxl As New System.ComponentModel.CancelEventArgs
             OnValidating(cxl)
-            ' Validated is skipped only when the cancel can hand focus back to an active child.
-            ' With no active child, Validated is raised even though validation was cancelled.
-            If cxl.Cancel AndAlso Not (ActiveControl Is Nothing) Then
-                ActiveControl.Focus()
+            ' A cancel skips Validated and hands focus back to the active child, if any.
+            If cxl.Cancel Then
+                If Not (ActiveControl Is Nothing) Then ActiveControl.Focus()
             Else
                 OnValidated(e)
             End If

@@ -190,8 +190,8 @@ Public Class InteropReportToolbar
             Dim ce As New CancelEventArgs()
             Me.OnValidating(ce)
             ' A cancelled validation puts focus back on the active child and skips Validated.
-            If ce.Cancel AndAlso Not (Me.ActiveControl Is Nothing) Then
-                Me.ActiveControl.Focus()
+            If ce.Cancel Then
+                If Not (Me.ActiveControl Is Nothing) Then Me.ActiveControl.Focus()
             Else
                 Me.OnValidated(e)
             End If

@@ -218,12 +218,12 @@ Public Class InteropUserControl
             ' Do the validating.
             Me.OnValidating(cea)
 
-            ' With no active control, a cancelled Validating still falls through to OnValidated.
-            If cea.Cancel AndAlso Not Me.ActiveControl Is Nothing Then
+            ' A cancelled Validating skips OnValidated.
+            If cea.Cancel Then
                 ' Cancel the Validated event by setting 
                 '  the focus back to the control that 
                 '  fired the Validating event.
-                Me.ActiveControl.Focus()
+                If Not Me.ActiveControl Is Nothing Then Me.ActiveControl.Focus()
             Else
                 ' Do the validation. 
                 Me.OnValidated(e)

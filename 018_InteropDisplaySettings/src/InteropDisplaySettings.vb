@@ -200,10 +200,9 @@ Public Class InteropDisplaySettings
         If CausesValidation Then
             Dim args As New System.ComponentModel.CancelEventArgs
             OnValidating(args)
-            ' If the validation is cancelled but no child is active, the Else branch still raises
-            ' Validated.
-            If args.Cancel AndAlso Not Me.ActiveControl Is Nothing Then
-                Me.ActiveControl.Focus()
+            ' A cancelled validation skips Validated, with or without an active child.
+            If args.Cancel Then
+                If Not Me.ActiveControl Is Nothing Then Me.ActiveControl.Focus()
             Else
                 OnValidated(e)
             End If
