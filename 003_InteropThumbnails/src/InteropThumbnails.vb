@@ -195,9 +195,9 @@ Flags:=System.Security.Permissions.SecurityPermissionFlag.UnmanagedCode)> _
             Me.OnValidating(ve)
 
             ' A cancelled validation sends focus back to the active child.
-            If ve.Cancel = True AndAlso Me.ActiveControl IsNot Nothing Then
+            If ve.Cancel = True Then
 
-                Me.ActiveControl.Focus()
+                If Me.ActiveControl IsNot Nothing Then Me.ActiveControl.Focus()
 
             Else
                 Me.OnValidated(e)

@@ -652,8 +652,8 @@ Partial Public Class InteropToolStripControl
 
         ' VB array bounds are inclusive, so this holds ContentLength + 1 bytes. The read loop
         ' therefore ends when Read returns 0, not when the count reaches zero. If the server sends
-        ' no length, ContentLength is -1, the array is empty and nothing is read.
-        buffer = New Byte(CInt(contentLength)) {}
+        ' no length, ContentLength is -1 and up to 8192 bytes are read.
+        buffer = New Byte(If(contentLength < 0, 8191, CInt(contentLength))) {}
         bytesToRead = buffer.Length
         bytesRead = 0
 

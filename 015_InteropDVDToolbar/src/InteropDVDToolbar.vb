@@ -185,8 +185,8 @@ Friend Sub ValidationHandler(ByVal sender As Object, ByVal e As System.EventArgs
     If CausesValidation Then
         Dim c As CancelEventArgs = New CancelEventArgs
         OnValidating(c)
-        If c.Cancel = True AndAlso Not (ActiveControl Is Nothing) Then
-            ActiveControl.Focus()
+        If c.Cancel = True Then
+            If Not (ActiveControl Is Nothing) Then ActiveControl.Focus()
         Else
             OnValidated(e)
         End If
