@@ -503,8 +503,12 @@ Public Module Bitmaps
         For y = 0 To b.Height - 1
             For x = 0 To b.Width - 1
                 Dim c As Color = b.GetPixel(x, y)
-                Dim distance As Func(Of Integer, Integer) = Function(k) (CInt(entries(k).R) - c.R) ^ 2 + (CInt(entries(k).G) - c.G) ^ 2 + (CInt(entries(k).B) - c.B) ^ 2
-                indexes(y * data.Stride + x) = CByte(Enumerable.Range(0, entries.Length).Aggregate(Function(best, k) If(distance(k) < distance(best), k, best)))
+                Dim nearest As Integer = Integer.MaxValue
+                For k = 0 To entries.Length - 1
+                    Dim r As Integer = CInt(entries(k).R) - c.R, g As Integer = CInt(entries(k).G) - c.G, bl As Integer = CInt(entries(k).B) - c.B
+                    Dim distance As Integer = r * r + g * g + bl * bl
+                    If distance < nearest Then nearest = distance : indexes(y * data.Stride + x) = CByte(k)
+                Next
             Next
         Next
         Marshal.Copy(indexes, 0, data.Scan0, indexes.Length)
