@@ -31,8 +31,6 @@ Public Sub New()
     'renderer code
     Application.EnableVisualStyles()
 
-    ' The cast on the next line only works if clsMyToolStripRenderer derives from
-    ' ToolStripProfessionalRenderer; otherwise the constructor throws InvalidCastException.
     Me.ToolStripMain.Renderer = New clsMyToolStripRenderer
     CType(Me.ToolStripMain.Renderer, ToolStripProfessionalRenderer).RoundedEdges = False
 
