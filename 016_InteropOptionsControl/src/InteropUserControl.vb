@@ -148,8 +148,7 @@ Public Class InteropUserControl
         ' Add any initialization after the InitializeComponent() call.
         Me.OnCreateControl()
         ' This replaces the renderer chosen by RenderMode in InitializeComponent, so it must come
-        ' after that call. The cast throws unless clsMyToolStripRenderer derives from
-        ' ToolStripProfessionalRenderer.
+        ' after that call.
         ToolStripIndex.Renderer = New clsMyToolStripRenderer
         CType(ToolStripIndex.Renderer, ToolStripProfessionalRenderer).RoundedEdges = False
     End Sub
