@@ -129,8 +129,6 @@ Public Class InteropDisplaySettings
 
         ToolStripMain.Renderer = New clsMyToolStripRenderer
 
-        ' This cast needs clsMyToolStripRenderer to derive from ToolStripProfessionalRenderer, or
-        ' construction throws.
         With CType(ToolStripMain.Renderer, ToolStripProfessionalRenderer)
             .RoundedEdges = False
         End With
