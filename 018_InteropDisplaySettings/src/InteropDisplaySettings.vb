@@ -198,7 +198,7 @@ Public Class InteropDisplaySettings
         If CausesValidation Then
             Dim args As New System.ComponentModel.CancelEventArgs
             OnValidating(args)
-            ' A cancelled validation skips Validated, with or without an active child.
+            ' A cancelled validation skips Validated.
             If args.Cancel Then
                 If Not Me.ActiveControl Is Nothing Then Me.ActiveControl.Focus()
             Else
