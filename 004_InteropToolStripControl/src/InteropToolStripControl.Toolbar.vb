@@ -6,15 +6,15 @@ Partial Public Class InteropToolStripControl
             ' Items are late-bound as Object so every item type with a Name can be matched. An
             ' unknown name returns False, and the setter then changes nothing. The setter applies
             ' to every item that has this name.
-            For Each a As Object In ToolStripMain.Items
-                If a.name = buttonName Then Return CBool(a.Visible)
+            For Each item As Object In ToolStripMain.Items
+                If item.name = buttonName Then Return CBool(item.Visible)
             Next
             Return False
         End Get
         Set(value As Boolean)
-            For Each a As Object In ToolStripMain.Items
-                If a.name = buttonName Then
-                    a.Visible = value
+            For Each item As Object In ToolStripMain.Items
+                If item.name = buttonName Then
+                    item.Visible = value
                 End If
             Next
         End Set
@@ -337,7 +337,7 @@ Partial Public Class InteropToolStripControl
         RaiseEvent FileCleanClicked()
     End Sub
 
-    Private Sub VideoAspectRatio__DropDownItemClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles VideoAspectRatio.DropDownItemClicked
+    Private Sub VideoAspectRatio_DropDownItemClicked(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolStripItemClickedEventArgs) Handles VideoAspectRatio.DropDownItemClicked
         RaiseEvent AspectDropDownClicked(e.ClickedItem.Name)
     End Sub
 
@@ -347,7 +347,7 @@ Partial Public Class InteropToolStripControl
         RaiseEvent VideoFormatDropDownClicked(e.ClickedItem.Text)
     End Sub
 
-    Private Sub Update_ButtonClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles Update.Click
+    Private Sub Update_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Update.Click
         ToolStripMain.Capture = False
         ' UpdateButtonClicked is raised only on OK. Cancel or closing the box raises nothing.
         Dim MsgAnswer As MsgBoxResult = MsgBox(GetWebChangesFile() & vbCrLf & vbCrLf & "Do you want to update now?", vbInformation + vbOKCancel, "Update Spot")
@@ -355,7 +355,7 @@ Partial Public Class InteropToolStripControl
         
     End Sub
 
-    Private Sub DisplaySettings_ButtonClick_1(ByVal sender As Object, ByVal e As System.EventArgs) Handles DisplaySettings.ButtonClick
+    Private Sub DisplaySettings_ButtonClick(ByVal sender As Object, ByVal e As System.EventArgs) Handles DisplaySettings.ButtonClick
         RaiseEvent DisplaySettingsClicked()
     End Sub
 
@@ -434,7 +434,7 @@ Partial Public Class InteropToolStripControl
 
     Public Sub SaveLayout()
 
-        Dim sC As New System.Collections.Specialized.StringCollection
+        Dim itemNames As New System.Collections.Specialized.StringCollection
 
         Try
             ' On first run the setting can be Nothing, and the empty Catch absorbs that error.
@@ -448,10 +448,10 @@ Partial Public Class InteropToolStripControl
         ' Names are stored in current toolbar order. Hidden items are included, but their
         ' visibility and alignment are not stored.
         For n = 0 To ToolStripMain.Items.Count - 1
-            sC.Add(ToolStripMain.Items(n).Name)
+            itemNames.Add(ToolStripMain.Items(n).Name)
         Next
 
-        My.Settings.ToolbarItems = sC
+        My.Settings.ToolbarItems = itemNames
         My.Settings.Save()
 
     End Sub
@@ -461,20 +461,20 @@ Partial Public Class InteropToolStripControl
         ' With no saved names (Nothing or an empty list) the toolbar keeps its items.
         If My.Settings.ToolbarItems IsNot Nothing AndAlso My.Settings.ToolbarItems.Count > 0 Then
 
-            Dim fvToolbar As New Dictionary(Of String, ToolStripItem)
+            Dim itemsByName As New Dictionary(Of String, ToolStripItem)
 
             For Each itm As ToolStripItem In ToolStripMain.Items
                 ' Item names must be unique here; a duplicate throws ArgumentException.
-                fvToolbar.Add(itm.Name, itm)
+                itemsByName.Add(itm.Name, itm)
             Next
             ' Items missing from the saved list are not added back, so they drop off the toolbar.
             ToolStripMain.Items.Clear()
 
-            For Each fv As String In My.Settings.ToolbarItems
+            For Each itemName As String In My.Settings.ToolbarItems
 
                 ' A saved name that no toolbar item has any more is skipped.
-                If fv <> String.Empty AndAlso fvToolbar.ContainsKey(fv) Then
-                    ToolStripMain.Items.Add(fvToolbar(fv))
+                If itemName <> String.Empty AndAlso itemsByName.ContainsKey(itemName) Then
+                    ToolStripMain.Items.Add(itemsByName(itemName))
 
                 End If
             Next
