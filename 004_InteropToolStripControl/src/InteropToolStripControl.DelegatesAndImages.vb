@@ -48,17 +48,15 @@ Partial Public Class InteropToolStripControl
         Dim toRead As Integer
         Dim read As Integer
 
-        Dim versionStream As Stream
-        Dim result As Long
+        Dim changesStream As Stream
 
         Try
 
             ' GetResponse throws a WebException for error status codes as well as for connection
             ' failures, so one Catch covers both.
-            Dim versionReq As HttpWebRequest = HttpWebRequest.Create(url)
-            Dim versionResp As HttpWebResponse = versionReq.GetResponse()
-            versionStream = versionResp.GetResponseStream()
-            result = versionResp.ContentLength
+            Dim changesRequest As HttpWebRequest = HttpWebRequest.Create(url)
+            Dim changesResponse As HttpWebResponse = changesRequest.GetResponse()
+            changesStream = changesResponse.GetResponseStream()
         Catch ex As Exception
             ' The third MsgBox argument is the title, so the exception message shows as the
             ' caption here, not in the body text.
@@ -79,7 +77,7 @@ Partial Public Class InteropToolStripControl
                 While True
                     ' Read may return fewer bytes than requested, and returns 0 only at end of
                     ' stream, which ends the loop.
-                    read = versionStream.Read(chunk, 0, toRead)
+                    read = changesStream.Read(chunk, 0, toRead)
                     If read = 0 Then Exit While
                     received.Write(chunk, 0, read)
                     readTotal += read
@@ -91,7 +89,7 @@ Partial Public Class InteropToolStripControl
                 tempBuffer = received.ToArray()
             End Using
         Catch ex As Exception
-            versionStream.Close()
+            changesStream.Close()
             MsgBox("Cannot read from server: " & ex.Message, MsgBoxStyle.Critical)
             Return ""
         End Try
@@ -101,17 +99,16 @@ Partial Public Class InteropToolStripControl
         Dim toStream As FileStream
 
         Try
-            tempFile = System.IO. _
-            Path.GetTempPath & "\changes.txt"
+            tempFile = Path.GetTempPath & "\changes.txt"
             ' FileMode.Create truncates any changes.txt left by an earlier call.
             toStream = New FileStream(tempFile, FileMode.Create, FileAccess.Write)
             ' readTotal always equals tempBuffer.Length, because every byte counted was also
             ' written to the MemoryStream.
             toStream.Write(tempBuffer, 0, readTotal)
-            versionStream.Close()
+            changesStream.Close()
             toStream.Close()
         Catch ex As Exception
-            versionStream.Close()
+            changesStream.Close()
             If toStream IsNot Nothing Then toStream.Close()
             MsgBox("Cannot save temporary version file to disk: " & ex.Message, MsgBoxStyle.Critical)
             Return ""
