@@ -206,7 +206,7 @@ Public Class InteropSubtitle
             OnValidating(ce)
 
             If ce.Cancel Then
-                If Not me.ActiveControl Is Nothing Then me.ActiveControl.Focus()
+                If Not Me.ActiveControl Is Nothing Then Me.ActiveControl.Focus()
             Else
                 OnValidated(e)
             End If
@@ -219,7 +219,7 @@ Public Class InteropSubtitle
 
 #End Region
 
-#Region "Handle Subtitle and PanelInfo Click => Raise Event"
+#Region "Delegates of the card's events"
 
     Public Delegate Sub SubtitleClickedEventHandler()
     Public Delegate Sub GapToLastGotFocusEventHandler()
@@ -754,7 +754,7 @@ Public Class InteropSubtitle
 
 #End Region
 
-#Region "Font for Time in and Time out mskTextBox to Gray"
+#Region "Duration GotFocus => Raise Event"
 
     Private Sub mskDuration_GotFocus(sender As Object, e As EventArgs) Handles mskDuration.GotFocus
         RaiseEvent DurationGotFocus()
