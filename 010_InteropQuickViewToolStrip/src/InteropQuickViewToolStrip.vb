@@ -248,21 +248,21 @@ Public Class InteropQuickViewToolStrip
         Get
             ' Only items whose exact type is ToolStripButton match, so drop-down buttons never do.
             ' Members are late-bound on Object. When no button matches, the getter returns False.
-            For Each ToolStripItem As Object In ToolStripMain.Items
-                If ToolStripItem.GetType Is GetType(ToolStripButton) Then
-                    If ToolStripItem.Name = buttonName Then
-                        Return ToolStripItem.Checked
+            For Each item As Object In ToolStripMain.Items
+                If item.GetType Is GetType(ToolStripButton) Then
+                    If item.Name = buttonName Then
+                        Return item.Checked
                     End If
                 End If
             Next
         End Get
         Set(ByVal value As Boolean)
-            For Each ToolStripItem As Object In ToolStripMain.Items
-                If ToolStripItem.GetType Is GetType(ToolStripButton) Then
-                    If ToolStripItem.Name = buttonName Then
+            For Each item As Object In ToolStripMain.Items
+                If item.GetType Is GetType(ToolStripButton) Then
+                    If item.Name = buttonName Then
                         ' The loop does not stop at the first match, so every button with this
                         ' name is set. An unknown name is silently ignored.
-                        ToolStripItem.Checked = value
+                        item.Checked = value
                     End If
                 End If
             Next
@@ -270,8 +270,7 @@ Public Class InteropQuickViewToolStrip
     End Property
 
     Private Sub Row_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Row.MouseDown
-        Dim p As New Point(Row.Bounds.X, Row.Bounds.Y)
-        Dim ScreenPoint As Point = ToolStripMain.PointToScreen(p)
+        Dim ScreenPoint As Point = ToolStripMain.PointToScreen(New Point(Row.Bounds.X, Row.Bounds.Y))
         ' Bounds are relative to ToolStripMain, so the strip converts them to screen coordinates.
         ' The menu opens at the button's lower-left corner, overlapping it by one pixel. For
         ' example, a button at (200, 1) with height 22, on a strip at screen (500, 300), opens the
@@ -280,14 +279,12 @@ Public Class InteropQuickViewToolStrip
     End Sub
 
     Private Sub Color_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Color.MouseDown
-        Dim p As New Point(Color.Bounds.X, Color.Bounds.Y)
-        Dim ScreenPoint As Point = ToolStripMain.PointToScreen(p)
+        Dim ScreenPoint As Point = ToolStripMain.PointToScreen(New Point(Color.Bounds.X, Color.Bounds.Y))
         cmColor.Show(ScreenPoint.X, ScreenPoint.Y + Color.Bounds.Height - 1)
     End Sub
 
     Private Sub Stripe_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Stripe.MouseDown
-        Dim p As New Point(Stripe.Bounds.X, Stripe.Bounds.Y)
-        Dim ScreenPoint As Point = ToolStripMain.PointToScreen(p)
+        Dim ScreenPoint As Point = ToolStripMain.PointToScreen(New Point(Stripe.Bounds.X, Stripe.Bounds.Y))
         cmOutline.Show(ScreenPoint.X, ScreenPoint.Y + Stripe.Bounds.Height - 1)
     End Sub
 
