@@ -238,12 +238,12 @@ Public Class InteropReportToolbar
     ''' </summary>
     Public Property ButtonChecked(ByVal buttonName As String) As Boolean
         Get
-            Dim obj
-            For Each obj In ToolStripMain.Items
-                Select Case obj.GetType
+            Dim tbtn As Object
+            For Each tbtn In ToolStripMain.Items
+                Select Case tbtn.GetType
                     Case GetType(System.Windows.Forms.ToolStripButton)
-                        If obj.Name = buttonName Then
-                            ButtonChecked = obj.Checked
+                        If tbtn.Name = buttonName Then
+                            ButtonChecked = tbtn.Checked
                             Exit For
                         End If
                 End Select
