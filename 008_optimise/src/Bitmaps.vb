@@ -309,7 +309,7 @@ Public Module Bitmaps
     ''' four bytes per pixel rows carry no padding, so stepping i by 4 visits every pixel.
     ''' </summary>
     Public Function SetAlphaLevels(b As Bitmap, AlphaCorrect As Integer) As Bitmap
-        Dim i2 As Integer
+        Dim alpha As Integer
         Dim clrBG As Color = b.GetPixel(1, 1)
         clrBG = Color.FromArgb(243, 243, 243)
         Dim data As System.Drawing.Imaging.BitmapData = b.LockBits(New Rectangle(0, 0, b.Width, b.Height), System.Drawing.Imaging.ImageLockMode.ReadWrite, Imaging.PixelFormat.Format32bppArgb)
@@ -333,10 +333,10 @@ Public Module Bitmaps
             Else
                 If rgbValues(i) = rgbValues(i + 1) AndAlso rgbValues(i) = rgbValues(i + 2) Then
                     'Grayscale line work
-                    i2 = (255 - rgbValues(i)) + AlphaCorrect
-                    If i2 > 255 Then i2 = 255
-                    If i2 < 0 Then i2 = 0
-                    rgbValues(i + 3) = CByte(i2) 'Alpha
+                    alpha = (255 - rgbValues(i)) + AlphaCorrect
+                    If alpha > 255 Then alpha = 255
+                    If alpha < 0 Then alpha = 0
+                    rgbValues(i + 3) = CByte(alpha) 'Alpha
                     rgbValues(i) = 0 'blue
                     rgbValues(i + 1) = 0 'green
                     rgbValues(i + 2) = 0 'red
@@ -537,7 +537,7 @@ Public Module Bitmaps
 
                 i = y * bmd.Stride + x * 4
 
-                Dim c As Color = Color.FromArgb(CInt(Runtime.InteropServices.Marshal.ReadByte(bmd.Scan0, i + 2)), CInt(Runtime.InteropServices.Marshal.ReadByte(bmd.Scan0, i + 1)), CInt(Runtime.InteropServices.Marshal.ReadByte(bmd.Scan0, i)))
+                Dim c As Color = Color.FromArgb(Runtime.InteropServices.Marshal.ReadByte(bmd.Scan0, i + 2), Runtime.InteropServices.Marshal.ReadByte(bmd.Scan0, i + 1), Runtime.InteropServices.Marshal.ReadByte(bmd.Scan0, i))
                 If c.GetBrightness > 0.5 Then
                     ' Only bright pixels are written; the rest keep the new bitmap's initial
                     ' index.
