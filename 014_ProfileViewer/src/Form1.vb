@@ -4,7 +4,7 @@ Public Class Form1
     ''' <summary>
     ''' Index of the selected row in lvCurrentProfile, kept across profile changes.
     ''' </summary>
-    Private lastProfilesSelectedIndex As Integer = 0
+    Private lastSettingSelectedIndex As Integer = 0
 
     Private Sub OpenDataFile()
 
@@ -480,8 +480,8 @@ Public Class Form1
         ' switching profiles keeps the same setting highlighted. This relies on every profile
         ' producing the same rows in the same order, so adding, removing or reordering a row above
         ' shifts which setting it lands on.
-        lvCurrentProfile.Items(lastProfilesSelectedIndex).Selected = True
-        lvCurrentProfile.EnsureVisible(lastProfilesSelectedIndex)
+        lvCurrentProfile.Items(lastSettingSelectedIndex).Selected = True
+        lvCurrentProfile.EnsureVisible(lastSettingSelectedIndex)
 
     End Sub
 
@@ -492,13 +492,13 @@ Public Class Form1
         OpenDataFile()
     End Sub
 
-    Private Sub lvProfile_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lvCurrentProfile.SelectedIndexChanged
+    Private Sub lvCurrentProfile_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lvCurrentProfile.SelectedIndexChanged
         Dim idx As Integer
         ' MultiSelect is off, so at most one row is selected. The first match is remembered for
         ' re-selection when another profile is chosen.
         For idx = 0 To lvCurrentProfile.Items.Count - 1
             If lvCurrentProfile.Items(idx).Selected = True Then
-                lastProfilesSelectedIndex = idx
+                lastSettingSelectedIndex = idx
                 Exit For
             End If
         Next
@@ -509,7 +509,7 @@ Public Class Form1
 
     End Sub
 
-    Private Sub lvProfile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lvCurrentProfile.Click
+    Private Sub lvCurrentProfile_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lvCurrentProfile.Click
 
     End Sub
    
