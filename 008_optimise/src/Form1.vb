@@ -191,7 +191,7 @@ Public Class Form1
     Private Sub ConvertBitmaps()
 
         Dim TempBitmap As Bitmaps.Matrix
-        Dim Bitmap As Integer, BitmapCount As Integer
+        Dim BitmapIndex As Integer, BitmapCount As Integer
         Dim F As Integer
         Dim FileName As String
         Dim NewBitmap As Bitmap, Bitmap2 As Bitmap
@@ -202,18 +202,18 @@ Public Class Form1
         BitmapCount = bsi.GetUpperBound(0)
         ' Maximum is one more than the last index, so the bar reaches full only after the loop.
         ProgressBar1.Maximum = BitmapCount + 1
-        For Bitmap = 0 To BitmapCount
+        For BitmapIndex = 0 To BitmapCount
             ' Cancel is seen only between frames, after DoEvents has let the button click run. The
             ' current frame always finishes.
             If Cancel Then Exit Sub
             Application.DoEvents()
 
-            FileName = bsi(Bitmap).FileName
+            FileName = bsi(BitmapIndex).FileName
 
-            lbConvertingFile.Text = "Optimising file " & (Bitmap + 1) & " of " & BitmapCount + 1
+            lbConvertingFile.Text = "Optimising file " & (BitmapIndex + 1) & " of " & BitmapCount + 1
             lbCurrentFile.Text = "Current file: " & FileName
 
-            ProgressBar1.Value = Bitmap
+            ProgressBar1.Value = BitmapIndex
 
             'The following functionality extracted from Bitmaps:BlurBitmap
             NewBitmap = New Bitmap(FileName)
@@ -229,14 +229,14 @@ Public Class Form1
                     TempBitmap.SetHighest()
             End Select
 
-            ImaginaryXScale = (bsi(Bitmap).xStart)
-            ImaginaryYScale = (bsi(Bitmap).yStart)
-            ImaginaryHScale = (bsi(Bitmap).yHeight)
-            ImaginaryWScale = (bsi(Bitmap).xWidth)
+            ImaginaryXScale = (bsi(BitmapIndex).xStart)
+            ImaginaryYScale = (bsi(BitmapIndex).yStart)
+            ImaginaryHScale = (bsi(BitmapIndex).yHeight)
+            ImaginaryWScale = (bsi(BitmapIndex).xWidth)
 
             ' Blur is applied only to frames whose outline field is "0". BlurPasses of 0 or less
             ' skips it.
-            If bsi(Bitmap).OutlineData = "0" Then
+            If bsi(BitmapIndex).OutlineData = "0" Then
                 For F = 1 To BlurPasses
                     NewBitmap = Bitmaps.BlurBitmapSrc(NewBitmap, TempBitmap, 0, 0, 0, 0)
                 Next
@@ -261,7 +261,7 @@ Public Class Form1
 
             ' This is reset on every frame so the outline override does not carry into the next
             ' frame.
-            If IsMagenta AndAlso bsi(Bitmap).OutlineData = "1" Then
+            If IsMagenta AndAlso bsi(BitmapIndex).OutlineData = "1" Then
                 RescaleFormat = 6
             Else
                 RescaleFormat = OriginalRescaleFormat
@@ -275,7 +275,7 @@ Public Class Form1
             Bitmap2.Save(System.IO.Path.Combine(System.IO.Path.GetTempPath(), "AfterRescale.png"), System.Drawing.Imaging.ImageFormat.Png)
 
             ' The frame is placed at its xPos, yPos on a TargetWidth by TargetHeight canvas.
-            If CroppedToFull Then Bitmap2 = Bitmaps.BlitToFullBitmap(Bitmap2, TargetWidth, TargetHeight, bsi(Bitmap).xPos, bsi(Bitmap).yPos)
+            If CroppedToFull Then Bitmap2 = Bitmaps.BlitToFullBitmap(Bitmap2, TargetWidth, TargetHeight, bsi(BitmapIndex).xPos, bsi(BitmapIndex).yPos)
 
             If IsMagenta Then
                 If Not Is32BitPNG Then
@@ -299,7 +299,7 @@ Public Class Form1
             ' The PNG is written beside the source with a .png extension. Otherwise the source
             ' bitmap is overwritten as BMP.
             If IsMagenta And Is32BitPNG Then
-                FileName = System.IO.Path.ChangeExtension(bsi(Bitmap).FileName, "png")
+                FileName = System.IO.Path.ChangeExtension(bsi(BitmapIndex).FileName, "png")
                 SaveFormat = ImageFormat.Png
             Else
                 SaveFormat = ImageFormat.Bmp
@@ -309,7 +309,7 @@ Public Class Form1
             Bitmap2.Dispose()
             FileName = ""
 
-        Next Bitmap
+        Next BitmapIndex
         ProgressBar1.Value = ProgressBar1.Maximum
         Application.DoEvents()
 
@@ -362,18 +362,18 @@ Public Class Form1
     ''' </summary>
     Private Sub ConvertBitmapsToMonochrome()
 
-        Dim Bitmap As Integer, BitmapCount As Integer
+        Dim BitmapIndex As Integer, BitmapCount As Integer
         Dim FileName As String
         Dim LocalBitmap As Bitmap, LocalBitmap2 As Bitmap
 
         BitmapCount = bsi.GetUpperBound(0)
         ProgressBar1.Maximum = BitmapCount + 1
-        For Bitmap = 0 To BitmapCount
+        For BitmapIndex = 0 To BitmapCount
             If Cancel Then Exit Sub
-            FileName = bsi(Bitmap).FileName
-            lbConvertingFile.Text = "Converting file " & (Bitmap + 1) & " of " & BitmapCount + 1
+            FileName = bsi(BitmapIndex).FileName
+            lbConvertingFile.Text = "Converting file " & (BitmapIndex + 1) & " of " & BitmapCount + 1
             lbCurrentFile.Text = "Current file: " & FileName
-            ProgressBar1.Value = Bitmap
+            ProgressBar1.Value = BitmapIndex
             Application.DoEvents()
             LocalBitmap = New Bitmap(FileName)
             LocalBitmap2 = New Bitmap(LocalBitmap.Width, LocalBitmap.Height, Imaging.PixelFormat.Format32bppArgb)
@@ -385,7 +385,7 @@ Public Class Form1
             LocalBitmap2.Save(FileName, Imaging.ImageFormat.Bmp)
             LocalBitmap2.Dispose()
 
-        Next Bitmap
+        Next BitmapIndex
         ProgressBar1.Value = ProgressBar1.Maximum
         Application.DoEvents()
 
