@@ -26,9 +26,7 @@ namespace AudioLevelLib
             if (m_OnFrameDelegate != null)
             {
                 m_OnFrameDelegate(RMSLeft, RMSRight, PeakLeft, PeakRight, tStart, tStop);
-                return;
             }
-            return;
         }
 
         /// <summary>
