@@ -647,7 +647,7 @@ Module Utils
     Sub SetTextboxHeight(ByVal tb As TextBox, ByVal f As Font, ByVal numberOfLines As Integer)
         ' One extra pixel per line. Example: a font height of 15.6 and 3 lines gives 49.8, stored
         ' as 50.
-        tb.Height = CInt(CSng(f.GetHeight * numberOfLines + 1 * numberOfLines))
+        tb.Height = CInt(f.GetHeight * numberOfLines + 1 * numberOfLines)
     End Sub
 
     Function GetTextBoxLine(ByVal tb As TextBox, ByVal lineIndex As Integer) As String
@@ -657,7 +657,7 @@ Module Utils
         ' takes a character index, not a line index, and returns the length of the line holding it
         ' without its line break.
         Dim charIndex As Integer = tb.GetFirstCharIndexFromLine(lineIndex)
-        Dim lineLength As Integer = SendMessage(CInt(tb.Handle), EM_LINELENGTH, CInt(charIndex), 0&)
+        Dim lineLength As Integer = SendMessage(CInt(tb.Handle), EM_LINELENGTH, charIndex, 0&)
         Return Mid(tb.Text, charIndex + 1, lineLength)
     End Function
 
@@ -665,7 +665,7 @@ Module Utils
         ' For getting lines out of a textbox, MultiLine property must be TRUE and WordWrap must be FALSE
         If tb.Text.Length < 1 Then Return ""
         Dim charIndex As Integer = tb.GetFirstCharIndexFromLine(lineIndex)
-        Dim lineLength As Integer = SendMessage(CInt(tb.Handle), EM_LINELENGTH, CInt(charIndex), 0&)
+        Dim lineLength As Integer = SendMessage(CInt(tb.Handle), EM_LINELENGTH, charIndex, 0&)
         Return Mid(tb.Text, charIndex + 1, lineLength)
     End Function
 
@@ -709,21 +709,21 @@ Module Utils
     End Function
 
     Function GetCharCount(ByVal szText As String, ByVal bChar As Byte) As Integer
-        Dim i As Integer, n As Integer
-        Dim Cnt As Integer = 1
+        Dim count As Integer, n As Integer
+        Dim searchStart As Integer = 1
         Do
             ' The search resumes one past each hit, so occurrences are counted without overlap,
             ' and empty text gives 0. Example: "a,b,,c" with 44 gives 3.
-            n = InStr(Cnt, szText, Chr(bChar))
+            n = InStr(searchStart, szText, Chr(bChar))
 
             If n = 0 Then Exit Do
 
-            i += 1
-            Cnt = n + 1
+            count += 1
+            searchStart = n + 1
 
         Loop
 
-        Return i
+        Return count
     End Function
 
     Sub DeleteLine(ByVal tb As TextBox)
@@ -784,8 +784,6 @@ Module Utils
 
         If CurPos >= tb.Text.Length Then Exit Sub
 
-        Dim SomeString As String = tb.Text
-
         ' The scan moves right from CurPos. lNext is 1-based, so its first character is the one at
         ' 0-based CurPos. Only SelectionLength is set, so the deletion starts at the control's
         ' current SelectionStart, and the caret must already sit at CurPos.
@@ -828,8 +826,6 @@ Module Utils
         'a space, return, period, comma, semi-colon, colon, exclamation point, or question mark
 
         If CurPos >= tb.Text.Length Then Exit Sub
-
-        Dim SomeString As String = tb.Text
 
         For lNext As Long = CurPos + 1 To Len(tb.Text)
             Select Case Asc(Mid(tb.Text, lNext, 1))
