@@ -105,7 +105,6 @@ Module Utils
     Function FeetToSMPTE(ByVal szFeet As String) As String
         Dim Feet As String
         Dim Frames As String
-        Dim SMPTE As String
 
         ' Slashes are dropped rather than used as separators. Only the first "." splits feet from
         ' frames.
@@ -123,9 +122,7 @@ Module Utils
 
         ' 16 frames per foot. Example: "12.5" gives 12 * 16 + 5 = 197 frames. Val gives 0 for text
         ' with no leading number.
-        SMPTE = CalculateSMPTE(Val(Feet) * 16 + Val(Frames))
-
-        Return SMPTE
+        Return CalculateSMPTE(Val(Feet) * 16 + Val(Frames))
 
     End Function
 
@@ -211,8 +208,7 @@ Module Utils
             Else
                 ' Expects the unformatted 8 characters "HHMMSSFF". Example: "01020304" gives
                 ' "01:02:03:04".
-                Dim newTime As String = Left(szTime, 2) & ":" & Mid(szTime, 3, 2) & ":" & Mid(szTime, 5, 2) & ":" & Right(szTime, 2)
-                Return newTime
+                Return Left(szTime, 2) & ":" & Mid(szTime, 3, 2) & ":" & Mid(szTime, 5, 2) & ":" & Right(szTime, 2)
             End If
         Else
             Return ""
@@ -355,14 +351,10 @@ Module Utils
     End Function
 
     Function SubripMSToFrames(ByVal Cue As String, ByVal OneFrame As Single) As String
-        Dim FormattedCue As String
-
         ' The first 8 characters are kept as hh:mm:ss, and the last 3 are read as milliseconds,
         ' divided by OneFrame and rounded by "00". Example: "00:01:02,520" with 40 gives
         ' "00:01:02:13".
-        FormattedCue = Left(Cue, 8) & ":" & Format(Val(Right(Cue, 3)) / OneFrame, "00")
-
-        Return FormattedCue
+        Return Left(Cue, 8) & ":" & Format(Val(Right(Cue, 3)) / OneFrame, "00")
 
     End Function
 
@@ -671,14 +663,12 @@ Module Utils
 
     Function GetTextBoxLineLength(ByVal tb As TextBox, ByVal lineIndex As Integer) As Integer
         ' For getting lines out of a textbox, MultiLine property must be TRUE and WordWrap must be FALSE
-        Dim lineText As String = GetTextBoxLine(tb, lineIndex)
-        Return lineText.Length
+        Return GetTextBoxLine(tb, lineIndex).Length
     End Function
 
     Function GetTextBoxLineLength(ByVal tb As RichTextBox, ByVal lineIndex As Integer) As Integer
         ' For getting lines out of a textbox, MultiLine property must be TRUE and WordWrap must be FALSE
-        Dim lineText As String = GetTextBoxLine(tb, lineIndex)
-        Return lineText.Length
+        Return GetTextBoxLine(tb, lineIndex).Length
     End Function
 
     Function GetTextBoxLineCount(ByVal tb As TextBox) As Integer
