@@ -788,9 +788,9 @@ Module Utils
                     ' Deletes the word plus the whole run of spaces after it, to the end of the
                     ' text if the run reaches it. Example: "ab  cd" with CurPos 0 selects 4
                     ' characters, "ab  ".
-                    For lnext2 As Long = 1 To Len(tb.Text)
-                        If Mid(tb.Text, lNext + lnext2, 1) = " " Then Continue For
-                        tb.SelectionLength = lNext + lnext2 - CurPos - 1
+                    For lOffset As Long = 1 To Len(tb.Text)
+                        If Mid(tb.Text, lNext + lOffset, 1) = " " Then Continue For
+                        tb.SelectionLength = lNext + lOffset - CurPos - 1
                         Exit For
                     Next
                     Exit For
@@ -824,9 +824,9 @@ Module Utils
                     If tb.SelectionLength = 0 Then tb.SelectionLength = 1
                     Exit For
                 Case 32
-                    For lnext2 As Long = 1 To Len(tb.Text)
-                        If Mid(tb.Text, lNext + lnext2, 1) = " " Then Continue For
-                        tb.SelectionLength = lNext + lnext2 - CurPos - 1
+                    For lOffset As Long = 1 To Len(tb.Text)
+                        If Mid(tb.Text, lNext + lOffset, 1) = " " Then Continue For
+                        tb.SelectionLength = lNext + lOffset - CurPos - 1
                         Exit For
                     Next
                     Exit For
