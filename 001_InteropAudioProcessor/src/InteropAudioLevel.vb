@@ -329,7 +329,7 @@ Public Class InteropAudioLevel
 
     Public WithEvents audio As clsAudioProcessor
 
-    Private Sub BackgroundWorker_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub InteropAudioLevel_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Label1.Text = "Initialising audio..."
     End Sub
 #End Region
@@ -419,10 +419,10 @@ Public Class InteropAudioLevel
                 e.Cancel = True
                 RaiseEvent FailedAsyncEvent(errMsg + vbNewLine + errStrace)
             End If
-        Catch oo As Exception
+        Catch ex As Exception
             ' A processor that throws fails the run the same way.
             e.Cancel = True
-            RaiseEvent FailedAsyncEvent(oo.Message + vbNewLine + oo.StackTrace)
+            RaiseEvent FailedAsyncEvent(ex.Message + vbNewLine + ex.StackTrace)
         End Try
     End Sub
 
@@ -474,8 +474,7 @@ Public Class InteropAudioLevel
 
     Private Overloads Sub FindStartEndSpeech(ByVal data() As Integer)
         Dim detector As New ActivityDetector(m_minDuration, m_maxDuration, m_minInterval, m_speechGap, m_volumeThreshold, m_invalidThreshold)
-        Dim output As New List(Of Subtitle)
-        output = detector.process(data)
+        Dim output As List(Of Subtitle) = detector.process(data)
 
         ' GetTempFileName creates a new empty file, and FileMode.Create below overwrites it.
         m_speechDataFileName = My.Computer.FileSystem.GetTempFileName()
@@ -505,8 +504,7 @@ Public Class InteropAudioLevel
     ''' </summary>
     Public Overloads Sub FindStartEndSpeech(ByRef data() As Integer, ByVal minDur As Integer, ByVal maxDur As Integer, ByVal minInt As Integer, ByVal speechGap As Integer, ByVal volThreshold As Integer, ByVal invalidThreshold As Integer)
         Dim detector As New ActivityDetector(minDur, maxDur, minInt, speechGap, volThreshold, invalidThreshold)
-        Dim output As New List(Of Subtitle)
-        output = detector.process(data)
+        Dim output As List(Of Subtitle) = detector.process(data)
 
         m_speechDataFileName = My.Computer.FileSystem.GetTempFileName()
 

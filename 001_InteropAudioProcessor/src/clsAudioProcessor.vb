@@ -30,7 +30,7 @@ Public Class clsAudioProcessor
     Private m_stream As String
     Private m_isEnhancedSpeech As Boolean
     Private m_worker As BackgroundWorker
-    Private m_e As DoWorkEventArgs
+    Private m_workArgs As DoWorkEventArgs
     Private m_duration As Double
     Private m_process As Process
     Private m_samplesRead As Long
@@ -61,7 +61,7 @@ Public Class clsAudioProcessor
         m_fileName = fileName
         m_frameRate = frameRate
         m_worker = worker
-        m_e = e
+        m_workArgs = e
         m_stream = "0:a:" & audioStream
         Try
             Dim probe As Process = RunTool("ffprobe", "-v error -select_streams a:" & audioStream & " -show_entries stream=index:format=duration -of csv=p=0 """ & fileName & """", True)
@@ -118,7 +118,7 @@ Public Class clsAudioProcessor
             Next
             Array.Copy(buffer, n - kept, buffer, 0, kept)
             If m_worker.CancellationPending Then
-                m_e.Cancel = True
+                m_workArgs.Cancel = True
                 m_process.Kill()
                 Return
             End If
