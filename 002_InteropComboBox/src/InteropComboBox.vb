@@ -336,10 +336,9 @@ Public Class InteropComboBox
 
         Dim virtualKey As UInteger = e.KeyCode
         Dim uiMapChar As UInteger = MapVirtualKey(virtualKey, MapType.MAPVK_VK_TO_CHAR)
-        Dim uiMapScan As UInteger = (uiMapChar And &HFFFFFFFF80000000UL)
 
-        ' With translation turned off, only the Alt, Enter and dead-key checks above apply and
-        ' keys take their normal path.
+        ' With translation turned off, only the Alt, Enter and Esc checks above apply and keys
+        ' take their normal path.
         If m_enableKeycodeToUnicode = True Then
             ' MapVirtualKey with MAPVK_VK_TO_CHAR sets the top bit for a dead key, so the 32-digit
             ' binary form starts with "1" only then. For example, &H80000000 Or &H60 pads to
@@ -350,19 +349,19 @@ Public Class InteropComboBox
                 e.Handled = True
                 ' The flag lasts across KeyDown calls, so the key after a dead key is not
                 ' translated here and Windows can compose the accented character itself.
-                numpadDeadKey = True
+                deadKeyPending = True
                 Exit Sub
             End If
 
             ' While the flag is set, a Shift keydown keeps it set so the shifted key that follows
             ' is also left alone. Any other key clears it and goes to default processing
             ' untranslated.
-            If numpadDeadKey = True Then
+            If deadKeyPending = True Then
                 If e.Shift Then
-                    numpadDeadKey = True
+                    deadKeyPending = True
                     e.Handled = True
                 Else
-                    numpadDeadKey = False
+                    deadKeyPending = False
                 End If
                 Exit Sub
             End If
@@ -436,7 +435,7 @@ Public Class InteropComboBox
         ' Parameter - uMapType : Indicates the translation to be performed.
     End Function
 
-    Private numpadDeadKey As Boolean
+    Private deadKeyPending As Boolean
 
 
     Public Enum MapType As UInteger
