@@ -8,7 +8,7 @@ Imports System.Windows.Forms
 Public Class ImagePanel
     Inherits Panel
     Private m_selected As Boolean = False
-    Private m_Width As Integer = 2
+    Private m_borderWidth As Integer = 2
     Private m_borderColor As Drawing.Color = Drawing.Color.OrangeRed
     Private m_sampleTime As Double
     Private m_currentPosition As Double
@@ -51,11 +51,11 @@ Public Class ImagePanel
 
     Public Property BorderWidth() As Integer
         Get
-            Return m_Width
+            Return m_borderWidth
         End Get
         Set(ByVal value As Integer)
             ' Only the magnitude is kept, so a negative width draws like the same positive width.
-            m_Width = Math.Abs(value)
+            m_borderWidth = Math.Abs(value)
             Me.Refresh()
         End Set
     End Property
@@ -78,11 +78,11 @@ Public Class ImagePanel
     Public Overridable Sub MyPanel_Paint(ByVal sender As Object, ByVal e As PaintEventArgs) Handles Me.Paint
         Try
             If m_selected Then
-                Using borderPen As New Pen(m_borderColor, m_Width)
+                Using borderPen As New Pen(m_borderColor, m_borderWidth)
                     e.Graphics.DrawRectangle(borderPen, Me.ClientRectangle)
                 End Using
             Else
-                Using borderPen As New Pen(Color.FromArgb(58, 65, 72), m_Width)
+                Using borderPen As New Pen(Color.FromArgb(58, 65, 72), m_borderWidth)
                     e.Graphics.DrawRectangle(borderPen, Me.ClientRectangle)
                 End Using
             End If

@@ -2,7 +2,6 @@ Imports System.ComponentModel
 Imports System.Runtime.InteropServices
 Imports System.Drawing
 Imports System.Windows.Forms
-Imports DirectShowLib.DES
 
 ''' <summary>
 ''' The three GUIDs are the COM identity that hosts bind to. Changing any of them breaks hosts that
@@ -348,10 +347,10 @@ Flags:=System.Security.Permissions.SecurityPermissionFlag.UnmanagedCode)> _
         Dim leftButton = (e.Button = MouseButtons.Left)
         For Each item In picPanel
             If Object.ReferenceEquals(sender, item) Then
-                Dim picPanel As ImagePanel = sender
+                Dim clickedPanel As ImagePanel = sender
                 SelectPanel(index)
                 ' Fire the click event
-                RaiseEvent ThumbClick(picPanel.Name, picPanel.SampleTime, picPanel.CurrentPosition, leftButton)
+                RaiseEvent ThumbClick(clickedPanel.Name, clickedPanel.SampleTime, clickedPanel.CurrentPosition, leftButton)
                 Exit For
             End If
             index += 1
@@ -363,14 +362,14 @@ Flags:=System.Security.Permissions.SecurityPermissionFlag.UnmanagedCode)> _
     End Sub
 
     Public Function OpenFile(ByVal videoFilename As String) As Boolean
-        Dim myType As String = ""
+        Dim mediaType As String = ""
         ' The previous file's frames leave the panels with its graph.
         If Not graph Is Nothing Then
             Clear()
             graph.Dispose()
         End If
         ' The graph is assigned even when opening fails.
-        graph = New Capture(videoFilename, m_totalThumbs, myType)
+        graph = New Capture(videoFilename, m_totalThumbs, mediaType)
         Return Not (graph.failed = True)
     End Function
 
@@ -447,7 +446,7 @@ Flags:=System.Security.Permissions.SecurityPermissionFlag.UnmanagedCode)> _
                 picPanel(i).SampleTime = graph.listSampleTimes(i)
                 ' The position arrives in 100-ns units. For example, 25,000,000 / 10,000,000 = 2.5
                 ' seconds.
-                picPanel(i).CurrentPosition = CDbl(graph.listPositions(i)) / 10000000
+                picPanel(i).CurrentPosition = graph.listPositions(i) / 10000000
             Catch ex As Exception
             End Try
         Next
@@ -475,7 +474,7 @@ Flags:=System.Security.Permissions.SecurityPermissionFlag.UnmanagedCode)> _
             Return graph.GetPositionSeeking()
         Else
             ' Returns 0 when no file has been opened.
-            Return CDbl(0.0)
+            Return 0.0
         End If
     End Function
 
