@@ -341,7 +341,7 @@ Public Class InteropTrackBar
 
     Public Property SmallChange() As Integer
         Get
-            Return vtrackBar.ChangeSmall
+            Return vTrackBar.ChangeSmall
         End Get
         Set(ByVal value As Integer)
             vTrackBar.ChangeSmall = value
@@ -423,7 +423,7 @@ Public Class InteropTrackBar
             Return CInt(vTrackBar.SliderWidthHigh())
         End Get
         Set(ByVal value As Integer)
-            vTrackBar.SliderWidthHigh = CSng(value)
+            vTrackBar.SliderWidthHigh = value
         End Set
     End Property
 
@@ -550,7 +550,7 @@ Public Class InteropTrackBar
 
     Public Property ColorUpBorder() As Integer
         Get
-            Return ActiveXControlHelpers.GetOleColorFromColor(vtrackBar.ColorUp.Border)
+            Return ActiveXControlHelpers.GetOleColorFromColor(vTrackBar.ColorUp.Border)
         End Get
         Set(ByVal value As Integer)
             vTrackBar.ColorUp.Border = ActiveXControlHelpers.GetColorFromOleColor(value)
@@ -571,16 +571,16 @@ Public Class InteropTrackBar
             Return ActiveXControlHelpers.GetOleColorFromColor(vTrackBar.ColorUp.Highlight)
         End Get
         Set(ByVal value As Integer)
-            vtrackBar.colorUp.Highlight = ActiveXControlHelpers.GetColorFromOleColor(value)
+            vTrackBar.ColorUp.Highlight = ActiveXControlHelpers.GetColorFromOleColor(value)
         End Set
     End Property
 
     Public Property ColorDownBorder() As Integer
         Get
-            Return ActiveXControlHelpers.GetOleColorFromColor(vtrackBar.ColorDown.Border)
+            Return ActiveXControlHelpers.GetOleColorFromColor(vTrackBar.ColorDown.Border)
         End Get
         Set(ByVal value As Integer)
-            vtrackBar.ColorDown.Border = ActiveXControlHelpers.GetColorFromOleColor(value)
+            vTrackBar.ColorDown.Border = ActiveXControlHelpers.GetColorFromOleColor(value)
         End Set
     End Property
 
