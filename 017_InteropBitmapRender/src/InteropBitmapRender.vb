@@ -872,10 +872,10 @@ Public Class InteropBitmapRender
         Dim lineSpacing As Single
         Dim leading As Single
         Dim TextBounds As Rectangle
-        Dim normalFont As Font = Nothing
+        Dim currentFont As Font = Nothing
         Dim italicFont As Font = Nothing
         Dim boldFont As Font = Nothing
-        Dim newLogicalFontNormal As Font = Nothing
+        Dim baseFont As Font = Nothing
         Dim underlineFont As Font
         Dim rectBox As Rectangle
         Dim rectVector() As Rectangle
@@ -896,9 +896,9 @@ Public Class InteropBitmapRender
         Dim tmpYpos As Integer
         Dim charFormat As StringFormat
         Dim imageText As String
-        Dim tmpValueForeColor As String
+        Dim fillText As String
         Dim blurMatrix As Bitmaps.Matrix
-        Dim s_Alpha As Integer = 254
+        Dim borderAlpha As Integer = 254
 
         imgWidth = m_imageWidth
         imgHeight = m_imageHeight
@@ -909,11 +909,11 @@ Public Class InteropBitmapRender
         leftMarginX = m_imageWidth * m_marginLeft / 100
         rightMarginX = m_imageWidth * m_marginRight / 100
 
-        Dim fontstylebold As FontStyle
+        Dim charStyle As FontStyle
         If m_fontBold Then
-            fontstylebold = FontStyle.Bold
+            charStyle = FontStyle.Bold
         Else
-            fontstylebold = FontStyle.Regular
+            charStyle = FontStyle.Regular
         End If
 
         ' Only use the styles the font really provides
@@ -923,35 +923,35 @@ Public Class InteropBitmapRender
         Dim boldExists As Boolean = FontStyleExists(m_fontName, FontStyle.Bold)
 
         'Set fonts according to the setting
-        If fontstylebold = FontStyle.Regular And regularExists Then
-            normalFont = New Font(m_fontName, FontSize, fontstylebold, GraphicsUnit.Pixel)
-            newLogicalFontNormal = normalFont
-            fontstylebold = FontStyle.Regular
+        If charStyle = FontStyle.Regular And regularExists Then
+            currentFont = New Font(m_fontName, FontSize, charStyle, GraphicsUnit.Pixel)
+            baseFont = currentFont
+            charStyle = FontStyle.Regular
         ElseIf boldExists Then
-            normalFont = New Font(m_fontName, FontSize, FontStyle.Bold, GraphicsUnit.Pixel)
-            newLogicalFontNormal = normalFont
-            fontstylebold = FontStyle.Bold
+            currentFont = New Font(m_fontName, FontSize, FontStyle.Bold, GraphicsUnit.Pixel)
+            baseFont = currentFont
+            charStyle = FontStyle.Bold
         Else
-            normalFont = New Font(m_fontName, FontSize, FontStyle.Regular, GraphicsUnit.Pixel)
-            newLogicalFontNormal = normalFont
-            fontstylebold = FontStyle.Regular
+            currentFont = New Font(m_fontName, FontSize, FontStyle.Regular, GraphicsUnit.Pixel)
+            baseFont = currentFont
+            charStyle = FontStyle.Regular
         End If
         If italicExists Then
             italicFont = New Font(m_fontName, FontSize, FontStyle.Italic, GraphicsUnit.Pixel)
         Else
-            italicFont = newLogicalFontNormal
+            italicFont = baseFont
         End If
         If boldExists Then
             boldFont = New Font(m_fontName, FontSize, FontStyle.Bold, GraphicsUnit.Pixel)
         Else
-            boldFont = newLogicalFontNormal
+            boldFont = baseFont
         End If
         If underlineExists Then
             underlineFont = New Font(m_fontName, FontSize, FontStyle.Underline, GraphicsUnit.Pixel)
         End If
 
         Dim fontBrush As New SolidBrush(m_fontColor)
-        brushBorder = New System.Drawing.SolidBrush(Color.FromArgb(s_Alpha, m_borderColor))
+        brushBorder = New System.Drawing.SolidBrush(Color.FromArgb(borderAlpha, m_borderColor))
         ' BoxOpacity is a percentage turned into alpha. Example: 50 gives 127.5, which CInt rounds
         ' to 128. 100 gives 255.
         brushBox = New System.Drawing.SolidBrush(Color.FromArgb(CInt((m_boxOpacity * 255 / 100)), Color.Black))
@@ -966,10 +966,10 @@ Public Class InteropBitmapRender
 
         ' Design units are scaled by font.Size read as points. Example: FontSize 32 at DpiY 96
         ' gives lFontEm = 96 × 32 / 72 = 42.67.
-        lFontEm = GetPixelsFromDesignUnits(normalFont.FontFamily.GetEmHeight(normalFont.Style), normalFont, outputGraphic.DpiY)
-        lFontAscent = GetPixelsFromDesignUnits(normalFont.FontFamily.GetCellAscent(normalFont.Style), normalFont, outputGraphic.DpiY)
-        lineSpacing = GetPixelsFromDesignUnits(normalFont.FontFamily.GetLineSpacing(normalFont.Style), normalFont, outputGraphic.DpiY)
-        descentProportional = GetPixelsFromDesignUnits(normalFont.FontFamily.GetCellDescent(normalFont.Style), normalFont, outputGraphic.DpiY)
+        lFontEm = GetPixelsFromDesignUnits(currentFont.FontFamily.GetEmHeight(currentFont.Style), currentFont, outputGraphic.DpiY)
+        lFontAscent = GetPixelsFromDesignUnits(currentFont.FontFamily.GetCellAscent(currentFont.Style), currentFont, outputGraphic.DpiY)
+        lineSpacing = GetPixelsFromDesignUnits(currentFont.FontFamily.GetLineSpacing(currentFont.Style), currentFont, outputGraphic.DpiY)
+        descentProportional = GetPixelsFromDesignUnits(currentFont.FontFamily.GetCellDescent(currentFont.Style), currentFont, outputGraphic.DpiY)
         ' Leading is line spacing minus ascent and descent. It is used to place each row's glyph
         ' origin.
         leading = lineSpacing - (lFontAscent + descentProportional)
@@ -1005,7 +1005,7 @@ Public Class InteropBitmapRender
             For c = 0 To myLineStringsArray.Length - 1
                 Dim myLineStringArray() As Char
                 myLineStringArray = myLineStringsArray(c).ToCharArray()
-                szText = Me.GetStringSizeF(myLineStringArray, outputGraphic, normalFont, italicFont, newLogicalFontNormal)
+                szText = Me.GetStringSizeF(myLineStringArray, outputGraphic, currentFont, italicFont, baseFont)
 
                 ' CharacterSpacing is added once per gap: n characters, markup included, give n-1
                 ' gaps. Example: 10 characters at spacing 2 add 18.
@@ -1031,10 +1031,10 @@ Public Class InteropBitmapRender
             ' Braces are left out of the measured width only. The drawing loops still treat them
             ' as ordinary characters.
             If myLineStringsArray(r).Contains("{") Or myLineStringsArray(r).Contains("}") Then
-                szText = Me.GetStringSizeF(myLineStringsArray(r).Replace("{", "").Replace("}", "").ToCharArray(), outputGraphic, normalFont, italicFont, newLogicalFontNormal)
+                szText = Me.GetStringSizeF(myLineStringsArray(r).Replace("{", "").Replace("}", "").ToCharArray(), outputGraphic, currentFont, italicFont, baseFont)
 
             Else
-                szText = Me.GetStringSizeF(myLineStringArray, outputGraphic, normalFont, italicFont, newLogicalFontNormal)
+                szText = Me.GetStringSizeF(myLineStringArray, outputGraphic, currentFont, italicFont, baseFont)
             End If
 
             szText.Width += (myLineStringArray.Length * m_spacing) - m_spacing
@@ -1094,9 +1094,9 @@ Public Class InteropBitmapRender
             If rowTop < ceilingY Then rowTop = ceilingY
             ' end of calculations
 
-            centerYOffset = lFontEm - normalFont.Height + leading + m_ascentAdjust - m_borderSize
+            centerYOffset = lFontEm - currentFont.Height + leading + m_ascentAdjust - m_borderSize
             ' The glyph origin is shifted down by em minus font height plus leading and
-            ' AscentAdjust, and up by BorderSize so the outline stays inside the row. normalFont
+            ' AscentAdjust, and up by BorderSize so the outline stays inside the row. currentFont
             ' here is whatever the markup of the previous row left selected.
             tmpYpos = rowTop + centerYOffset
 
@@ -1192,30 +1192,30 @@ Public Class InteropBitmapRender
                     If (myLineStringArray(charStartPos) = "<") Then
                         boolIsItalic = True
                         imageText = " "
-                        normalFont = italicFont
+                        currentFont = italicFont
                         If (italicExists) Then
-                            fontstylebold = FontStyle.Italic
+                            charStyle = FontStyle.Italic
                         End If
                     ElseIf (myLineStringArray(charStartPos) = ">") Then
                         boolIsItalic = False
                         imageText = " "
-                        normalFont = newLogicalFontNormal
+                        currentFont = baseFont
                         If (regularExists) Then
-                            fontstylebold = FontStyle.Regular
+                            charStyle = FontStyle.Regular
                         End If
                     ElseIf (myLineStringArray(charStartPos) = m_boldCharLeft) Then
                         isHalfBold = True
                         imageText = ""
-                        normalFont = boldFont
+                        currentFont = boldFont
                         If (boldExists) Then
-                            fontstylebold = FontStyle.Bold
+                            charStyle = FontStyle.Bold
                         End If
                     ElseIf (myLineStringArray(charStartPos) = m_boldCharRight) Then
                         isHalfBold = False
                         imageText = ""
-                        normalFont = newLogicalFontNormal
+                        currentFont = baseFont
                         If (regularExists) Then
-                            fontstylebold = FontStyle.Regular
+                            charStyle = FontStyle.Regular
                         End If
                     ElseIf (myLineStringArray(charStartPos) = m_karaokeCharLeft) Then
                         fontBrush.Color = m_karaokeColor
@@ -1246,27 +1246,27 @@ Public Class InteropBitmapRender
                     ' font has. The IsItalic argument then forces italic on the whole subtitle.
                     If (isHalfBold) And Not (boolIsItalic) Then
                         If (boldExists) Then
-                            fontstylebold = FontStyle.Bold
+                            charStyle = FontStyle.Bold
                         End If
                     ElseIf (boolIsItalic) And Not (isHalfBold) Then
                         If (italicExists) Then
-                            fontstylebold = FontStyle.Italic
+                            charStyle = FontStyle.Italic
                         End If
                     ElseIf (boolIsItalic) And (isHalfBold) Then
                         If (italicExists) And (boldExists) Then
-                            fontstylebold = FontStyle.Bold Or FontStyle.Italic
+                            charStyle = FontStyle.Bold Or FontStyle.Italic
                         End If
                     ElseIf (regularExists) Then
-                        fontstylebold = newLogicalFontNormal.Style
+                        charStyle = baseFont.Style
                     End If
                     If IsItalic Then
-                        fontstylebold = fontstylebold Or FontStyle.Italic
+                        charStyle = charStyle Or FontStyle.Italic
                     End If
                     If boolIsUnderline Then
-                        fontstylebold = fontstylebold Or FontStyle.Underline
+                        charStyle = charStyle Or FontStyle.Underline
                     End If
                     If isHalfBold Then
-                        fontstylebold = fontstylebold Or FontStyle.Bold
+                        charStyle = charStyle Or FontStyle.Bold
                     End If
 
                     ' create a string format
@@ -1278,8 +1278,8 @@ Public Class InteropBitmapRender
                     ' takes integers, so each character's x is rounded from the running Single
                     ' position.
                     outlinePaths.AddString(imageText, _
-                           normalFont.FontFamily, _
-                           fontstylebold, _
+                           currentFont.FontFamily, _
+                           charStyle, _
                            FontSize, _
                            New Point(curPosX + curPos, tmpYpos), _
                            charFormat)
@@ -1301,8 +1301,8 @@ Public Class InteropBitmapRender
                     If (ShadowX > 0) Or (ShadowY > 0) Then
                         outlinePaths.Reset()
                         outlinePaths.AddString(imageText, _
-                               normalFont.FontFamily, _
-                               fontstylebold, _
+                               currentFont.FontFamily, _
+                               charStyle, _
                                FontSize, _
                                New Point(curPosX + curPos + ShadowX, tmpYpos + ShadowY), _
                                charFormat)
@@ -1314,7 +1314,7 @@ Public Class InteropBitmapRender
                     outlinePaths.Dispose()
 
                     ' Determine horizontal size of char string, add to horiz offset
-                    szText = MeasureString(imageText, outputGraphic, normalFont)
+                    szText = MeasureString(imageText, outputGraphic, currentFont)
                     curPosDelta = szText.Width
 
                     curPos += curPosDelta + m_spacing
@@ -1337,7 +1337,7 @@ Public Class InteropBitmapRender
                 ' Each pass replaces m_Bitmap with the returned image.
                 m_Bitmap = Bitmaps.BlurBitmapSrc32(m_Bitmap, blurMatrix, 0, rectVector(0).Y, 0, 0)
             Next
-            m_Bitmap = Bitmaps.SetAlphaLevels3(m_Bitmap, m_borderColor, s_Alpha)
+            m_Bitmap = Bitmaps.SetAlphaLevels3(m_Bitmap, m_borderColor, borderAlpha)
         End If
 
         ' Pass 2: the characters themselves
@@ -1345,10 +1345,10 @@ Public Class InteropBitmapRender
             Dim myLineStringArray() As Char
             myLineStringArray = myLineStringsArray(r).ToCharArray()
             If myLineStringsArray(r).Contains("{") Or myLineStringsArray(r).Contains("}") Then
-                szText = Me.GetStringSizeF(myLineStringsArray(r).Replace("{", "").Replace("}", "").ToCharArray(), outputGraphic, normalFont, italicFont, newLogicalFontNormal)
+                szText = Me.GetStringSizeF(myLineStringsArray(r).Replace("{", "").Replace("}", "").ToCharArray(), outputGraphic, currentFont, italicFont, baseFont)
 
             Else
-                szText = Me.GetStringSizeF(myLineStringArray, outputGraphic, normalFont, italicFont, newLogicalFontNormal)
+                szText = Me.GetStringSizeF(myLineStringArray, outputGraphic, currentFont, italicFont, baseFont)
             End If
 
             szText.Width += (myLineStringArray.Length * m_spacing) - m_spacing
@@ -1389,7 +1389,7 @@ Public Class InteropBitmapRender
             If rowTop < ceilingY Then rowTop = ceilingY
             ' end of calculations
 
-            centerYOffset = lFontEm - normalFont.Height + leading + m_ascentAdjust - m_borderSize
+            centerYOffset = lFontEm - currentFont.Height + leading + m_ascentAdjust - m_borderSize
             tmpYpos = rowTop + centerYOffset
 
             If AlignmentString <> "00000000000" Then
@@ -1411,7 +1411,7 @@ Public Class InteropBitmapRender
             boolIsItalic = False
             isHalfBold = False
             boolIsUnderline = False
-            tmpValueForeColor = ""
+            fillText = ""
             curPos = 0
 
             ' Vertical color change
@@ -1433,36 +1433,36 @@ Public Class InteropBitmapRender
             For charPos = 0 To myLineStringsArray(r).Length - 1
                 If (myLineStringArray(charPos) = "<") Then
                     boolIsItalic = True
-                    tmpValueForeColor = " "
-                    normalFont = italicFont
+                    fillText = " "
+                    currentFont = italicFont
                     If (italicExists) Then
                         ' '<' adds italic here, but the style resolution below replaces
-                        ' fontstylebold from the flags anyway.
-                        fontstylebold = fontstylebold Or FontStyle.Italic
+                        ' charStyle from the flags anyway.
+                        charStyle = charStyle Or FontStyle.Italic
                     End If
 
                 ElseIf (myLineStringArray(charPos) = ">") Then
                     boolIsItalic = False
-                    tmpValueForeColor = " "
-                    normalFont = newLogicalFontNormal
+                    fillText = " "
+                    currentFont = baseFont
                     If (regularExists) Then
-                        fontstylebold = FontStyle.Regular
+                        charStyle = FontStyle.Regular
                     End If
 
                 ElseIf (myLineStringArray(charPos) = m_boldCharLeft) Then
                     isHalfBold = True
-                    tmpValueForeColor = ""
-                    normalFont = boldFont
+                    fillText = ""
+                    currentFont = boldFont
                     If (boldExists) Then
-                        fontstylebold = fontstylebold Or FontStyle.Bold
+                        charStyle = charStyle Or FontStyle.Bold
                     End If
 
                 ElseIf (myLineStringArray(charPos) = m_boldCharRight) Then
                     isHalfBold = False
-                    tmpValueForeColor = ""
-                    normalFont = newLogicalFontNormal
+                    fillText = ""
+                    currentFont = baseFont
                     If (regularExists) Then
-                        fontstylebold = FontStyle.Regular
+                        charStyle = FontStyle.Regular
                     End If
 
                 ElseIf (myLineStringArray(charPos) = m_karaokeCharLeft) Then
@@ -1470,37 +1470,37 @@ Public Class InteropBitmapRender
                     ' closing one colours the following lines as well.
                     fontBrush.Color = m_karaokeColor
                     boolKaraoke = True
-                    tmpValueForeColor = ""
+                    fillText = ""
 
                 ElseIf (myLineStringArray(charPos) = m_karaokeCharRight) Then
                     fontBrush.Color = m_fontColor
                     boolKaraoke = False
-                    tmpValueForeColor = ""
+                    fillText = ""
 
                 ElseIf (myLineStringArray(charPos) = ChrW(1)) Then 'RED
-                    tmpValueForeColor = ""
+                    fillText = ""
                     fontBrush.Color = Color.Red
                 ElseIf (myLineStringArray(charPos) = ChrW(2)) Then 'GRN
-                    tmpValueForeColor = ""
+                    fillText = ""
                     fontBrush.Color = Color.Green
                 ElseIf (myLineStringArray(charPos) = ChrW(3)) Then 'YEL
-                    tmpValueForeColor = ""
+                    fillText = ""
                     fontBrush.Color = Color.Yellow
                 ElseIf (myLineStringArray(charPos) = ChrW(4)) Then 'BLU
-                    tmpValueForeColor = ""
+                    fillText = ""
                     fontBrush.Color = Color.Blue
                 ElseIf (myLineStringArray(charPos) = ChrW(5)) Then 'MAG
-                    tmpValueForeColor = ""
+                    fillText = ""
                     fontBrush.Color = Color.Magenta
                 ElseIf (myLineStringArray(charPos) = ChrW(6)) Then 'CYA
-                    tmpValueForeColor = ""
+                    fillText = ""
                     fontBrush.Color = Color.Cyan
                 ElseIf (myLineStringArray(charPos) = ChrW(7)) Then 'WHI
-                    tmpValueForeColor = ""
+                    fillText = ""
                     fontBrush.Color = m_fontColor
                 Else
                     ' Single text point
-                    tmpValueForeColor = myLineStringArray(charPos)
+                    fillText = myLineStringArray(charPos)
                 End If
 
                 ' While karaoke is on, its colour wins over the colour codes and over ColorString.
@@ -1511,30 +1511,30 @@ Public Class InteropBitmapRender
                 If (isHalfBold) And Not (boolIsItalic) Then
                     'its a half bold
                     If (boldExists) Then
-                        fontstylebold = FontStyle.Bold
+                        charStyle = FontStyle.Bold
                     End If
                 ElseIf (boolIsItalic) And Not (isHalfBold) Then
                     'its a half italic
                     If (italicExists) Then
-                        fontstylebold = FontStyle.Italic
+                        charStyle = FontStyle.Italic
                     End If
                 ElseIf (boolIsItalic) And (isHalfBold) Then
                     'its a half italic and bold
                     If (italicExists) And (boldExists) Then
-                        fontstylebold = FontStyle.Bold Or FontStyle.Italic
+                        charStyle = FontStyle.Bold Or FontStyle.Italic
                     End If
                 ElseIf (regularExists) Then
-                    fontstylebold = newLogicalFontNormal.Style
+                    charStyle = baseFont.Style
                 End If
 
                 If IsItalic Then
-                    fontstylebold = fontstylebold Or FontStyle.Italic
+                    charStyle = charStyle Or FontStyle.Italic
                 End If
                 If boolIsUnderline Then
-                    fontstylebold = fontstylebold Or FontStyle.Underline
+                    charStyle = charStyle Or FontStyle.Underline
                 End If
                 If isHalfBold Then
-                    fontstylebold = fontstylebold Or FontStyle.Bold
+                    charStyle = charStyle Or FontStyle.Bold
                 End If
 
                 ' create a string format
@@ -1543,9 +1543,9 @@ Public Class InteropBitmapRender
                 charFormat.Alignment = StringAlignment.Near
 
                 Dim newPath = New GraphicsPath
-                newPath.AddString(tmpValueForeColor, _
-                     normalFont.FontFamily, _
-                     fontstylebold, _
+                newPath.AddString(fillText, _
+                     currentFont.FontFamily, _
+                     charStyle, _
                      FontSize, _
                      New Point(curPosX + curPos, tmpYpos), _
                      charFormat)
@@ -1562,7 +1562,7 @@ Public Class InteropBitmapRender
                 newPath.Dispose()
 
 
-                szText = MeasureString(tmpValueForeColor, outputGraphic, normalFont)
+                szText = MeasureString(fillText, outputGraphic, currentFont)
                 curPosDelta = szText.Width
                 curPos += curPosDelta + m_spacing
 
@@ -1583,9 +1583,9 @@ Public Class InteropBitmapRender
 
         ' Disposal errors are ignored so the ByRef outputs below are still set.
         Try
-            If Not newLogicalFontNormal Is Nothing Then newLogicalFontNormal.Dispose()
+            If Not baseFont Is Nothing Then baseFont.Dispose()
             If Not italicFont Is Nothing Then italicFont.Dispose()
-            If Not normalFont Is Nothing Then normalFont.Dispose()
+            If Not currentFont Is Nothing Then currentFont.Dispose()
             If Not boldFont Is Nothing Then boldFont.Dispose()
             If Not underlineFont Is Nothing Then underlineFont.Dispose()
             outputGraphic.Dispose()
@@ -1656,7 +1656,7 @@ Public Class InteropBitmapRender
         Dim leading As Single
         Dim italicFont As Font
         Dim TextBounds As Rectangle
-        Dim normalFont, boldFont As Font
+        Dim currentFont, boldFont As Font
         Dim rectBox As Rectangle
         Dim rectVector() As Rectangle
         Dim c, r, charPos As Integer
@@ -1674,9 +1674,9 @@ Public Class InteropBitmapRender
         Dim rowTop, centerYOffset As Single
         Dim charFormat As StringFormat
         Dim imageText As String
-        Dim tmpValueForeColor As String
+        Dim fillText As String
         Dim blurMatrix As Bitmaps.Matrix
-        Dim s_Alpha As Integer = 245
+        Dim borderAlpha As Integer = 245
 
         imgWidth = m_imageWidth
         imgHeight = m_imageHeight
@@ -1686,20 +1686,20 @@ Public Class InteropBitmapRender
         ceilingY = imgHeight * m_ceiling / 100
         leftMarginX = m_imageWidth * m_marginLeft / 100
         rightMarginX = m_imageWidth * m_marginRight / 100
-        Dim fontstylebold As FontStyle
+        Dim charStyle As FontStyle
         If m_fontBold Then
-            fontstylebold = FontStyle.Bold
+            charStyle = FontStyle.Bold
         Else
-            fontstylebold = FontStyle.Regular
+            charStyle = FontStyle.Regular
         End If
         'Set fonts according to the setting
-        normalFont = New Font(m_fontName, FontSize, fontstylebold, GraphicsUnit.Pixel)
-        Dim newLogicalFontNormal As Font = New Font(m_fontName, FontSize, fontstylebold, GraphicsUnit.Pixel)
+        currentFont = New Font(m_fontName, FontSize, charStyle, GraphicsUnit.Pixel)
+        Dim baseFont As Font = New Font(m_fontName, FontSize, charStyle, GraphicsUnit.Pixel)
         italicFont = New Font(m_fontName, FontSize, FontStyle.Italic, GraphicsUnit.Pixel)
         boldFont = New Font(m_fontName, FontSize, FontStyle.Bold, GraphicsUnit.Pixel)
 
         Dim fontBrush As New SolidBrush(m_fontColor)
-        brushBorder = New System.Drawing.SolidBrush(Color.FromArgb(s_Alpha, m_borderColor))
+        brushBorder = New System.Drawing.SolidBrush(Color.FromArgb(borderAlpha, m_borderColor))
         brushBox = New System.Drawing.SolidBrush(Color.FromArgb(CInt((m_boxOpacity * 255 / 100)), Color.Black))
         ' Box types 130 and 132 ignore BoxOpacity here as well.
         If m_boxType = 130 Or m_boxType = 132 Then brushBox.Color = Color.FromArgb(255, Color.Black)
@@ -1708,10 +1708,10 @@ Public Class InteropBitmapRender
 
         outputGraphic = Graphics.FromImage(m_Bitmap)
 
-        lFontEm = GetPixelsFromDesignUnits(normalFont.FontFamily.GetEmHeight(normalFont.Style), normalFont, outputGraphic.DpiY)
-        lFontAscent = GetPixelsFromDesignUnits(normalFont.FontFamily.GetCellAscent(normalFont.Style), normalFont, outputGraphic.DpiY)
-        lineSpacing = GetPixelsFromDesignUnits(normalFont.FontFamily.GetLineSpacing(normalFont.Style), normalFont, outputGraphic.DpiY)
-        descentProportional = GetPixelsFromDesignUnits(normalFont.FontFamily.GetCellDescent(normalFont.Style), normalFont, outputGraphic.DpiY)
+        lFontEm = GetPixelsFromDesignUnits(currentFont.FontFamily.GetEmHeight(currentFont.Style), currentFont, outputGraphic.DpiY)
+        lFontAscent = GetPixelsFromDesignUnits(currentFont.FontFamily.GetCellAscent(currentFont.Style), currentFont, outputGraphic.DpiY)
+        lineSpacing = GetPixelsFromDesignUnits(currentFont.FontFamily.GetLineSpacing(currentFont.Style), currentFont, outputGraphic.DpiY)
+        descentProportional = GetPixelsFromDesignUnits(currentFont.FontFamily.GetCellDescent(currentFont.Style), currentFont, outputGraphic.DpiY)
         leading = lineSpacing - (lFontAscent + descentProportional)
         '=============================================================
         bgColor = Color.FromArgb(0, 255, 255, 255)  'transparent
@@ -1739,7 +1739,7 @@ Public Class InteropBitmapRender
             For c = 0 To myLineStringsArray.Length - 1
                 Dim myLineStringArray() As Char
                 myLineStringArray = myLineStringsArray(c).ToCharArray()
-                szText = Me.GetStringSizeF(myLineStringArray, outputGraphic, normalFont, italicFont, newLogicalFontNormal)
+                szText = Me.GetStringSizeF(myLineStringArray, outputGraphic, currentFont, italicFont, baseFont)
 
                 szText.Width += (myLineStringArray.Length * m_spacing) - m_spacing
 
@@ -1754,7 +1754,7 @@ Public Class InteropBitmapRender
         For r = 0 To myLineStringsArray.Length - 1
             Dim myLineStringArray() As Char
             myLineStringArray = myLineStringsArray(r).ToCharArray()
-            szText = Me.GetStringSizeF(myLineStringArray, outputGraphic, normalFont, italicFont, newLogicalFontNormal)
+            szText = Me.GetStringSizeF(myLineStringArray, outputGraphic, currentFont, italicFont, baseFont)
             szText.Width += (myLineStringArray.Length * m_spacing) - m_spacing
             Dim noDesignNextRow As Boolean = False
             Dim rectMaxHeight As Integer
@@ -1782,7 +1782,7 @@ Public Class InteropBitmapRender
             End If
 
             ' end of calculations
-            centerYOffset = lFontEm - normalFont.Height + leading + m_ascentAdjust - m_borderSize
+            centerYOffset = lFontEm - currentFont.Height + leading + m_ascentAdjust - m_borderSize
             tmpYPos = rowTop + centerYOffset
 
             If (m_alignment = 0) Then
@@ -1844,23 +1844,23 @@ Public Class InteropBitmapRender
                     If (myLineStringArray(charStartPos) = "<") Then
                         boolIsItalic = True
                         imageText = " "
-                        normalFont = italicFont
-                        fontstylebold = FontStyle.Italic
+                        currentFont = italicFont
+                        charStyle = FontStyle.Italic
                     ElseIf (myLineStringArray(charStartPos) = ">") Then
                         boolIsItalic = False
                         imageText = " "
-                        normalFont = newLogicalFontNormal
-                        fontstylebold = FontStyle.Regular
+                        currentFont = baseFont
+                        charStyle = FontStyle.Regular
                     ElseIf (myLineStringArray(charStartPos) = m_boldCharLeft) Then
                         isHalfBold = True
                         imageText = ""
-                        normalFont = boldFont
-                        fontstylebold = FontStyle.Bold
+                        currentFont = boldFont
+                        charStyle = FontStyle.Bold
                     ElseIf (myLineStringArray(charStartPos) = m_boldCharRight) Then
                         isHalfBold = False
                         imageText = ""
-                        normalFont = newLogicalFontNormal
-                        fontstylebold = FontStyle.Regular
+                        currentFont = baseFont
+                        charStyle = FontStyle.Regular
                     ElseIf (myLineStringArray(charStartPos) = ChrW(1)) Then
                         imageText = ""
                     ElseIf (myLineStringArray(charStartPos) = ChrW(2)) Then
@@ -1880,18 +1880,18 @@ Public Class InteropBitmapRender
 
 
                     If (isHalfBold) And Not (boolIsItalic) Then
-                        fontstylebold = FontStyle.Bold
+                        charStyle = FontStyle.Bold
                     ElseIf (boolIsItalic) And Not (isHalfBold) Then
-                        fontstylebold = FontStyle.Italic
+                        charStyle = FontStyle.Italic
                     ElseIf (boolIsItalic) And (isHalfBold) Then
-                        fontstylebold = FontStyle.Bold Or FontStyle.Italic
+                        charStyle = FontStyle.Bold Or FontStyle.Italic
                     Else
-                        fontstylebold = newLogicalFontNormal.Style
+                        charStyle = baseFont.Style
                     End If
 
 
                     If IsItalic Then
-                        fontstylebold = fontstylebold Or FontStyle.Italic
+                        charStyle = charStyle Or FontStyle.Italic
                     End If
                     ' create a string format
 
@@ -1900,8 +1900,8 @@ Public Class InteropBitmapRender
                     charFormat.Alignment = StringAlignment.Near
                     Dim outlinePaths As New GraphicsPath
                     outlinePaths.AddString(imageText, _
-                           normalFont.FontFamily, _
-                           fontstylebold, _
+                           currentFont.FontFamily, _
+                           charStyle, _
                            FontSize, _
                            New Point(curPosX + curPos, tmpYPos), _
                            charFormat)
@@ -1916,8 +1916,8 @@ Public Class InteropBitmapRender
                     If (ShadowX > 0) Or (ShadowY > 0) Then
                         outlinePaths.Reset()
                         outlinePaths.AddString(imageText, _
-                               normalFont.FontFamily, _
-                               fontstylebold, _
+                               currentFont.FontFamily, _
+                               charStyle, _
                                FontSize, _
                                New Point(curPosX + curPos + ShadowX, tmpYPos + ShadowY), _
                                charFormat)
@@ -1928,7 +1928,7 @@ Public Class InteropBitmapRender
                     outlinePaths.Dispose()
 
                     ' Determine horizontal size of char string, add to horiz offset
-                    szText = MeasureString(imageText, outputGraphic, normalFont)
+                    szText = MeasureString(imageText, outputGraphic, currentFont)
                     curPosDelta = szText.Width
 
                     curPos += curPosDelta + m_spacing
@@ -1946,14 +1946,14 @@ Public Class InteropBitmapRender
             For iCount As Integer = 1 To CInt(Math.Round(m_borderBlurDepth))
                 m_Bitmap = Bitmaps.BlurBitmapSrc32(m_Bitmap, blurMatrix, 0, rectVector(0).Y, 0, 0)
             Next
-            m_Bitmap = Bitmaps.SetAlphaLevels3(m_Bitmap, m_borderColor, s_Alpha)
+            m_Bitmap = Bitmaps.SetAlphaLevels3(m_Bitmap, m_borderColor, borderAlpha)
         End If
 
         ' Pass 2: the characters themselves
         For r = 0 To myLineStringsArray.Length - 1
             Dim myLineStringArray() As Char
             myLineStringArray = myLineStringsArray(r).ToCharArray()
-            szText = Me.GetStringSizeF(myLineStringArray, outputGraphic, normalFont, italicFont, newLogicalFontNormal)
+            szText = Me.GetStringSizeF(myLineStringArray, outputGraphic, currentFont, italicFont, baseFont)
             szText.Width += (myLineStringArray.Length * m_spacing) - m_spacing
             Dim noDesignNextRow As Boolean = False
             Dim rectMaxHeight As Integer
@@ -1979,7 +1979,7 @@ Public Class InteropBitmapRender
             End If
 
             ' end of calculations
-            centerYOffset = lFontEm - normalFont.Height + leading + m_ascentAdjust - m_borderSize
+            centerYOffset = lFontEm - currentFont.Height + leading + m_ascentAdjust - m_borderSize
             tmpYPos = rowTop + centerYOffset
 
             If (m_alignment = 0) Then
@@ -1996,7 +1996,7 @@ Public Class InteropBitmapRender
 
             boolIsItalic = False
             isHalfBold = False
-            tmpValueForeColor = ""
+            fillText = ""
             curPos = 0
 
             ' Vertical color change
@@ -2015,66 +2015,66 @@ Public Class InteropBitmapRender
             For charPos = 0 To myLineStringsArray(r).Length - 1
                 If (myLineStringArray(charPos) = "<") Then
                     boolIsItalic = True
-                    tmpValueForeColor = " "
-                    normalFont = italicFont
-                    fontstylebold = fontstylebold Or FontStyle.Italic
+                    fillText = " "
+                    currentFont = italicFont
+                    charStyle = charStyle Or FontStyle.Italic
 
                 ElseIf (myLineStringArray(charPos) = ">") Then
                     boolIsItalic = False
-                    tmpValueForeColor = " "
-                    normalFont = newLogicalFontNormal
-                    fontstylebold = FontStyle.Regular
+                    fillText = " "
+                    currentFont = baseFont
+                    charStyle = FontStyle.Regular
 
                 ElseIf (myLineStringArray(charPos) = m_boldCharLeft) Then
                     isHalfBold = True
-                    tmpValueForeColor = ""
-                    normalFont = boldFont
-                    fontstylebold = fontstylebold Or FontStyle.Bold
+                    fillText = ""
+                    currentFont = boldFont
+                    charStyle = charStyle Or FontStyle.Bold
 
                 ElseIf (myLineStringArray(charPos) = m_boldCharRight) Then
                     isHalfBold = False
-                    tmpValueForeColor = ""
-                    normalFont = newLogicalFontNormal
-                    fontstylebold = FontStyle.Regular
+                    fillText = ""
+                    currentFont = baseFont
+                    charStyle = FontStyle.Regular
 
                 ElseIf (myLineStringArray(charPos) = ChrW(1)) Then 'RED
-                    tmpValueForeColor = ""
+                    fillText = ""
                     fontBrush.Color = Color.Red
                 ElseIf (myLineStringArray(charPos) = ChrW(2)) Then 'GRN
-                    tmpValueForeColor = ""
+                    fillText = ""
                     fontBrush.Color = Color.Green
                 ElseIf (myLineStringArray(charPos) = ChrW(3)) Then 'YEL
-                    tmpValueForeColor = ""
+                    fillText = ""
                     fontBrush.Color = Color.Yellow
                 ElseIf (myLineStringArray(charPos) = ChrW(4)) Then 'BLU
-                    tmpValueForeColor = ""
+                    fillText = ""
                     fontBrush.Color = Color.Blue
                 ElseIf (myLineStringArray(charPos) = ChrW(5)) Then 'MAG
-                    tmpValueForeColor = ""
+                    fillText = ""
                     fontBrush.Color = Color.Magenta
                 ElseIf (myLineStringArray(charPos) = ChrW(6)) Then 'CYA
-                    tmpValueForeColor = ""
+                    fillText = ""
                     fontBrush.Color = Color.Cyan
                 Else
                     ' Single text point
-                    tmpValueForeColor = myLineStringArray(charPos)
+                    fillText = myLineStringArray(charPos)
                 End If
 
                 If (isHalfBold) And Not (boolIsItalic) Then
                     'its a half bold
-                    fontstylebold = FontStyle.Bold
+                    charStyle = FontStyle.Bold
                 ElseIf (boolIsItalic) And Not (isHalfBold) Then
                     'its a half italic
-                    fontstylebold = FontStyle.Italic
+                    charStyle = FontStyle.Italic
                 ElseIf (boolIsItalic) And (isHalfBold) Then
                     'its a half italic and bold
-                    fontstylebold = FontStyle.Bold Or FontStyle.Italic
+                    charStyle = FontStyle.Bold Or FontStyle.Italic
                 Else
-                    fontstylebold = newLogicalFontNormal.Style
+                    charStyle = baseFont.Style
                 End If
 
                 If IsItalic Then
-                    fontstylebold = fontstylebold Or FontStyle.Italic
+                    charStyle = charStyle Or FontStyle.Italic
                 End If
 
                 ' create a string format
@@ -2083,9 +2083,9 @@ Public Class InteropBitmapRender
                 charFormat.Alignment = StringAlignment.Near
                 Dim newPath = New GraphicsPath
 
-                newPath.AddString(tmpValueForeColor, _
-                     normalFont.FontFamily, _
-                     fontstylebold, _
+                newPath.AddString(fillText, _
+                     currentFont.FontFamily, _
+                     charStyle, _
                      FontSize, _
                      New Point(curPosX + curPos, tmpYPos), _
                      charFormat)
@@ -2096,7 +2096,7 @@ Public Class InteropBitmapRender
                 outputGraphic.FillPath(fontBrush, newPath)
                 newPath.Dispose()
 
-                szText = MeasureString(tmpValueForeColor, outputGraphic, normalFont)
+                szText = MeasureString(fillText, outputGraphic, currentFont)
                 curPosDelta = szText.Width
                 curPos += curPosDelta + m_spacing
 
@@ -2110,9 +2110,9 @@ Public Class InteropBitmapRender
         If m_cropBitmap Then m_Bitmap = Bitmaps.CropBitmap(m_Bitmap, TextBounds.X, TextBounds.Y, TextBounds.Width, TextBounds.Height)
         If m_imageSoftening > 0.0F Then Bitmaps.BlurBitmap(m_Bitmap, m_imageSoftening)
 
-        newLogicalFontNormal.Dispose()
+        baseFont.Dispose()
         italicFont.Dispose()
-        normalFont.Dispose()
+        currentFont.Dispose()
 
         outputGraphic.Dispose()
         fontBrush.Dispose()
@@ -2153,7 +2153,7 @@ Public Class InteropBitmapRender
         Dim lineSpacing As Single
         Dim leading As Single
         Dim italicFont As Font
-        Dim normalFont As Font
+        Dim currentFont As Font
         Dim TextBounds As Rectangle
         Dim rectBox As Rectangle
         Dim rectVector() As Rectangle
@@ -2171,7 +2171,7 @@ Public Class InteropBitmapRender
         Dim newPosChar As String
         Dim curPos As Single
         Dim blurMatrix As Bitmaps.Matrix
-        Dim s_Alpha As Integer = 245
+        Dim borderAlpha As Integer = 245
 
         imgWidth = m_imageWidth
         imgHeight = m_imageHeight
@@ -2181,18 +2181,18 @@ Public Class InteropBitmapRender
         rightMarginX = m_imageWidth * m_marginRight / 100
 
         'Set fonts according to the setting
-        Dim fontstylebold As FontStyle
+        Dim charStyle As FontStyle
         If m_fontBold Then
-            fontstylebold = FontStyle.Bold
+            charStyle = FontStyle.Bold
         Else
-            fontstylebold = FontStyle.Regular
+            charStyle = FontStyle.Regular
         End If
-        normalFont = New Font(m_fontName, FontSize, fontstylebold, GraphicsUnit.Pixel)
-        Dim newLogicalFontNormal As Font = New Font(m_fontName, FontSize, fontstylebold, GraphicsUnit.Pixel)
+        currentFont = New Font(m_fontName, FontSize, charStyle, GraphicsUnit.Pixel)
+        Dim baseFont As Font = New Font(m_fontName, FontSize, charStyle, GraphicsUnit.Pixel)
         italicFont = New Font(m_fontName, FontSize, FontStyle.Italic, GraphicsUnit.Pixel)
 
         Dim fontBrush As New SolidBrush(m_fontColor)
-        brushBorder = New System.Drawing.SolidBrush(Color.FromArgb(s_Alpha, m_borderColor))
+        brushBorder = New System.Drawing.SolidBrush(Color.FromArgb(borderAlpha, m_borderColor))
         brushBox = New System.Drawing.SolidBrush(Color.FromArgb(CInt((m_boxOpacity * 255 / 100)), Color.Black))
         If m_boxType = 130 Or m_boxType = 132 Then brushBox.Color = Color.FromArgb(255, Color.Black)
 
@@ -2200,10 +2200,10 @@ Public Class InteropBitmapRender
 
         outputGraphic = Graphics.FromImage(m_Bitmap)
 
-        lFontEm = GetPixelsFromDesignUnits(normalFont.FontFamily.GetEmHeight(normalFont.Style), normalFont, outputGraphic.DpiY)
-        lFontAscent = GetPixelsFromDesignUnits(normalFont.FontFamily.GetCellAscent(normalFont.Style), normalFont, outputGraphic.DpiY)
-        lineSpacing = GetPixelsFromDesignUnits(normalFont.FontFamily.GetLineSpacing(normalFont.Style), normalFont, outputGraphic.DpiY)
-        descentProportional = GetPixelsFromDesignUnits(normalFont.FontFamily.GetCellDescent(normalFont.Style), normalFont, outputGraphic.DpiY)
+        lFontEm = GetPixelsFromDesignUnits(currentFont.FontFamily.GetEmHeight(currentFont.Style), currentFont, outputGraphic.DpiY)
+        lFontAscent = GetPixelsFromDesignUnits(currentFont.FontFamily.GetCellAscent(currentFont.Style), currentFont, outputGraphic.DpiY)
+        lineSpacing = GetPixelsFromDesignUnits(currentFont.FontFamily.GetLineSpacing(currentFont.Style), currentFont, outputGraphic.DpiY)
+        descentProportional = GetPixelsFromDesignUnits(currentFont.FontFamily.GetCellDescent(currentFont.Style), currentFont, outputGraphic.DpiY)
         leading = lineSpacing - (lFontAscent + descentProportional)
         '=============================================================
         bgColor = Color.FromArgb(0, 255, 255, 255)  'transparent
@@ -2231,7 +2231,7 @@ Public Class InteropBitmapRender
             For c = 0 To myLineStringsArray.Length - 1
                 Dim myLineStringArray() As Char
                 myLineStringArray = myLineStringsArray(c).ToCharArray()
-                szText = Me.GetStringSizeF(myLineStringArray, outputGraphic, normalFont, italicFont, newLogicalFontNormal)
+                szText = Me.GetStringSizeF(myLineStringArray, outputGraphic, currentFont, italicFont, baseFont)
 
                 szText.Width += (myLineStringArray.Length * m_spacing) - m_spacing
 
@@ -2248,7 +2248,7 @@ Public Class InteropBitmapRender
             myLineStringArray = myLineStringsArray(r).ToCharArray()
             ' Width is the plain measured line with no CharacterSpacing added. The box test below
             ' still subtracts spacing gaps.
-            szText = MeasureString(myLineStringsArray(r), outputGraphic, normalFont)
+            szText = MeasureString(myLineStringsArray(r), outputGraphic, currentFont)
 
             Dim noDesignNextRow As Boolean = False
             Dim rectMaxHeight As Integer
@@ -2274,7 +2274,7 @@ Public Class InteropBitmapRender
             End If
 
             ' end of calculations
-            centerYOffset = lFontEm - normalFont.Height + leading + m_ascentAdjust - m_borderSize
+            centerYOffset = lFontEm - currentFont.Height + leading + m_ascentAdjust - m_borderSize
             tmpYPos = rowTop + centerYOffset
 
             If (m_alignment = 0) Then
@@ -2337,8 +2337,8 @@ Public Class InteropBitmapRender
 
                 Dim outlinePaths As New GraphicsPath
                 outlinePaths.AddString(myLineStringsArray(r), _
-                       normalFont.FontFamily, _
-                       fontstylebold, _
+                       currentFont.FontFamily, _
+                       charStyle, _
                        FontSize, _
                        New Point(curPosX + m_shadowX, tmpYPos + m_shadowY), _
                        charFormat)
@@ -2360,14 +2360,14 @@ Public Class InteropBitmapRender
             For iCount As Integer = 1 To CInt(Math.Round(m_borderBlurDepth))
                 m_Bitmap = Bitmaps.BlurBitmapSrc32(m_Bitmap, blurMatrix, 0, rectVector(0).Y, 0, 0)
             Next
-            m_Bitmap = Bitmaps.SetAlphaLevels3(m_Bitmap, m_borderColor, s_Alpha)
+            m_Bitmap = Bitmaps.SetAlphaLevels3(m_Bitmap, m_borderColor, borderAlpha)
         End If
 
         ' Pass 2: the text itself
         For r = 0 To myLineStringsArray.Length - 1
             Dim myLineStringArray() As Char
             myLineStringArray = myLineStringsArray(r).ToCharArray()
-            szText = MeasureString(myLineStringsArray(r), outputGraphic, normalFont)
+            szText = MeasureString(myLineStringsArray(r), outputGraphic, currentFont)
 
             Dim noDesignNextRow As Boolean = False
             Dim rectMaxHeight As Integer
@@ -2394,7 +2394,7 @@ Public Class InteropBitmapRender
             End If
 
             ' end of calculations
-            centerYOffset = lFontEm - normalFont.Height + leading + m_ascentAdjust - m_borderSize
+            centerYOffset = lFontEm - currentFont.Height + leading + m_ascentAdjust - m_borderSize
             tmpYPos = rowTop + centerYOffset
 
             If (m_alignment = 0) Then
@@ -2414,7 +2414,7 @@ Public Class InteropBitmapRender
             curPos = 0
 
             fontBrush.Color = m_fontColor
-            Dim szTextSubstring As SizeF = MeasureString(newPosChar, outputGraphic, normalFont)
+            Dim szTextSubstring As SizeF = MeasureString(newPosChar, outputGraphic, currentFont)
             Dim charFormat2 As StringFormat = System.Drawing.StringFormat.GenericTypographic
             charFormat2.LineAlignment = StringAlignment.Near
             charFormat2.Alignment = StringAlignment.Far
@@ -2427,7 +2427,7 @@ Public Class InteropBitmapRender
             outputGraphic.CompositingQuality = CompositingQuality.HighQuality
             outputGraphic.TextRenderingHint = TextRenderingHint.AntiAlias
             ' The text is drawn unshifted while the outline above carries the shadow offset.
-            outputGraphic.DrawString(myLineStringsArray(r), normalFont, fontBrush, New Point(curPosX, tmpYPos), charFormat2)
+            outputGraphic.DrawString(myLineStringsArray(r), currentFont, fontBrush, New Point(curPosX, tmpYPos), charFormat2)
 
         Next
 
@@ -2436,9 +2436,9 @@ Public Class InteropBitmapRender
         TextBounds.Height = TextBounds.Height + 4
         If m_cropBitmap Then m_Bitmap = Bitmaps.CropBitmap(m_Bitmap, TextBounds.X, TextBounds.Y, TextBounds.Width, TextBounds.Height)
 
-        newLogicalFontNormal.Dispose()
+        baseFont.Dispose()
         italicFont.Dispose()
-        normalFont.Dispose()
+        currentFont.Dispose()
         outputGraphic.Dispose()
         fontBrush.Dispose()
         brushBorder.Dispose()
