@@ -893,7 +893,7 @@ Public Class InteropBitmapRender
         Dim blockPosX As Integer
         Dim curLogicalWidth As Integer
         Dim rowTop, centerYOffset As Single
-        Dim tmpYpos As Integer
+        Dim glyphY As Integer
         Dim charFormat As StringFormat
         Dim imageText As String
         Dim fillText As String
@@ -1038,9 +1038,9 @@ Public Class InteropBitmapRender
             End If
 
             szText.Width += (myLineStringArray.Length * m_spacing) - m_spacing
-            Dim noDesignNextRow As Boolean = False
-            Dim rectMaxHeight As Integer
-            Dim rowMaxHeight As Integer
+            Dim firstRowAtCeiling As Boolean = False
+            Dim slotHeight As Integer
+            Dim freeSlots As Integer
 
 
             ' If rowNumber plus the line count goes past 10, rowNumber is pulled back so the block
@@ -1049,19 +1049,19 @@ Public Class InteropBitmapRender
             ' pass 2 sees the clamped value.
             If rowNumber + myLineStringsArray.Length > 10 Then
                 rowNumber = MAX_LINES - myLineStringsArray.Length
-                noDesignNextRow = True
+                firstRowAtCeiling = True
             End If
 
             ' Free slots are 11 minus the line count, never below 1. This keeps the division below
             ' away from zero and negative values.
-            rowMaxHeight = MAX_LINES - myLineStringsArray.Length
-            If (rowMaxHeight <= 0) Then
-                rowMaxHeight = 1
+            freeSlots = MAX_LINES - myLineStringsArray.Length
+            If (freeSlots <= 0) Then
+                freeSlots = 1
             End If
             ' Step in pixels per unit of rowNumber. Example: baselineY 518.4, ceilingY 57.6, two
             ' lines, lFontEm 42.67, RowSpacing 2 gives (460.8 - 83.33) / 9 = 41.94. Stored in an
             ' Integer, that becomes 42.
-            rectMaxHeight = ((baselineY - ceilingY - (myLineStringsArray.Length * lFontEm - m_rowSpacing)) / rowMaxHeight)
+            slotHeight = ((baselineY - ceilingY - (myLineStringsArray.Length * lFontEm - m_rowSpacing)) / freeSlots)
 
             ' With more than 8 lines, rows before the first empty line stack down from the ceiling
             ' and rows after the last empty line stack up from the baseline. Rows from the first
@@ -1069,21 +1069,21 @@ Public Class InteropBitmapRender
             ' the loop.
             If myLineStringsArray.Length > 8 Then
                 If firstEmptyLine = -1 Or (lastEmptyLine > -1 And r > lastEmptyLine) Then
-                    rowTop = baselineY - lFontEm * myLineStringsArray.Length + lFontEm * r - rowNumber * rectMaxHeight + m_rowSpacing
+                    rowTop = baselineY - lFontEm * myLineStringsArray.Length + lFontEm * r - rowNumber * slotHeight + m_rowSpacing
                 ElseIf r < firstEmptyLine Then
                     rowTop = ceilingY + (lFontEm * r) + IIf(Not (r = 0), m_rowSpacing, 0)
                 End If
 
             Else
                 ' Rows stack up from the baseline, and each rowNumber unit lifts them by
-                ' rectMaxHeight. Example (2 lines, rowNumber 0, RowSpacing 2, em 42.67, baselineY
+                ' slotHeight. Example (2 lines, rowNumber 0, RowSpacing 2, em 42.67, baselineY
                 ' 518.4): row 0 at 435.07, row 1 at 475.73. Here the spacing term is added, which
                 ' moves each row down by RowSpacing for every row below it.
-                rowTop = baselineY - lFontEm * myLineStringsArray.Length + lFontEm * r - rowNumber * rectMaxHeight + m_rowSpacing * ((myLineStringsArray.Length - 1) - r)
+                rowTop = baselineY - lFontEm * myLineStringsArray.Length + lFontEm * r - rowNumber * slotHeight + m_rowSpacing * ((myLineStringsArray.Length - 1) - r)
 
             End If
 
-            If (noDesignNextRow) Then
+            If (firstRowAtCeiling) Then
                 If (r = 0) Then
                     rowTop = ceilingY
                 End If
@@ -1098,7 +1098,7 @@ Public Class InteropBitmapRender
             ' The glyph origin is shifted down by em minus font height plus leading and
             ' AscentAdjust, and up by BorderSize so the outline stays inside the row. currentFont
             ' here is whatever the markup of the previous row left selected.
-            tmpYpos = rowTop + centerYOffset
+            glyphY = rowTop + centerYOffset
 
             ' AlignmentString holds one digit per row: 1 left, 2 centre, 3 right. The all-zero
             ' default keeps Alignment. Any other string must have at least as many characters as
@@ -1281,7 +1281,7 @@ Public Class InteropBitmapRender
                            currentFont.FontFamily, _
                            charStyle, _
                            FontSize, _
-                           New Point(curPosX + curPos, tmpYpos), _
+                           New Point(curPosX + curPos, glyphY), _
                            charFormat)
 
                     ' The pen is twice BorderSize because a stroke straddles the path edge. Pass 2
@@ -1304,7 +1304,7 @@ Public Class InteropBitmapRender
                                currentFont.FontFamily, _
                                charStyle, _
                                FontSize, _
-                               New Point(curPosX + curPos + ShadowX, tmpYpos + ShadowY), _
+                               New Point(curPosX + curPos + ShadowX, glyphY + ShadowY), _
                                charFormat)
 
 
@@ -1352,35 +1352,35 @@ Public Class InteropBitmapRender
             End If
 
             szText.Width += (myLineStringArray.Length * m_spacing) - m_spacing
-            Dim noDesignNextRow As Boolean = False
-            Dim rectMaxHeight As Integer
-            Dim rowMaxHeight As Integer
+            Dim firstRowAtCeiling As Boolean = False
+            Dim slotHeight As Integer
+            Dim freeSlots As Integer
 
 
             If rowNumber + myLineStringsArray.Length > 10 Then
                 rowNumber = MAX_LINES - myLineStringsArray.Length
-                noDesignNextRow = True
+                firstRowAtCeiling = True
             End If
 
-            rowMaxHeight = MAX_LINES - myLineStringsArray.Length
-            If (rowMaxHeight <= 0) Then
-                rowMaxHeight = 1
+            freeSlots = MAX_LINES - myLineStringsArray.Length
+            If (freeSlots <= 0) Then
+                freeSlots = 1
             End If
-            rectMaxHeight = ((baselineY - ceilingY - (myLineStringsArray.Length * lFontEm - m_rowSpacing)) / rowMaxHeight)
+            slotHeight = ((baselineY - ceilingY - (myLineStringsArray.Length * lFontEm - m_rowSpacing)) / freeSlots)
 
             If myLineStringsArray.Length > 8 Then
                 If firstEmptyLine = -1 Or (lastEmptyLine > -1 And r > lastEmptyLine) Then
-                    rowTop = baselineY - lFontEm * myLineStringsArray.Length + lFontEm * r - rowNumber * rectMaxHeight + m_rowSpacing
+                    rowTop = baselineY - lFontEm * myLineStringsArray.Length + lFontEm * r - rowNumber * slotHeight + m_rowSpacing
                 ElseIf r < firstEmptyLine Then
                     rowTop = ceilingY + (lFontEm * r) + IIf(Not (r = 0), m_rowSpacing, 0)
                 End If
 
             Else
-                rowTop = baselineY - lFontEm * myLineStringsArray.Length + lFontEm * r - rowNumber * rectMaxHeight + m_rowSpacing * ((myLineStringsArray.Length - 1) - r)
+                rowTop = baselineY - lFontEm * myLineStringsArray.Length + lFontEm * r - rowNumber * slotHeight + m_rowSpacing * ((myLineStringsArray.Length - 1) - r)
 
             End If
 
-            If (noDesignNextRow) Then
+            If (firstRowAtCeiling) Then
                 If (r = 0) Then
                     rowTop = ceilingY
                 End If
@@ -1390,7 +1390,7 @@ Public Class InteropBitmapRender
             ' end of calculations
 
             centerYOffset = lFontEm - currentFont.Height + leading + m_ascentAdjust - m_borderSize
-            tmpYpos = rowTop + centerYOffset
+            glyphY = rowTop + centerYOffset
 
             If AlignmentString <> "00000000000" Then
                 m_alignment = SpotAlignToNetAlign(CInt(AlignmentString.Substring(r, 1)))
@@ -1547,7 +1547,7 @@ Public Class InteropBitmapRender
                      currentFont.FontFamily, _
                      charStyle, _
                      FontSize, _
-                     New Point(curPosX + curPos, tmpYpos), _
+                     New Point(curPosX + curPos, glyphY), _
                      charFormat)
 
                 outputGraphic.SmoothingMode = m_smoothingMode
@@ -1670,7 +1670,7 @@ Public Class InteropBitmapRender
         Dim curPosX As Integer
         Dim blockPosX As Integer
         Dim curLogicalWidth As Integer
-        Dim tmpYPos As Integer
+        Dim glyphY As Integer
         Dim rowTop, centerYOffset As Single
         Dim charFormat As StringFormat
         Dim imageText As String
@@ -1756,22 +1756,22 @@ Public Class InteropBitmapRender
             myLineStringArray = myLineStringsArray(r).ToCharArray()
             szText = Me.GetStringSizeF(myLineStringArray, outputGraphic, currentFont, italicFont, baseFont)
             szText.Width += (myLineStringArray.Length * m_spacing) - m_spacing
-            Dim noDesignNextRow As Boolean = False
-            Dim rectMaxHeight As Integer
-            Dim rowMaxHeight As Integer
+            Dim firstRowAtCeiling As Boolean = False
+            Dim slotHeight As Integer
+            Dim freeSlots As Integer
             If rowNumber + myLineStringsArray.Length > 10 Then
                 rowNumber = MAX_LINES - myLineStringsArray.Length
-                noDesignNextRow = True
+                firstRowAtCeiling = True
             End If
-            rowMaxHeight = MAX_LINES - myLineStringsArray.Length
-            If (rowMaxHeight <= 0) Then
-                rowMaxHeight = 1
+            freeSlots = MAX_LINES - myLineStringsArray.Length
+            If (freeSlots <= 0) Then
+                freeSlots = 1
             End If
-            rectMaxHeight = ((baselineY - ceilingY - (myLineStringsArray.Length * lFontEm - m_rowSpacing)) / rowMaxHeight)
+            slotHeight = ((baselineY - ceilingY - (myLineStringsArray.Length * lFontEm - m_rowSpacing)) / freeSlots)
             ' The spacing term is subtracted, so higher rows move up. Example with 2 lines: row 0
             ' at 518 - 85.33 - 2 = 430.67.
-            rowTop = baselineY - lFontEm * myLineStringsArray.Length + lFontEm * r - rowNumber * rectMaxHeight - m_rowSpacing * ((myLineStringsArray.Length - 1) - r)
-            If (noDesignNextRow) Then
+            rowTop = baselineY - lFontEm * myLineStringsArray.Length + lFontEm * r - rowNumber * slotHeight - m_rowSpacing * ((myLineStringsArray.Length - 1) - r)
+            If (firstRowAtCeiling) Then
                 If (r = 0) Then
                     rowTop = ceilingY
                 End If
@@ -1783,7 +1783,7 @@ Public Class InteropBitmapRender
 
             ' end of calculations
             centerYOffset = lFontEm - currentFont.Height + leading + m_ascentAdjust - m_borderSize
-            tmpYPos = rowTop + centerYOffset
+            glyphY = rowTop + centerYOffset
 
             If (m_alignment = 0) Then
                 curPosX = leftMarginX
@@ -1903,7 +1903,7 @@ Public Class InteropBitmapRender
                            currentFont.FontFamily, _
                            charStyle, _
                            FontSize, _
-                           New Point(curPosX + curPos, tmpYPos), _
+                           New Point(curPosX + curPos, glyphY), _
                            charFormat)
 
                     Dim outlinePen As Pen = New Pen(brushBorder, m_borderSize * 2)
@@ -1919,7 +1919,7 @@ Public Class InteropBitmapRender
                                currentFont.FontFamily, _
                                charStyle, _
                                FontSize, _
-                               New Point(curPosX + curPos + ShadowX, tmpYPos + ShadowY), _
+                               New Point(curPosX + curPos + ShadowX, glyphY + ShadowY), _
                                charFormat)
 
                         outputGraphic.DrawPath(outlinePen, outlinePaths)
@@ -1955,20 +1955,20 @@ Public Class InteropBitmapRender
             myLineStringArray = myLineStringsArray(r).ToCharArray()
             szText = Me.GetStringSizeF(myLineStringArray, outputGraphic, currentFont, italicFont, baseFont)
             szText.Width += (myLineStringArray.Length * m_spacing) - m_spacing
-            Dim noDesignNextRow As Boolean = False
-            Dim rectMaxHeight As Integer
-            Dim rowMaxHeight As Integer
+            Dim firstRowAtCeiling As Boolean = False
+            Dim slotHeight As Integer
+            Dim freeSlots As Integer
             If rowNumber + myLineStringsArray.Length > 10 Then
                 rowNumber = MAX_LINES - myLineStringsArray.Length
-                noDesignNextRow = True
+                firstRowAtCeiling = True
             End If
-            rowMaxHeight = MAX_LINES - myLineStringsArray.Length
-            If (rowMaxHeight <= 0) Then
-                rowMaxHeight = 1
+            freeSlots = MAX_LINES - myLineStringsArray.Length
+            If (freeSlots <= 0) Then
+                freeSlots = 1
             End If
-            rectMaxHeight = ((baselineY - ceilingY - (myLineStringsArray.Length * lFontEm - m_rowSpacing)) / rowMaxHeight)
-            rowTop = baselineY - lFontEm * myLineStringsArray.Length + lFontEm * r - rowNumber * rectMaxHeight - m_rowSpacing * ((myLineStringsArray.Length - 1) - r)
-            If (noDesignNextRow) Then
+            slotHeight = ((baselineY - ceilingY - (myLineStringsArray.Length * lFontEm - m_rowSpacing)) / freeSlots)
+            rowTop = baselineY - lFontEm * myLineStringsArray.Length + lFontEm * r - rowNumber * slotHeight - m_rowSpacing * ((myLineStringsArray.Length - 1) - r)
+            If (firstRowAtCeiling) Then
                 If (r = 0) Then
                     rowTop = ceilingY
                 End If
@@ -1980,7 +1980,7 @@ Public Class InteropBitmapRender
 
             ' end of calculations
             centerYOffset = lFontEm - currentFont.Height + leading + m_ascentAdjust - m_borderSize
-            tmpYPos = rowTop + centerYOffset
+            glyphY = rowTop + centerYOffset
 
             If (m_alignment = 0) Then
                 curPosX = leftMarginX
@@ -2087,7 +2087,7 @@ Public Class InteropBitmapRender
                      currentFont.FontFamily, _
                      charStyle, _
                      FontSize, _
-                     New Point(curPosX + curPos, tmpYPos), _
+                     New Point(curPosX + curPos, glyphY), _
                      charFormat)
                 outputGraphic.SmoothingMode = m_smoothingMode
                 outputGraphic.InterpolationMode = InterpolationMode.HighQualityBicubic
@@ -2164,7 +2164,7 @@ Public Class InteropBitmapRender
         Dim curPosX As Integer
         Dim blockPosX As Integer
         Dim curLogicalWidth As Integer
-        Dim tmpYPos As Integer
+        Dim glyphY As Integer
         Dim rowTop, centerYOffset As Single
         Dim boolIsItalic As Boolean
         Dim tmpValue As String
@@ -2250,20 +2250,20 @@ Public Class InteropBitmapRender
             ' still subtracts spacing gaps.
             szText = MeasureString(myLineStringsArray(r), outputGraphic, currentFont)
 
-            Dim noDesignNextRow As Boolean = False
-            Dim rectMaxHeight As Integer
-            Dim rowMaxHeight As Integer
+            Dim firstRowAtCeiling As Boolean = False
+            Dim slotHeight As Integer
+            Dim freeSlots As Integer
             If rowNumber + myLineStringsArray.Length > 10 Then
                 rowNumber = MAX_LINES - myLineStringsArray.Length
-                noDesignNextRow = True
+                firstRowAtCeiling = True
             End If
-            rowMaxHeight = MAX_LINES - myLineStringsArray.Length
-            If (rowMaxHeight <= 0) Then
-                rowMaxHeight = 1
+            freeSlots = MAX_LINES - myLineStringsArray.Length
+            If (freeSlots <= 0) Then
+                freeSlots = 1
             End If
-            rectMaxHeight = ((baselineY - ceilingY - (myLineStringsArray.Length * lFontEm - m_rowSpacing)) / rowMaxHeight)
-            rowTop = baselineY - lFontEm * myLineStringsArray.Length + lFontEm * r - rowNumber * rectMaxHeight - m_rowSpacing * ((myLineStringsArray.Length - 1) - r)
-            If (noDesignNextRow) Then
+            slotHeight = ((baselineY - ceilingY - (myLineStringsArray.Length * lFontEm - m_rowSpacing)) / freeSlots)
+            rowTop = baselineY - lFontEm * myLineStringsArray.Length + lFontEm * r - rowNumber * slotHeight - m_rowSpacing * ((myLineStringsArray.Length - 1) - r)
+            If (firstRowAtCeiling) Then
                 If (r = 0) Then
                     rowTop = ceilingY
                 End If
@@ -2275,7 +2275,7 @@ Public Class InteropBitmapRender
 
             ' end of calculations
             centerYOffset = lFontEm - currentFont.Height + leading + m_ascentAdjust - m_borderSize
-            tmpYPos = rowTop + centerYOffset
+            glyphY = rowTop + centerYOffset
 
             If (m_alignment = 0) Then
                 curPosX = leftMarginX
@@ -2340,7 +2340,7 @@ Public Class InteropBitmapRender
                        currentFont.FontFamily, _
                        charStyle, _
                        FontSize, _
-                       New Point(curPosX + m_shadowX, tmpYPos + m_shadowY), _
+                       New Point(curPosX + m_shadowX, glyphY + m_shadowY), _
                        charFormat)
 
                 Dim outlinePen As Pen = New Pen(brushBorder, m_borderSize * 2)
@@ -2369,21 +2369,21 @@ Public Class InteropBitmapRender
             myLineStringArray = myLineStringsArray(r).ToCharArray()
             szText = MeasureString(myLineStringsArray(r), outputGraphic, currentFont)
 
-            Dim noDesignNextRow As Boolean = False
-            Dim rectMaxHeight As Integer
-            Dim rowMaxHeight As Integer
+            Dim firstRowAtCeiling As Boolean = False
+            Dim slotHeight As Integer
+            Dim freeSlots As Integer
 
             If rowNumber + myLineStringsArray.Length > 10 Then
                 rowNumber = MAX_LINES - myLineStringsArray.Length
-                noDesignNextRow = True
+                firstRowAtCeiling = True
             End If
-            rowMaxHeight = MAX_LINES - myLineStringsArray.Length
-            If (rowMaxHeight <= 0) Then
-                rowMaxHeight = 1
+            freeSlots = MAX_LINES - myLineStringsArray.Length
+            If (freeSlots <= 0) Then
+                freeSlots = 1
             End If
-            rectMaxHeight = ((baselineY - ceilingY - (myLineStringsArray.Length * lFontEm - m_rowSpacing)) / rowMaxHeight)
-            rowTop = baselineY - lFontEm * myLineStringsArray.Length + lFontEm * r - rowNumber * rectMaxHeight - m_rowSpacing * ((myLineStringsArray.Length - 1) - r)
-            If (noDesignNextRow) Then
+            slotHeight = ((baselineY - ceilingY - (myLineStringsArray.Length * lFontEm - m_rowSpacing)) / freeSlots)
+            rowTop = baselineY - lFontEm * myLineStringsArray.Length + lFontEm * r - rowNumber * slotHeight - m_rowSpacing * ((myLineStringsArray.Length - 1) - r)
+            If (firstRowAtCeiling) Then
                 If (r = 0) Then
                     rowTop = ceilingY
                 End If
@@ -2395,7 +2395,7 @@ Public Class InteropBitmapRender
 
             ' end of calculations
             centerYOffset = lFontEm - currentFont.Height + leading + m_ascentAdjust - m_borderSize
-            tmpYPos = rowTop + centerYOffset
+            glyphY = rowTop + centerYOffset
 
             If (m_alignment = 0) Then
                 curPosX = leftMarginX
@@ -2427,7 +2427,7 @@ Public Class InteropBitmapRender
             outputGraphic.CompositingQuality = CompositingQuality.HighQuality
             outputGraphic.TextRenderingHint = TextRenderingHint.AntiAlias
             ' The text is drawn unshifted while the outline above carries the shadow offset.
-            outputGraphic.DrawString(myLineStringsArray(r), currentFont, fontBrush, New Point(curPosX, tmpYPos), charFormat2)
+            outputGraphic.DrawString(myLineStringsArray(r), currentFont, fontBrush, New Point(curPosX, glyphY), charFormat2)
 
         Next
 
