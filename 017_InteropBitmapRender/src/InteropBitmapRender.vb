@@ -2415,11 +2415,11 @@ Public Class InteropBitmapRender
 
             fontBrush.Color = m_fontColor
             Dim szTextSubstring As SizeF = MeasureString(newPosChar, outputGraphic, currentFont)
-            Dim charFormat2 As StringFormat = System.Drawing.StringFormat.GenericTypographic
-            charFormat2.LineAlignment = StringAlignment.Near
-            charFormat2.Alignment = StringAlignment.Far
-            charFormat2.FormatFlags = System.Drawing.StringFormatFlags.DirectionRightToLeft Or System.Drawing.StringFormatFlags.FitBlackBox Or System.Drawing.StringFormatFlags.NoClip
-            Dim newPath2 = New GraphicsPath
+            Dim charFormat As StringFormat = System.Drawing.StringFormat.GenericTypographic
+            charFormat.LineAlignment = StringAlignment.Near
+            charFormat.Alignment = StringAlignment.Far
+            charFormat.FormatFlags = System.Drawing.StringFormatFlags.DirectionRightToLeft Or System.Drawing.StringFormatFlags.FitBlackBox Or System.Drawing.StringFormatFlags.NoClip
+            Dim newPath = New GraphicsPath
 
             outputGraphic.PixelOffsetMode = m_pixelOffsetMode
             outputGraphic.SmoothingMode = m_smoothingMode
@@ -2427,7 +2427,7 @@ Public Class InteropBitmapRender
             outputGraphic.CompositingQuality = CompositingQuality.HighQuality
             outputGraphic.TextRenderingHint = TextRenderingHint.AntiAlias
             ' The text is drawn unshifted while the outline above carries the shadow offset.
-            outputGraphic.DrawString(myLineStringsArray(r), currentFont, fontBrush, New Point(curPosX, glyphY), charFormat2)
+            outputGraphic.DrawString(myLineStringsArray(r), currentFont, fontBrush, New Point(curPosX, glyphY), charFormat)
 
         Next
 
@@ -2514,28 +2514,28 @@ Public Class InteropBitmapRender
     ''' is only a starting value for the minimum x.
     ''' </summary>
     Private Function GetTextBounds(ByVal rects() As Rectangle) As Rectangle
-        Dim maxX As Integer = 99999
+        Dim minX As Integer = 99999
         Dim maxWidth As Integer = 0
         Dim returnRect As Rectangle
         Dim i As Integer
-        Dim curY As Integer = 0
+        Dim totalHeight As Integer = 0
 
         returnRect.Y = rects(0).Y
 
         For i = 0 To rects.Length - 1
-            If (rects(i).X < maxX) Then
-                maxX = rects(i).X
+            If (rects(i).X < minX) Then
+                minX = rects(i).X
             End If
             If (rects(i).Width > maxWidth) Then
                 maxWidth = rects(i).Width
 
             End If
-            curY += rects(i).Height
+            totalHeight += rects(i).Height
         Next i
 
-        returnRect.X = maxX
+        returnRect.X = minX
         returnRect.Width = maxWidth
-        returnRect.Height = curY
+        returnRect.Height = totalHeight
 
         Return returnRect
     End Function
@@ -2548,7 +2548,7 @@ Public Class InteropBitmapRender
     Private Function GetStringSizeF(ByVal chars() As Char, ByVal g As Graphics, _
                                     ByVal fontBase As Font, ByVal fontItalic As Font, _
                                     ByVal fontNormal As Font) As SizeF
-        Dim bool_isItalic As Boolean = False
+        Dim isItalic As Boolean = False
         Dim returnSize As New SizeF
         Dim curChar As String = ""
         Dim i As Integer
@@ -2558,11 +2558,11 @@ Public Class InteropBitmapRender
         If chars.Length = 0 Then Return returnSize
         For i = 0 To chars.Length - 1
             If (chars(i) = "<") Then
-                bool_isItalic = True
+                isItalic = True
                 curChar = " "
                 fontBase = fontItalic
             ElseIf (chars(i) = ">") Then
-                bool_isItalic = False
+                isItalic = False
                 curChar = " "
                 fontBase = fontNormal
             Else
