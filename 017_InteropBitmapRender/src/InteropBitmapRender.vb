@@ -189,20 +189,18 @@ Public Class InteropBitmapRender
     Private m_fontBold As Boolean = False
     Private m_imageSoftening As Single = 0.0F
     ''' <summary>
-    ''' The quality fields hold raw enum values. 2 is SmoothingMode.HighQuality, 4 is
-    ''' PixelOffsetMode.Half, 2 is CompositingQuality.HighQuality and 7 is
-    ''' InterpolationMode.HighQualityBicubic.
+    ''' The quality fields hold raw enum values.
     ''' </summary>
-    Private m_smoothingMode As Integer = 2
-    Private m_pixelOffsetMode As Integer = 4
-    Private m_compositingQuality As Integer = 2
-    Private m_InterpolationMode As Integer = 7
+    Private m_smoothingMode As Integer = SmoothingMode.HighQuality
+    Private m_pixelOffsetMode As Integer = PixelOffsetMode.Half
+    Private m_compositingQuality As Integer = CompositingQuality.HighQuality
+    Private m_InterpolationMode As Integer = InterpolationMode.HighQualityBicubic
     Private m_borderSize As Integer = 2
     Private m_borderBlurDepth As Single = 0.0
     ''' <summary>
-    ''' Holds a LineJoin value for outline corners. 2 is Round.
+    ''' Holds a LineJoin value for outline corners.
     ''' </summary>
-    Private m_borderShape As Integer = 2
+    Private m_borderShape As Integer = LineJoin.Round
     Private m_borderColor As Color = Color.Black
     Private m_baseline As Single = 10
     Private m_ceiling As Single = 10
