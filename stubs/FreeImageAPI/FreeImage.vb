@@ -66,36 +66,36 @@ Public Class Palette
 End Class
 
 Public NotInheritable Class FreeImage
-    Private Const Lib_ As String = "libfreeimage.so.3"
+    Private Const FreeImageLibrary As String = "libfreeimage.so.3"
 
     Private Sub New()
     End Sub
 
-    <DllImport(Lib_)> Private Shared Function FreeImage_Allocate(ByVal width As Integer, ByVal height As Integer, ByVal bpp As Integer, ByVal redMask As UInteger, ByVal greenMask As UInteger, ByVal blueMask As UInteger) As FIBITMAP
+    <DllImport(FreeImageLibrary)> Private Shared Function FreeImage_Allocate(ByVal width As Integer, ByVal height As Integer, ByVal bpp As Integer, ByVal redMask As UInteger, ByVal greenMask As UInteger, ByVal blueMask As UInteger) As FIBITMAP
     End Function
-    <DllImport(Lib_)> Private Shared Function FreeImage_GetScanLine(ByVal dib As FIBITMAP, ByVal scanline As Integer) As IntPtr
+    <DllImport(FreeImageLibrary)> Private Shared Function FreeImage_GetScanLine(ByVal dib As FIBITMAP, ByVal scanline As Integer) As IntPtr
     End Function
-    <DllImport(Lib_)> Private Shared Function FreeImage_GetBPP(ByVal dib As FIBITMAP) As Integer
+    <DllImport(FreeImageLibrary)> Private Shared Function FreeImage_GetBPP(ByVal dib As FIBITMAP) As Integer
     End Function
-    <DllImport(Lib_)> Private Shared Function FreeImage_ConvertTo24Bits(ByVal dib As FIBITMAP) As FIBITMAP
+    <DllImport(FreeImageLibrary)> Private Shared Function FreeImage_ConvertTo24Bits(ByVal dib As FIBITMAP) As FIBITMAP
     End Function
-    <DllImport(Lib_)> Private Shared Function FreeImage_ColorQuantize(ByVal dib As FIBITMAP, ByVal quantize As FREE_IMAGE_QUANTIZE) As FIBITMAP
+    <DllImport(FreeImageLibrary)> Private Shared Function FreeImage_ColorQuantize(ByVal dib As FIBITMAP, ByVal quantize As FREE_IMAGE_QUANTIZE) As FIBITMAP
     End Function
-    <DllImport(Lib_)> Friend Shared Function FreeImage_GetPalette(ByVal dib As FIBITMAP) As IntPtr
+    <DllImport(FreeImageLibrary)> Friend Shared Function FreeImage_GetPalette(ByVal dib As FIBITMAP) As IntPtr
     End Function
-    <DllImport(Lib_)> Friend Shared Function FreeImage_GetColorsUsed(ByVal dib As FIBITMAP) As Integer
+    <DllImport(FreeImageLibrary)> Friend Shared Function FreeImage_GetColorsUsed(ByVal dib As FIBITMAP) As Integer
     End Function
-    <DllImport(Lib_)> Private Shared Function FreeImage_GetTransparencyTable(ByVal dib As FIBITMAP) As IntPtr
+    <DllImport(FreeImageLibrary)> Private Shared Function FreeImage_GetTransparencyTable(ByVal dib As FIBITMAP) As IntPtr
     End Function
-    <DllImport(Lib_)> Private Shared Function FreeImage_GetTransparencyCount(ByVal dib As FIBITMAP) As Integer
+    <DllImport(FreeImageLibrary)> Private Shared Function FreeImage_GetTransparencyCount(ByVal dib As FIBITMAP) As Integer
     End Function
-    <DllImport(Lib_)> Private Shared Sub FreeImage_SetTransparencyTable(ByVal dib As FIBITMAP, ByVal table As Byte(), ByVal count As Integer)
+    <DllImport(FreeImageLibrary)> Private Shared Sub FreeImage_SetTransparencyTable(ByVal dib As FIBITMAP, ByVal table As Byte(), ByVal count As Integer)
     End Sub
-    <DllImport(Lib_)> Private Shared Sub FreeImage_SetTransparentIndex(ByVal dib As FIBITMAP, ByVal index As Integer)
+    <DllImport(FreeImageLibrary)> Private Shared Sub FreeImage_SetTransparentIndex(ByVal dib As FIBITMAP, ByVal index As Integer)
     End Sub
-    <DllImport(Lib_, CharSet:=CharSet.Ansi, BestFitMapping:=False)> Private Shared Function FreeImage_Save(ByVal fif As FREE_IMAGE_FORMAT, ByVal dib As FIBITMAP, ByVal filename As String, ByVal flags As Integer) As Boolean
+    <DllImport(FreeImageLibrary, CharSet:=CharSet.Ansi, BestFitMapping:=False)> Private Shared Function FreeImage_Save(ByVal fif As FREE_IMAGE_FORMAT, ByVal dib As FIBITMAP, ByVal filename As String, ByVal flags As Integer) As Boolean
     End Function
-    <DllImport(Lib_)> Private Shared Sub FreeImage_Unload(ByVal dib As FIBITMAP)
+    <DllImport(FreeImageLibrary)> Private Shared Sub FreeImage_Unload(ByVal dib As FIBITMAP)
     End Sub
 
     ''' <summary>A 32-bit FreeImage copy of a bitmap, alpha kept (FreeImage rows run bottom-up).</summary>
