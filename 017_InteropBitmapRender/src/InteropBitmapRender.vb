@@ -890,7 +890,7 @@ Public Class InteropBitmapRender
         Dim curPosX As Integer
         Dim blockPosX As Integer
         Dim curLogicalWidth As Integer
-        Dim rowTop, centerYOffset As Single
+        Dim rowTop, glyphYOffset As Single
         Dim glyphY As Integer
         Dim charFormat As StringFormat
         Dim imageText As String
@@ -1092,11 +1092,11 @@ Public Class InteropBitmapRender
             If rowTop < ceilingY Then rowTop = ceilingY
             ' end of calculations
 
-            centerYOffset = lFontEm - currentFont.Height + leading + m_ascentAdjust - m_borderSize
+            glyphYOffset = lFontEm - currentFont.Height + leading + m_ascentAdjust - m_borderSize
             ' The glyph origin is shifted down by em minus font height plus leading and
             ' AscentAdjust, and up by BorderSize so the outline stays inside the row. currentFont
             ' here is whatever the markup of the previous row left selected.
-            glyphY = rowTop + centerYOffset
+            glyphY = rowTop + glyphYOffset
 
             ' AlignmentString holds one digit per row: 1 left, 2 centre, 3 right. The all-zero
             ' default keeps Alignment. Any other string must have at least as many characters as
@@ -1141,16 +1141,16 @@ Public Class InteropBitmapRender
             ' image width.
             If (m_boxType < 132) Then
                 rectBox.X = curPosX - m_boxPadLeft - m_borderSize
-                ' In this method the box is lowered by half of centerYOffset.
+                ' In this method the box is lowered by half of glyphYOffset.
                 ' DrawBitmapBorderAndShadow and DrawBitmapRightToLeft use rowTop alone.
-                rectBox.Y = CInt(rowTop) - m_boxPadTop + centerYOffset / 2
+                rectBox.Y = CInt(rowTop) - m_boxPadTop + glyphYOffset / 2
                 rectBox.Width = CInt(szText.Width) + m_boxPadLeft + m_boxPadRight + (m_borderSize * 2)
                 rectBox.Height = CInt(lFontEm) + m_boxPadTop + m_boxPadBottom
 
             ElseIf (m_boxType > 131) Then
 
                 rectBox.X = 0
-                rectBox.Y = CInt(rowTop) - m_boxPadTop + centerYOffset / 2
+                rectBox.Y = CInt(rowTop) - m_boxPadTop + glyphYOffset / 2
                 rectBox.Width = imgWidth
                 rectBox.Height = CInt(lFontEm) + m_boxPadTop + m_boxPadBottom
             End If
@@ -1387,8 +1387,8 @@ Public Class InteropBitmapRender
             If rowTop < ceilingY Then rowTop = ceilingY
             ' end of calculations
 
-            centerYOffset = lFontEm - currentFont.Height + leading + m_ascentAdjust - m_borderSize
-            glyphY = rowTop + centerYOffset
+            glyphYOffset = lFontEm - currentFont.Height + leading + m_ascentAdjust - m_borderSize
+            glyphY = rowTop + glyphYOffset
 
             If AlignmentString <> "00000000000" Then
                 m_alignment = SpotAlignToNetAlign(CInt(AlignmentString.Substring(r, 1)))
@@ -1669,7 +1669,7 @@ Public Class InteropBitmapRender
         Dim blockPosX As Integer
         Dim curLogicalWidth As Integer
         Dim glyphY As Integer
-        Dim rowTop, centerYOffset As Single
+        Dim rowTop, glyphYOffset As Single
         Dim charFormat As StringFormat
         Dim imageText As String
         Dim fillText As String
@@ -1780,8 +1780,8 @@ Public Class InteropBitmapRender
             End If
 
             ' end of calculations
-            centerYOffset = lFontEm - currentFont.Height + leading + m_ascentAdjust - m_borderSize
-            glyphY = rowTop + centerYOffset
+            glyphYOffset = lFontEm - currentFont.Height + leading + m_ascentAdjust - m_borderSize
+            glyphY = rowTop + glyphYOffset
 
             If (m_alignment = 0) Then
                 curPosX = leftMarginX
@@ -1977,8 +1977,8 @@ Public Class InteropBitmapRender
             End If
 
             ' end of calculations
-            centerYOffset = lFontEm - currentFont.Height + leading + m_ascentAdjust - m_borderSize
-            glyphY = rowTop + centerYOffset
+            glyphYOffset = lFontEm - currentFont.Height + leading + m_ascentAdjust - m_borderSize
+            glyphY = rowTop + glyphYOffset
 
             If (m_alignment = 0) Then
                 curPosX = leftMarginX
@@ -2163,7 +2163,7 @@ Public Class InteropBitmapRender
         Dim blockPosX As Integer
         Dim curLogicalWidth As Integer
         Dim glyphY As Integer
-        Dim rowTop, centerYOffset As Single
+        Dim rowTop, glyphYOffset As Single
         Dim boolIsItalic As Boolean
         Dim tmpValue As String
         Dim newPosChar As String
@@ -2272,8 +2272,8 @@ Public Class InteropBitmapRender
             End If
 
             ' end of calculations
-            centerYOffset = lFontEm - currentFont.Height + leading + m_ascentAdjust - m_borderSize
-            glyphY = rowTop + centerYOffset
+            glyphYOffset = lFontEm - currentFont.Height + leading + m_ascentAdjust - m_borderSize
+            glyphY = rowTop + glyphYOffset
 
             If (m_alignment = 0) Then
                 curPosX = leftMarginX
@@ -2392,8 +2392,8 @@ Public Class InteropBitmapRender
             End If
 
             ' end of calculations
-            centerYOffset = lFontEm - currentFont.Height + leading + m_ascentAdjust - m_borderSize
-            glyphY = rowTop + centerYOffset
+            glyphYOffset = lFontEm - currentFont.Height + leading + m_ascentAdjust - m_borderSize
+            glyphY = rowTop + glyphYOffset
 
             If (m_alignment = 0) Then
                 curPosX = leftMarginX
