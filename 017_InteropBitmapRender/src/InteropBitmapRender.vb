@@ -2461,9 +2461,7 @@ Public Class InteropBitmapRender
                 m_Bitmap = New Bitmap(m_imageWidth, m_imageHeight, PixelFormat.Format32bppArgb)
             End If
             Dim outputBitmap As Bitmap
-            Dim dimension As Rectangle
-            dimension = New Rectangle(0, 0, m_Bitmap.Width, m_Bitmap.Height)
-            outputBitmap = m_Bitmap.Clone(dimension, m_Bitmap.PixelFormat)
+            outputBitmap = m_Bitmap.Clone(New Rectangle(0, 0, m_Bitmap.Width, m_Bitmap.Height), m_Bitmap.PixelFormat)
             Dim oldPreview As Image = pbPreview.Image
             pbPreview.Image = outputBitmap
             If oldPreview IsNot Nothing Then oldPreview.Dispose()
