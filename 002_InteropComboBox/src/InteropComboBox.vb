@@ -344,8 +344,8 @@ Public Class InteropComboBox
             ' binary form starts with "1" only then. For example, &H80000000 Or &H60 pads to
             ' "10000000000000000000000001100000", while any value below &H80000000 is padded with
             ' leading zeros.
-            Dim sMapChar32 As String = (Convert.ToString((CLng(uiMapChar)), 2).PadLeft(32, "0"))
-            If (sMapChar32.StartsWith("1")) Then
+            Dim sMapChar32 As String = Convert.ToString(CLng(uiMapChar), 2).PadLeft(32, "0")
+            If sMapChar32.StartsWith("1") Then
                 e.Handled = True
                 ' The flag lasts across KeyDown calls, so the key after a dead key is not
                 ' translated here and Windows can compose the accented character itself.
@@ -383,7 +383,7 @@ Public Class InteropComboBox
                             Case ""
                             ' These results are left to the combo's own key handling instead of
                             ' being inserted here.
-                            Case ".", ".", "?", """"
+                            Case ".", "?", """"
 
                             Case Else
                                 ' Translated text goes in at the caret. SuppressKeyPress stops the
