@@ -177,7 +177,7 @@ Public Class InteropComboBox
 
 #End Region
 
-#Region "Initial List/Combobox Members to implement"
+#Region "List/Combobox Events"
     Public Event EnterPressed()
     Public Event EscPressed()
     Public Event AltPressed(ByVal keyChar As String)
@@ -565,7 +565,7 @@ Public Class InteropComboBox
 
 #End Region
 
-#Region "MSKeystroke for code to unicode support"
+#Region "Item Data"
 
     'Basic class for storing data in the combolists.
     Public Class itemData
