@@ -381,7 +381,7 @@ Public Class InteropTrackBar
 
     Public Property SliderColorHighA() As Integer
         Get
-            Return (ActiveXControlHelpers.GetOleColorFromColor(vTrackBar.SliderColorHigh.ColorA))
+            Return ActiveXControlHelpers.GetOleColorFromColor(vTrackBar.SliderColorHigh.ColorA)
         End Get
         Set(ByVal value As Integer)
             vTrackBar.SliderColorHigh.ColorA = ActiveXControlHelpers.GetColorFromOleColor(value)
@@ -420,7 +420,7 @@ Public Class InteropTrackBar
             ' CInt rounds the Single to the nearest even integer on a tie, so 1.5 reads back as 2
             ' and 2.5 also reads back as 2. A value written from COM is always whole and reads
             ' back unchanged.
-            Return CInt(vTrackBar.SliderWidthHigh())
+            Return CInt(vTrackBar.SliderWidthHigh)
         End Get
         Set(ByVal value As Integer)
             vTrackBar.SliderWidthHigh = value
