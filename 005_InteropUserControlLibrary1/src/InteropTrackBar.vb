@@ -265,26 +265,26 @@ Public Class InteropTrackBar
         RaiseEvent Scroll()
     End Sub
 
-    Private Sub VideoTrackBar_ValueChanged() Handles vTrackBar.ValueChanged
+    Private Sub vTrackBar_ValueChanged() Handles vTrackBar.ValueChanged
         RaiseEvent ValueChanged()
     End Sub
 
     ''' <summary>
     ''' The mouse events pass no position or button to the host.
     ''' </summary>
-    Private Sub VideoTracker_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles vTrackBar.MouseDown
+    Private Sub vTrackBar_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles vTrackBar.MouseDown
         ' MouseIsDown reflects presses on vTrackBar only. It is set here and cleared only by
         ' MouseUp.
         m_MouseIsDown = True
         RaiseEvent MouseDown()
     End Sub
 
-    Private Sub VideoTracker_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles vTrackBar.MouseUp
+    Private Sub vTrackBar_MouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles vTrackBar.MouseUp
         m_MouseIsDown = False
         RaiseEvent MouseUp()
     End Sub
 
-    Private Sub VideoTracker_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles vTrackBar.MouseMove
+    Private Sub vTrackBar_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles vTrackBar.MouseMove
         RaiseEvent MouseMove()
     End Sub
 
