@@ -225,7 +225,7 @@ Public Class gTrackBar
         End Get
     End Property
 
-    ' Length of the control along the track, and the mouse position along it.
+    ' A point's position along the track: from the left edge, or up from the bottom when vertical.
     Private Function Along(ByVal p As Point) As Integer
         Return If(Horizontal, p.X, ClientSize.Height - p.Y)
     End Function
