@@ -247,8 +247,7 @@ Public Class InteropSubtitle
         End Get
         Set(ByVal value As String)
             ' Only the family changes; size and style are kept from the current font.
-            Dim oFontStyle As FontStyle = txtSubtitle.Font.Style
-            txtSubtitle.Font = New Drawing.Font(value, txtSubtitle.Font.Size, oFontStyle)
+            txtSubtitle.Font = New Drawing.Font(value, txtSubtitle.Font.Size, txtSubtitle.Font.Style)
         End Set
     End Property
 #End Region
@@ -259,11 +258,10 @@ Public Class InteropSubtitle
             Return txtSubtitle.Font.Size
         End Get
         Set(ByVal value As Single)
-            Dim oFontStyle As FontStyle = txtSubtitle.Font.Style
             ' The Font constructor throws for sizes such as 0, negative or NaN; the exception is
             ' swallowed and the previous font stays.
             Try
-                txtSubtitle.Font = New Drawing.Font(txtSubtitle.Font.Name, value, oFontStyle)
+                txtSubtitle.Font = New Drawing.Font(txtSubtitle.Font.Name, value, txtSubtitle.Font.Style)
             Catch ex As Exception
 
             End Try
