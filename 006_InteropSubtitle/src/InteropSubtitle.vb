@@ -571,7 +571,7 @@ Public Class InteropSubtitle
 
 #End Region
 
-#Region "Sub MakeVisible(), MakeInvisible, Clear()"
+#Region "Sub MakeVisible(), MakeInvisible()"
     Public Sub MakeVisible()
         mskGapToLast.Visible = True
         labelCPS.Visible = True
