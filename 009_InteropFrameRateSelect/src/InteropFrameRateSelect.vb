@@ -135,11 +135,11 @@ Partial Public Class InteropFrameRateSelect
 
     <Security.Permissions.SecurityPermission(Security.Permissions.SecurityAction.LinkDemand, flags:=Security.Permissions.SecurityPermissionFlag.UnmanagedCode)> _
     Protected Overrides Sub WndProc(ByRef m As System.Windows.Forms.Message)
-        ' Message 7 raises OnEnter directly. Message 528 raises it only when its WParam is exactly
+        ' Message 7 raises OnEnter directly. Message &H210 raises it only when its WParam is exactly
         ' &H201 or &H204 and focus is not already inside, so Enter does not fire twice.
         If (m.Msg = 7) Then
             MyBase.OnEnter(New System.EventArgs)
-        ElseIf m.Msg = 528 AndAlso (m.WParam.ToInt32 = &H201 OrElse m.WParam.ToInt32 = &H204) Then
+        ElseIf m.Msg = &H210 AndAlso (m.WParam.ToInt32 = &H201 OrElse m.WParam.ToInt32 = &H204) Then
             If Not Me.ContainsFocus Then
                 MyBase.OnEnter(New System.EventArgs)
             End If
