@@ -136,10 +136,10 @@ Public Class InteropQuickViewToolStrip
         End If
 
         If (m.Msg = &H210) Then ' WM_PARENTNOTIFY = 0x210
-            ' 513 is WM_LBUTTONDOWN (0x201) and &H204 is WM_RBUTTONDOWN, reported by a child
+            ' &H201 is WM_LBUTTONDOWN and &H204 is WM_RBUTTONDOWN, reported by a child
             ' window. If focus is already inside, the message is passed on and we return, so Enter
             ' is not raised twice.
-            If (m.WParam.ToInt32 = 513 OrElse (m.WParam.ToInt32 = &H204)) Then ' Win_Button_Down or Win_Button_Down_Right
+            If (m.WParam.ToInt32 = &H201 OrElse (m.WParam.ToInt32 = &H204)) Then ' Win_Button_Down or Win_Button_Down_Right
                 ' if we recieved these messages from here then the control may have stolen the focus
                 ' since the control is steeling the focus without firing a setfocus (at least in 2005 vers)
                 ' we'll make the setfocus call "manually "
