@@ -295,7 +295,7 @@ Partial Public Class InteropFrameRateSelect
     End Function
 
     '----------------------------------------------------------------------------------- 
-    ' Get the checked state of the selected menu
+    ' Get/Set the checked state of the menu item named mnuName
     '-----------------------------------------------------------------------------------    
     Public Property menuChecked(ByVal mnuName As String) As Boolean
         Get
