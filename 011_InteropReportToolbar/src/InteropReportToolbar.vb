@@ -51,8 +51,8 @@ Public Class InteropReportToolbar
 
 
     ''' <summary>
-    ''' Redeclared so Visible and Enabled are members of this class's own public interface. The same
-    ''' applies to Enabled.
+    ''' Redeclared so Visible is a member of this class's own public interface. The same applies to
+    ''' Enabled.
     ''' </summary>
     Public Shadows Property Visible() As Boolean
         Get
