@@ -350,8 +350,7 @@ Partial Public Class InteropToolStripControl
     Private Sub Update_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Update.Click
         ToolStripMain.Capture = False
         ' UpdateButtonClicked is raised only on OK. Cancel or closing the box raises nothing.
-        Dim MsgAnswer As MsgBoxResult = MsgBox(GetWebChangesFile() & vbCrLf & vbCrLf & "Do you want to update now?", vbInformation + vbOKCancel, "Update Spot")
-        If (MsgAnswer = MsgBoxResult.Ok) Then RaiseEvent UpdateButtonClicked()
+        If MsgBox(GetWebChangesFile() & vbCrLf & vbCrLf & "Do you want to update now?", vbInformation + vbOKCancel, "Update Spot") = MsgBoxResult.Ok Then RaiseEvent UpdateButtonClicked()
         
     End Sub
 
