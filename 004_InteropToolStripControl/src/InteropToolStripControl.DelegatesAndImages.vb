@@ -39,7 +39,7 @@ Partial Public Class InteropToolStripControl
 
     ''' <summary>
     ''' Downloads the change log, stores it as changes.txt in the temp folder, and returns its text.
-    ''' Each failure step shows a message box before returning.
+    ''' A failed connection, read or save shows a message box and returns an empty string.
     ''' </summary>
     Public Function GetWebChangesFile() As String
         Dim url As String = My.Settings.UpdateChangesUrl
@@ -66,7 +66,7 @@ Partial Public Class InteropToolStripControl
 
         ' Each read takes up to 8192 bytes (indices 0 to 8191).
         Dim chunk(8191) As Byte
-        Dim tempBuffer As Byte()
+        Dim changesBytes As Byte()
         toRead = chunk.Length
         readTotal = 0
 
@@ -86,7 +86,7 @@ Partial Public Class InteropToolStripControl
                     ' including one that calls this method again.
                     Application.DoEvents()
                 End While
-                tempBuffer = received.ToArray()
+                changesBytes = received.ToArray()
             End Using
         Catch ex As Exception
             changesStream.Close()
@@ -102,9 +102,9 @@ Partial Public Class InteropToolStripControl
             tempFile = Path.GetTempPath & "\changes.txt"
             ' FileMode.Create truncates any changes.txt left by an earlier call.
             toStream = New FileStream(tempFile, FileMode.Create, FileAccess.Write)
-            ' readTotal always equals tempBuffer.Length, because every byte counted was also
+            ' readTotal always equals changesBytes.Length, because every byte counted was also
             ' written to the MemoryStream.
-            toStream.Write(tempBuffer, 0, readTotal)
+            toStream.Write(changesBytes, 0, readTotal)
             changesStream.Close()
             toStream.Close()
         Catch ex As Exception
