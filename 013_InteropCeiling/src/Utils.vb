@@ -193,8 +193,7 @@ Module Utils
             If szTime.Length < 8 Then
                 Return ""
             Else
-                szTime = Replace(szTime, ":", "")
-                Return szTime
+                Return Replace(szTime, ":", "")
             End If
         Else
             Return ""
@@ -280,8 +279,7 @@ Module Utils
         stringIn = Replace(stringIn, " ", "|")
         stringIn = Replace(stringIn, vbTab, "|")
         Dim aStringSplit() As String = Split(stringIn, "|")
-        aStringSplit = RemoveEmptyArrayElements(aStringSplit)
-        Return aStringSplit
+        Return RemoveEmptyArrayElements(aStringSplit)
     End Function
 
     Function IsAllItalic(ByVal SomeString As String) As Boolean
