@@ -282,16 +282,16 @@ Module Utils
         Return RemoveEmptyArrayElements(aStringSplit)
     End Function
 
-    Function IsAllItalic(ByVal SomeString As String) As Boolean
+    Function IsAllItalic(ByVal szText As String) As Boolean
         Dim breakPoint As Integer
         Dim firstItalic As Integer
         Dim Lastitalic As Integer
 
         ' Only the first "<", the first ">" and the first CRLF are found. Null or untagged text
         ' gives False.
-        firstItalic = InStr(SomeString, "<")
-        Lastitalic = InStr(SomeString, ">")
-        breakPoint = InStr(SomeString, vbCrLf)
+        firstItalic = InStr(szText, "<")
+        Lastitalic = InStr(szText, ">")
+        breakPoint = InStr(szText, vbCrLf)
 
         If firstItalic = 0 And Lastitalic = 0 Then
             Return False
@@ -301,7 +301,7 @@ Module Utils
 
             If breakPoint = 0 Then
                 ' Not multiline, but there is italic
-                If Left(SomeString, 1) = "<" And Right(SomeString, 1) = ">" Then
+                If Left(szText, 1) = "<" And Right(szText, 1) = ">" Then
                     Return True
                 Else
                     Return False
@@ -310,12 +310,12 @@ Module Utils
 
             Else
                 ' Multiline with italic
-                If Left(SomeString, 1) = "<" And Right(SomeString, 1) = ">" Then
+                If Left(szText, 1) = "<" And Right(szText, 1) = ">" Then
                     ' breakPoint is the CR, so breakPoint - 1 is the last character of line one
                     ' and breakPoint + 2 skips CR and LF to the first character of line two. Only
                     ' the first line break is checked. Example: "<Hi>" & vbCrLf & "<Yo>" gives
                     ' True.
-                    If Mid(SomeString, breakPoint - 1, 1) = ">" And Mid(SomeString, breakPoint + 2, 1) = "<" Then
+                    If Mid(szText, breakPoint - 1, 1) = ">" And Mid(szText, breakPoint + 2, 1) = "<" Then
                         Return True
                     Else
                         Return False
@@ -330,14 +330,14 @@ Module Utils
 
             If breakPoint = 0 Then
                 ' Not multiline, but there is only a beginning italic tag
-                If Left(SomeString, 1) = "<" Then
+                If Left(szText, 1) = "<" Then
                     Return True
                 Else
                     Return False
                 End If
             Else
                 ' Multiline with only a starting italic tag
-                If Left(SomeString, 1) = "<" And Mid(SomeString, breakPoint + 2, 1) = "<" Then
+                If Left(szText, 1) = "<" And Mid(szText, breakPoint + 2, 1) = "<" Then
                     Return True
                 Else
                     Return False
