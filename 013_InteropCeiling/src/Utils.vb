@@ -767,7 +767,7 @@ Module Utils
 
     Sub DeleteWord(ByVal tb As TextBox, ByVal CurPos As Integer)
         'Delete word if <ctrl>+BACKSPACE is pressed
-        'that is, delete all characters to the left of the cursor until you reach
+        'that is, delete all characters to the right of the cursor until you reach
         'a space, return, period, comma, semi-colon, colon, exclamation point, or question mark
 
         If CurPos >= tb.Text.Length Then Exit Sub
@@ -810,7 +810,7 @@ Module Utils
 
     Sub DeleteWord(ByVal tb As RichTextBox, ByVal CurPos As Integer)
         'Delete word if <ctrl>+BACKSPACE is pressed
-        'that is, delete all characters to the left of the cursor until you reach
+        'that is, delete all characters to the right of the cursor until you reach
         'a space, return, period, comma, semi-colon, colon, exclamation point, or question mark
 
         If CurPos >= tb.Text.Length Then Exit Sub
