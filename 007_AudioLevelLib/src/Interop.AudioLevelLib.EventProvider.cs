@@ -12,7 +12,7 @@ namespace AudioLevelLib
 
         private void Init()
         {
-            // Get the connection point container from the _IAudioEvents connection point.
+            // Get the _IAudioEvents connection point from the connection point container.
             System.Guid tmpIID = new System.Guid(new byte[] {0x7b, 0x33, 0xed, 0x74, 0x43, 0x45, 0xe9, 0x41, 0x87, 0xf9, 0x52, 0xf6, 0xd3, 0x81, 0x23, 0xc7});
             this.m_ConnectionPointContainer.FindConnectionPoint(ref tmpIID, out this.m_ConnectionPoint);
             // Create the sink helper array
