@@ -2165,8 +2165,6 @@ Public Class InteropBitmapRender
         Dim glyphY As Integer
         Dim rowTop, glyphYOffset As Single
         Dim boolIsItalic As Boolean
-        Dim tmpValue As String
-        Dim newPosChar As String
         Dim curPos As Single
         Dim blurMatrix As Bitmaps.Matrix
         Dim borderAlpha As Integer = 245
@@ -2321,7 +2319,6 @@ Public Class InteropBitmapRender
             rectVector(r) = rectBox
 
             boolIsItalic = False
-            tmpValue = ""
             curPos = 0
 
             If (m_borderSize > 0) Then
@@ -2408,16 +2405,13 @@ Public Class InteropBitmapRender
             curPosX = curPosX + m_xOffset3D
 
             boolIsItalic = False
-            newPosChar = ""
             curPos = 0
 
             fontBrush.Color = m_fontColor
-            Dim szTextSubstring As SizeF = MeasureString(newPosChar, outputGraphic, currentFont)
             Dim charFormat As StringFormat = System.Drawing.StringFormat.GenericTypographic
             charFormat.LineAlignment = StringAlignment.Near
             charFormat.Alignment = StringAlignment.Far
             charFormat.FormatFlags = System.Drawing.StringFormatFlags.DirectionRightToLeft Or System.Drawing.StringFormatFlags.FitBlackBox Or System.Drawing.StringFormatFlags.NoClip
-            Dim newPath = New GraphicsPath
 
             outputGraphic.PixelOffsetMode = m_pixelOffsetMode
             outputGraphic.SmoothingMode = m_smoothingMode
