@@ -855,7 +855,6 @@ Public Class InteropBitmapRender
                           Optional ByVal rowNumber As Integer = 0, _
                           Optional ByVal ColorString As String = "00000000000", _
                           Optional ByVal AlignmentString As String = "00000000000")
-        Dim bgColor As Color
         Dim baselineY As Single
         Dim ceilingY As Single
         Dim imgWidth As Integer
@@ -972,8 +971,7 @@ Public Class InteropBitmapRender
         ' origin.
         leading = lineSpacing - (lFontAscent + descentProportional)
         '=============================================================
-        bgColor = Color.FromArgb(0, 255, 255, 255)  'transparent
-        outputGraphic.Clear(bgColor)
+        outputGraphic.Clear(Color.Transparent)
 
 
         ' In 8-bit mode the image is flooded with exact magenta, which SaveBitmap keys to
@@ -1606,7 +1604,6 @@ Public Class InteropBitmapRender
     ''' can key magenta in 8-bit mode.
     ''' </summary>
     Public Sub CreateBlankBitmap()
-        Dim bgColor As Color
         Dim imgWidth As Integer
         Dim imgHeight As Integer
 
@@ -1615,9 +1612,7 @@ Public Class InteropBitmapRender
         m_BlankBitmap = New Bitmap(imgWidth, imgHeight, System.Drawing.Imaging.PixelFormat.Format32bppArgb)
         Dim outputGraphic As Graphics = System.Drawing.Graphics.FromImage(m_BlankBitmap)
 
-        bgColor = Color.FromArgb(0, 255, 255, 255)  'transparent
-
-        outputGraphic.Clear(bgColor)
+        outputGraphic.Clear(Color.Transparent)
         If m_bitDepth = 8 Then
             Dim brushPink As SolidBrush = New SolidBrush(Color.Magenta)
             outputGraphic.FillRectangle(brushPink, New Rectangle(0, 0, imgWidth, imgHeight))
@@ -1638,7 +1633,6 @@ Public Class InteropBitmapRender
                                          Optional ByVal IsItalic As Boolean = False, _
                                          Optional ByVal rowNumber As Integer = 0, _
                                          Optional ByVal ColorString As String = "00000000000")
-        Dim bgColor As Color
         Dim baselineY As Integer
         Dim ceilingY As Integer
         Dim imgWidth As Integer
@@ -1712,8 +1706,7 @@ Public Class InteropBitmapRender
         descentProportional = GetPixelsFromDesignUnits(currentFont.FontFamily.GetCellDescent(currentFont.Style), currentFont, outputGraphic.DpiY)
         leading = lineSpacing - (lFontAscent + descentProportional)
         '=============================================================
-        bgColor = Color.FromArgb(0, 255, 255, 255)  'transparent
-        outputGraphic.Clear(bgColor)
+        outputGraphic.Clear(Color.Transparent)
 
 
         If m_bitDepth = 8 Then
@@ -2136,7 +2129,6 @@ Public Class InteropBitmapRender
                                      Optional ByRef outputHeight As Integer = Nothing, _
                                      Optional ByVal IsItalic As Boolean = False, _
                                      Optional ByVal rowNumber As Integer = 0)
-        Dim bgColor As Color
         Dim baselineY As Integer
         Dim ceilingY As Integer
         Dim imgWidth As Integer
@@ -2202,8 +2194,7 @@ Public Class InteropBitmapRender
         descentProportional = GetPixelsFromDesignUnits(currentFont.FontFamily.GetCellDescent(currentFont.Style), currentFont, outputGraphic.DpiY)
         leading = lineSpacing - (lFontAscent + descentProportional)
         '=============================================================
-        bgColor = Color.FromArgb(0, 255, 255, 255)  'transparent
-        outputGraphic.Clear(bgColor)
+        outputGraphic.Clear(Color.Transparent)
 
 
         If m_bitDepth = 8 Then
