@@ -883,7 +883,6 @@ Public Class InteropBitmapRender
         Dim boolIsUnderline As Boolean
         Dim boolKaraoke As Boolean
         Dim curPos As Single
-        Dim curPosDelta As Single
         Dim outputGraphic As Graphics
         Dim rectBorderMargin As Rectangle
         Dim curPosX As Integer
@@ -1311,12 +1310,9 @@ Public Class InteropBitmapRender
 
                     ' Determine horizontal size of char string, add to horiz offset
                     szText = MeasureString(imageText, outputGraphic, currentFont)
-                    curPosDelta = szText.Width
-
-                    curPos += curPosDelta + m_spacing
+                    curPos += szText.Width + m_spacing
                 Next
 
-                curPosDelta = 0.0
                 curPos = 0.0
 
             End If
@@ -1559,8 +1555,7 @@ Public Class InteropBitmapRender
 
 
                 szText = MeasureString(fillText, outputGraphic, currentFont)
-                curPosDelta = szText.Width
-                curPos += curPosDelta + m_spacing
+                curPos += szText.Width + m_spacing
 
             Next
         Next
@@ -1656,7 +1651,6 @@ Public Class InteropBitmapRender
         Dim isHalfBold As Boolean
         Dim boolIsItalic As Boolean
         Dim curPos As Single
-        Dim curPosDelta As Single
         Dim outputGraphic As Graphics
         Dim rectBorderMargin As Rectangle
         Dim curPosX As Integer
@@ -1920,12 +1914,9 @@ Public Class InteropBitmapRender
 
                     ' Determine horizontal size of char string, add to horiz offset
                     szText = MeasureString(imageText, outputGraphic, currentFont)
-                    curPosDelta = szText.Width
-
-                    curPos += curPosDelta + m_spacing
+                    curPos += szText.Width + m_spacing
                 Next
 
-                curPosDelta = 0.0
                 curPos = 0.0
             End If
 
@@ -2088,8 +2079,7 @@ Public Class InteropBitmapRender
                 newPath.Dispose()
 
                 szText = MeasureString(fillText, outputGraphic, currentFont)
-                curPosDelta = szText.Width
-                curPos += curPosDelta + m_spacing
+                curPos += szText.Width + m_spacing
 
             Next
 
