@@ -877,7 +877,7 @@ Public Class InteropBitmapRender
         Dim rectBox As Rectangle
         Dim rectVector() As Rectangle
         Dim c, r As Integer
-        Dim szText As SizeF
+        Dim textSize As SizeF
         Dim isHalfBold As Boolean
         Dim boolIsItalic As Boolean
         Dim boolIsUnderline As Boolean
@@ -986,53 +986,53 @@ Public Class InteropBitmapRender
         outputGraphic.InterpolationMode = InterpolationMode.HighQualityBilinear
         outputGraphic.CompositingQuality = m_compositingQuality
 
-        Dim myLineStringsArray() As String
+        Dim lines() As String
 
         ' Lines split only on CR LF, so a lone LF stays inside a line. Empty text still gives one
         ' empty line, so rectVector always has at least one entry.
-        myLineStringsArray = Split(m_subtitleText, vbNewLine)
+        lines = Split(m_subtitleText, vbNewLine)
 
-        ReDim rectVector(myLineStringsArray.Length - 1)
+        ReDim rectVector(lines.Length - 1)
         curLogicalWidth = 0
         blockPosX = 0
         ' Block alignment: centre the widest line, all lines start at the same x
         If m_alignment = 3 Then
-            For c = 0 To myLineStringsArray.Length - 1
-                Dim myLineStringArray() As Char
-                myLineStringArray = myLineStringsArray(c).ToCharArray()
-                szText = Me.GetStringSizeF(myLineStringArray, outputGraphic, currentFont, italicFont, baseFont)
+            For c = 0 To lines.Length - 1
+                Dim lineChars() As Char
+                lineChars = lines(c).ToCharArray()
+                textSize = Me.GetStringSizeF(lineChars, outputGraphic, currentFont, italicFont, baseFont)
 
                 ' CharacterSpacing is added once per gap: n characters, markup included, give n-1
                 ' gaps. Example: 10 characters at spacing 2 add 18.
-                szText.Width += (myLineStringArray.Length * m_spacing) - m_spacing
+                textSize.Width += (lineChars.Length * m_spacing) - m_spacing
 
-                If (szText.Width > curLogicalWidth) Then
-                    curLogicalWidth = szText.Width
+                If (textSize.Width > curLogicalWidth) Then
+                    curLogicalWidth = textSize.Width
                     blockPosX = CInt((imgWidth - curLogicalWidth) / 2)
                 End If
             Next
         End If
 
-        Dim firstEmptyLine As Integer = StringArrayFirstEmptyLine(myLineStringsArray)
-        Dim lastEmptyLine As Integer = StringArrayLastEmptyLine(myLineStringsArray)
+        Dim firstEmptyLine As Integer = StringArrayFirstEmptyLine(lines)
+        Dim lastEmptyLine As Integer = StringArrayLastEmptyLine(lines)
         boolKaraoke = False
-        szText = System.Drawing.Size.Empty
+        textSize = System.Drawing.Size.Empty
         Dim userAlignment As Integer = m_alignment
 
         ' Pass 1: borders, shadows and boxes
-        For r = 0 To myLineStringsArray.Length - 1
-            Dim myLineStringArray() As Char
-            myLineStringArray = myLineStringsArray(r).ToCharArray()
+        For r = 0 To lines.Length - 1
+            Dim lineChars() As Char
+            lineChars = lines(r).ToCharArray()
             ' Braces are left out of the measured width only. The drawing loops still treat them
             ' as ordinary characters.
-            If myLineStringsArray(r).Contains("{") Or myLineStringsArray(r).Contains("}") Then
-                szText = Me.GetStringSizeF(myLineStringsArray(r).Replace("{", "").Replace("}", "").ToCharArray(), outputGraphic, currentFont, italicFont, baseFont)
+            If lines(r).Contains("{") Or lines(r).Contains("}") Then
+                textSize = Me.GetStringSizeF(lines(r).Replace("{", "").Replace("}", "").ToCharArray(), outputGraphic, currentFont, italicFont, baseFont)
 
             Else
-                szText = Me.GetStringSizeF(myLineStringArray, outputGraphic, currentFont, italicFont, baseFont)
+                textSize = Me.GetStringSizeF(lineChars, outputGraphic, currentFont, italicFont, baseFont)
             End If
 
-            szText.Width += (myLineStringArray.Length * m_spacing) - m_spacing
+            textSize.Width += (lineChars.Length * m_spacing) - m_spacing
             Dim firstRowAtCeiling As Boolean = False
             Dim slotHeight As Integer
             Dim freeSlots As Integer
@@ -1042,29 +1042,29 @@ Public Class InteropBitmapRender
             ' fits in MAX_LINES slots, and the first row is pinned to the ceiling. Example: 3
             ' lines at rowNumber 9 gives 12 > 10, so rowNumber becomes 8. rowNumber is ByVal, so
             ' pass 2 sees the clamped value.
-            If rowNumber + myLineStringsArray.Length > 10 Then
-                rowNumber = MAX_LINES - myLineStringsArray.Length
+            If rowNumber + lines.Length > 10 Then
+                rowNumber = MAX_LINES - lines.Length
                 firstRowAtCeiling = True
             End If
 
             ' Free slots are 11 minus the line count, never below 1. This keeps the division below
             ' away from zero and negative values.
-            freeSlots = MAX_LINES - myLineStringsArray.Length
+            freeSlots = MAX_LINES - lines.Length
             If (freeSlots <= 0) Then
                 freeSlots = 1
             End If
             ' Step in pixels per unit of rowNumber. Example: baselineY 518.4, ceilingY 57.6, two
             ' lines, lFontEm 42.67, RowSpacing 2 gives (460.8 - 83.33) / 9 = 41.94. Stored in an
             ' Integer, that becomes 42.
-            slotHeight = ((baselineY - ceilingY - (myLineStringsArray.Length * lFontEm - m_rowSpacing)) / freeSlots)
+            slotHeight = ((baselineY - ceilingY - (lines.Length * lFontEm - m_rowSpacing)) / freeSlots)
 
             ' With more than 8 lines, rows before the first empty line stack down from the ceiling
             ' and rows after the last empty line stack up from the baseline. Rows from the first
             ' to the last empty line keep the previous row's rowTop, because rowTop lives outside
             ' the loop.
-            If myLineStringsArray.Length > 8 Then
+            If lines.Length > 8 Then
                 If firstEmptyLine = -1 Or (lastEmptyLine > -1 And r > lastEmptyLine) Then
-                    rowTop = baselineY - lFontEm * myLineStringsArray.Length + lFontEm * r - rowNumber * slotHeight + m_rowSpacing
+                    rowTop = baselineY - lFontEm * lines.Length + lFontEm * r - rowNumber * slotHeight + m_rowSpacing
                 ElseIf r < firstEmptyLine Then
                     rowTop = ceilingY + (lFontEm * r) + IIf(Not (r = 0), m_rowSpacing, 0)
                 End If
@@ -1074,7 +1074,7 @@ Public Class InteropBitmapRender
                 ' slotHeight. Example (2 lines, rowNumber 0, RowSpacing 2, em 42.67, baselineY
                 ' 518.4): row 0 at 435.07, row 1 at 475.73. Here the spacing term is added, which
                 ' moves each row down by RowSpacing for every row below it.
-                rowTop = baselineY - lFontEm * myLineStringsArray.Length + lFontEm * r - rowNumber * slotHeight + m_rowSpacing * ((myLineStringsArray.Length - 1) - r)
+                rowTop = baselineY - lFontEm * lines.Length + lFontEm * r - rowNumber * slotHeight + m_rowSpacing * ((lines.Length - 1) - r)
 
             End If
 
@@ -1109,9 +1109,9 @@ Public Class InteropBitmapRender
             If (m_alignment = 0) Then
                 curPosX = leftMarginX
             ElseIf (m_alignment = 2) Then
-                curPosX = (imgWidth - szText.Width) / 2
+                curPosX = (imgWidth - textSize.Width) / 2
             ElseIf (m_alignment = 1) Then
-                curPosX = imgWidth - rightMarginX - szText.Width
+                curPosX = imgWidth - rightMarginX - textSize.Width
             ElseIf m_alignment = 3 Then
                 curPosX = blockPosX
             End If
@@ -1141,7 +1141,7 @@ Public Class InteropBitmapRender
                 ' In this method the box is lowered by half of glyphYOffset.
                 ' DrawBitmapBorderAndShadow and DrawBitmapRightToLeft use rowTop alone.
                 rectBox.Y = CInt(rowTop) - m_boxPadTop + glyphYOffset / 2
-                rectBox.Width = CInt(szText.Width) + m_boxPadLeft + m_boxPadRight + (m_borderSize * 2)
+                rectBox.Width = CInt(textSize.Width) + m_boxPadLeft + m_boxPadRight + (m_borderSize * 2)
                 rectBox.Height = CInt(lFontEm) + m_boxPadTop + m_boxPadBottom
 
             ElseIf (m_boxType > 131) Then
@@ -1161,7 +1161,7 @@ Public Class InteropBitmapRender
             ' Boxes are filled only for types above 128, and only when the line has width beyond
             ' its spacing gaps. An empty line therefore gets no box.
             If (m_boxType > 128) And Not m_borderBlurDepth AndAlso _
-             (szText.Width - ((myLineStringArray.Length * m_spacing) - m_spacing)) > 0 Then
+             (textSize.Width - ((lineChars.Length * m_spacing) - m_spacing)) > 0 Then
                 outputGraphic.FillRectangle(brushBox, rectBox)
             End If
 
@@ -1181,60 +1181,60 @@ Public Class InteropBitmapRender
                 Dim charStartPos As Integer
 
 
-                For charStartPos = 0 To myLineStringsArray(r).Length - 1
+                For charStartPos = 0 To lines(r).Length - 1
                     ' '<' and '>' switch italic on and off and each draws as a space. That is why
                     ' GetStringSizeF measures them as a space.
-                    If (myLineStringArray(charStartPos) = "<") Then
+                    If (lineChars(charStartPos) = "<") Then
                         boolIsItalic = True
                         imageText = " "
                         currentFont = italicFont
                         If (italicExists) Then
                             charStyle = FontStyle.Italic
                         End If
-                    ElseIf (myLineStringArray(charStartPos) = ">") Then
+                    ElseIf (lineChars(charStartPos) = ">") Then
                         boolIsItalic = False
                         imageText = " "
                         currentFont = baseFont
                         If (regularExists) Then
                             charStyle = FontStyle.Regular
                         End If
-                    ElseIf (myLineStringArray(charStartPos) = m_boldCharLeft) Then
+                    ElseIf (lineChars(charStartPos) = m_boldCharLeft) Then
                         isHalfBold = True
                         imageText = ""
                         currentFont = boldFont
                         If (boldExists) Then
                             charStyle = FontStyle.Bold
                         End If
-                    ElseIf (myLineStringArray(charStartPos) = m_boldCharRight) Then
+                    ElseIf (lineChars(charStartPos) = m_boldCharRight) Then
                         isHalfBold = False
                         imageText = ""
                         currentFont = baseFont
                         If (regularExists) Then
                             charStyle = FontStyle.Regular
                         End If
-                    ElseIf (myLineStringArray(charStartPos) = m_karaokeCharLeft) Then
+                    ElseIf (lineChars(charStartPos) = m_karaokeCharLeft) Then
                         fontBrush.Color = m_karaokeColor
                         imageText = ""
-                    ElseIf (myLineStringArray(charStartPos) = m_karaokeCharRight) Then
+                    ElseIf (lineChars(charStartPos) = m_karaokeCharRight) Then
                         fontBrush.Color = m_fontColor
                         imageText = ""
-                    ElseIf (myLineStringArray(charStartPos) = ChrW(1)) Then
+                    ElseIf (lineChars(charStartPos) = ChrW(1)) Then
                         imageText = ""
-                    ElseIf (myLineStringArray(charStartPos) = ChrW(2)) Then
+                    ElseIf (lineChars(charStartPos) = ChrW(2)) Then
                         imageText = ""
-                    ElseIf (myLineStringArray(charStartPos) = ChrW(3)) Then
+                    ElseIf (lineChars(charStartPos) = ChrW(3)) Then
                         imageText = ""
-                    ElseIf (myLineStringArray(charStartPos) = ChrW(4)) Then
+                    ElseIf (lineChars(charStartPos) = ChrW(4)) Then
                         imageText = ""
-                    ElseIf (myLineStringArray(charStartPos) = ChrW(5)) Then
+                    ElseIf (lineChars(charStartPos) = ChrW(5)) Then
                         imageText = ""
-                    ElseIf (myLineStringArray(charStartPos) = ChrW(6)) Then
+                    ElseIf (lineChars(charStartPos) = ChrW(6)) Then
                         imageText = ""
-                    ElseIf (myLineStringArray(charStartPos) = ChrW(7)) Then
+                    ElseIf (lineChars(charStartPos) = ChrW(7)) Then
                         imageText = ""
                     Else
                         ' Single text point
-                        imageText = myLineStringArray(charStartPos)
+                        imageText = lineChars(charStartPos)
                     End If
 
                     ' The effective style comes from the markup state, limited to the styles the
@@ -1309,8 +1309,8 @@ Public Class InteropBitmapRender
                     outlinePaths.Dispose()
 
                     ' Determine horizontal size of char string, add to horiz offset
-                    szText = MeasureString(imageText, outputGraphic, currentFont)
-                    curPos += szText.Width + m_spacing
+                    textSize = MeasureString(imageText, outputGraphic, currentFont)
+                    curPos += textSize.Width + m_spacing
                 Next
 
                 curPos = 0.0
@@ -1333,42 +1333,42 @@ Public Class InteropBitmapRender
         End If
 
         ' Pass 2: the characters themselves
-        For r = 0 To myLineStringsArray.Length - 1
-            Dim myLineStringArray() As Char
-            myLineStringArray = myLineStringsArray(r).ToCharArray()
-            If myLineStringsArray(r).Contains("{") Or myLineStringsArray(r).Contains("}") Then
-                szText = Me.GetStringSizeF(myLineStringsArray(r).Replace("{", "").Replace("}", "").ToCharArray(), outputGraphic, currentFont, italicFont, baseFont)
+        For r = 0 To lines.Length - 1
+            Dim lineChars() As Char
+            lineChars = lines(r).ToCharArray()
+            If lines(r).Contains("{") Or lines(r).Contains("}") Then
+                textSize = Me.GetStringSizeF(lines(r).Replace("{", "").Replace("}", "").ToCharArray(), outputGraphic, currentFont, italicFont, baseFont)
 
             Else
-                szText = Me.GetStringSizeF(myLineStringArray, outputGraphic, currentFont, italicFont, baseFont)
+                textSize = Me.GetStringSizeF(lineChars, outputGraphic, currentFont, italicFont, baseFont)
             End If
 
-            szText.Width += (myLineStringArray.Length * m_spacing) - m_spacing
+            textSize.Width += (lineChars.Length * m_spacing) - m_spacing
             Dim firstRowAtCeiling As Boolean = False
             Dim slotHeight As Integer
             Dim freeSlots As Integer
 
 
-            If rowNumber + myLineStringsArray.Length > 10 Then
-                rowNumber = MAX_LINES - myLineStringsArray.Length
+            If rowNumber + lines.Length > 10 Then
+                rowNumber = MAX_LINES - lines.Length
                 firstRowAtCeiling = True
             End If
 
-            freeSlots = MAX_LINES - myLineStringsArray.Length
+            freeSlots = MAX_LINES - lines.Length
             If (freeSlots <= 0) Then
                 freeSlots = 1
             End If
-            slotHeight = ((baselineY - ceilingY - (myLineStringsArray.Length * lFontEm - m_rowSpacing)) / freeSlots)
+            slotHeight = ((baselineY - ceilingY - (lines.Length * lFontEm - m_rowSpacing)) / freeSlots)
 
-            If myLineStringsArray.Length > 8 Then
+            If lines.Length > 8 Then
                 If firstEmptyLine = -1 Or (lastEmptyLine > -1 And r > lastEmptyLine) Then
-                    rowTop = baselineY - lFontEm * myLineStringsArray.Length + lFontEm * r - rowNumber * slotHeight + m_rowSpacing
+                    rowTop = baselineY - lFontEm * lines.Length + lFontEm * r - rowNumber * slotHeight + m_rowSpacing
                 ElseIf r < firstEmptyLine Then
                     rowTop = ceilingY + (lFontEm * r) + IIf(Not (r = 0), m_rowSpacing, 0)
                 End If
 
             Else
-                rowTop = baselineY - lFontEm * myLineStringsArray.Length + lFontEm * r - rowNumber * slotHeight + m_rowSpacing * ((myLineStringsArray.Length - 1) - r)
+                rowTop = baselineY - lFontEm * lines.Length + lFontEm * r - rowNumber * slotHeight + m_rowSpacing * ((lines.Length - 1) - r)
 
             End If
 
@@ -1391,9 +1391,9 @@ Public Class InteropBitmapRender
             If (m_alignment = 0) Then
                 curPosX = leftMarginX
             ElseIf (m_alignment = 2) Then
-                curPosX = (imgWidth - szText.Width) / 2
+                curPosX = (imgWidth - textSize.Width) / 2
             ElseIf (m_alignment = 1) Then
-                curPosX = imgWidth - rightMarginX - szText.Width
+                curPosX = imgWidth - rightMarginX - textSize.Width
             ElseIf m_alignment = 3 Then
                 curPosX = blockPosX
             End If
@@ -1422,8 +1422,8 @@ Public Class InteropBitmapRender
             End Select
 
             Dim charPos As Integer
-            For charPos = 0 To myLineStringsArray(r).Length - 1
-                If (myLineStringArray(charPos) = "<") Then
+            For charPos = 0 To lines(r).Length - 1
+                If (lineChars(charPos) = "<") Then
                     boolIsItalic = True
                     fillText = " "
                     currentFont = italicFont
@@ -1433,7 +1433,7 @@ Public Class InteropBitmapRender
                         charStyle = charStyle Or FontStyle.Italic
                     End If
 
-                ElseIf (myLineStringArray(charPos) = ">") Then
+                ElseIf (lineChars(charPos) = ">") Then
                     boolIsItalic = False
                     fillText = " "
                     currentFont = baseFont
@@ -1441,7 +1441,7 @@ Public Class InteropBitmapRender
                         charStyle = FontStyle.Regular
                     End If
 
-                ElseIf (myLineStringArray(charPos) = m_boldCharLeft) Then
+                ElseIf (lineChars(charPos) = m_boldCharLeft) Then
                     isHalfBold = True
                     fillText = ""
                     currentFont = boldFont
@@ -1449,7 +1449,7 @@ Public Class InteropBitmapRender
                         charStyle = charStyle Or FontStyle.Bold
                     End If
 
-                ElseIf (myLineStringArray(charPos) = m_boldCharRight) Then
+                ElseIf (lineChars(charPos) = m_boldCharRight) Then
                     isHalfBold = False
                     fillText = ""
                     currentFont = baseFont
@@ -1457,42 +1457,42 @@ Public Class InteropBitmapRender
                         charStyle = FontStyle.Regular
                     End If
 
-                ElseIf (myLineStringArray(charPos) = m_karaokeCharLeft) Then
+                ElseIf (lineChars(charPos) = m_karaokeCharLeft) Then
                     ' boolKaraoke is reset only once per call. An opening karaoke marker with no
                     ' closing one colours the following lines as well.
                     fontBrush.Color = m_karaokeColor
                     boolKaraoke = True
                     fillText = ""
 
-                ElseIf (myLineStringArray(charPos) = m_karaokeCharRight) Then
+                ElseIf (lineChars(charPos) = m_karaokeCharRight) Then
                     fontBrush.Color = m_fontColor
                     boolKaraoke = False
                     fillText = ""
 
-                ElseIf (myLineStringArray(charPos) = ChrW(1)) Then 'RED
+                ElseIf (lineChars(charPos) = ChrW(1)) Then 'RED
                     fillText = ""
                     fontBrush.Color = Color.Red
-                ElseIf (myLineStringArray(charPos) = ChrW(2)) Then 'GRN
+                ElseIf (lineChars(charPos) = ChrW(2)) Then 'GRN
                     fillText = ""
                     fontBrush.Color = Color.Green
-                ElseIf (myLineStringArray(charPos) = ChrW(3)) Then 'YEL
+                ElseIf (lineChars(charPos) = ChrW(3)) Then 'YEL
                     fillText = ""
                     fontBrush.Color = Color.Yellow
-                ElseIf (myLineStringArray(charPos) = ChrW(4)) Then 'BLU
+                ElseIf (lineChars(charPos) = ChrW(4)) Then 'BLU
                     fillText = ""
                     fontBrush.Color = Color.Blue
-                ElseIf (myLineStringArray(charPos) = ChrW(5)) Then 'MAG
+                ElseIf (lineChars(charPos) = ChrW(5)) Then 'MAG
                     fillText = ""
                     fontBrush.Color = Color.Magenta
-                ElseIf (myLineStringArray(charPos) = ChrW(6)) Then 'CYA
+                ElseIf (lineChars(charPos) = ChrW(6)) Then 'CYA
                     fillText = ""
                     fontBrush.Color = Color.Cyan
-                ElseIf (myLineStringArray(charPos) = ChrW(7)) Then 'WHI
+                ElseIf (lineChars(charPos) = ChrW(7)) Then 'WHI
                     fillText = ""
                     fontBrush.Color = m_fontColor
                 Else
                     ' Single text point
-                    fillText = myLineStringArray(charPos)
+                    fillText = lineChars(charPos)
                 End If
 
                 ' While karaoke is on, its colour wins over the colour codes and over ColorString.
@@ -1554,8 +1554,8 @@ Public Class InteropBitmapRender
                 newPath.Dispose()
 
 
-                szText = MeasureString(fillText, outputGraphic, currentFont)
-                curPos += szText.Width + m_spacing
+                textSize = MeasureString(fillText, outputGraphic, currentFont)
+                curPos += textSize.Width + m_spacing
 
             Next
         Next
@@ -1647,7 +1647,7 @@ Public Class InteropBitmapRender
         Dim rectBox As Rectangle
         Dim rectVector() As Rectangle
         Dim c, r, charPos As Integer
-        Dim szText As SizeF
+        Dim textSize As SizeF
         Dim isHalfBold As Boolean
         Dim boolIsItalic As Boolean
         Dim curPos As Single
@@ -1713,49 +1713,49 @@ Public Class InteropBitmapRender
         outputGraphic.InterpolationMode = InterpolationMode.HighQualityBicubic
         outputGraphic.CompositingQuality = CompositingQuality.HighQuality
 
-        Dim myLineStringsArray() As String
+        Dim lines() As String
 
-        myLineStringsArray = Split(m_subtitleText, vbNewLine)
+        lines = Split(m_subtitleText, vbNewLine)
 
-        ReDim rectVector(myLineStringsArray.Length - 1)
+        ReDim rectVector(lines.Length - 1)
         curLogicalWidth = 0
         blockPosX = 0
         If m_alignment = 3 Then
-            For c = 0 To myLineStringsArray.Length - 1
-                Dim myLineStringArray() As Char
-                myLineStringArray = myLineStringsArray(c).ToCharArray()
-                szText = Me.GetStringSizeF(myLineStringArray, outputGraphic, currentFont, italicFont, baseFont)
+            For c = 0 To lines.Length - 1
+                Dim lineChars() As Char
+                lineChars = lines(c).ToCharArray()
+                textSize = Me.GetStringSizeF(lineChars, outputGraphic, currentFont, italicFont, baseFont)
 
-                szText.Width += (myLineStringArray.Length * m_spacing) - m_spacing
+                textSize.Width += (lineChars.Length * m_spacing) - m_spacing
 
-                If (szText.Width > curLogicalWidth) Then
-                    curLogicalWidth = szText.Width
+                If (textSize.Width > curLogicalWidth) Then
+                    curLogicalWidth = textSize.Width
                     blockPosX = CInt((imgWidth - curLogicalWidth) / 2)
                 End If
             Next
         End If
 
         ' Pass 1: borders, shadows and boxes
-        For r = 0 To myLineStringsArray.Length - 1
-            Dim myLineStringArray() As Char
-            myLineStringArray = myLineStringsArray(r).ToCharArray()
-            szText = Me.GetStringSizeF(myLineStringArray, outputGraphic, currentFont, italicFont, baseFont)
-            szText.Width += (myLineStringArray.Length * m_spacing) - m_spacing
+        For r = 0 To lines.Length - 1
+            Dim lineChars() As Char
+            lineChars = lines(r).ToCharArray()
+            textSize = Me.GetStringSizeF(lineChars, outputGraphic, currentFont, italicFont, baseFont)
+            textSize.Width += (lineChars.Length * m_spacing) - m_spacing
             Dim firstRowAtCeiling As Boolean = False
             Dim slotHeight As Integer
             Dim freeSlots As Integer
-            If rowNumber + myLineStringsArray.Length > 10 Then
-                rowNumber = MAX_LINES - myLineStringsArray.Length
+            If rowNumber + lines.Length > 10 Then
+                rowNumber = MAX_LINES - lines.Length
                 firstRowAtCeiling = True
             End If
-            freeSlots = MAX_LINES - myLineStringsArray.Length
+            freeSlots = MAX_LINES - lines.Length
             If (freeSlots <= 0) Then
                 freeSlots = 1
             End If
-            slotHeight = ((baselineY - ceilingY - (myLineStringsArray.Length * lFontEm - m_rowSpacing)) / freeSlots)
+            slotHeight = ((baselineY - ceilingY - (lines.Length * lFontEm - m_rowSpacing)) / freeSlots)
             ' The spacing term is subtracted, so higher rows move up. Example with 2 lines: row 0
             ' at 518 - 85.33 - 2 = 430.67.
-            rowTop = baselineY - lFontEm * myLineStringsArray.Length + lFontEm * r - rowNumber * slotHeight - m_rowSpacing * ((myLineStringsArray.Length - 1) - r)
+            rowTop = baselineY - lFontEm * lines.Length + lFontEm * r - rowNumber * slotHeight - m_rowSpacing * ((lines.Length - 1) - r)
             If (firstRowAtCeiling) Then
                 If (r = 0) Then
                     rowTop = ceilingY
@@ -1773,9 +1773,9 @@ Public Class InteropBitmapRender
             If (m_alignment = 0) Then
                 curPosX = leftMarginX
             ElseIf (m_alignment = 2) Then
-                curPosX = (imgWidth - szText.Width) / 2
+                curPosX = (imgWidth - textSize.Width) / 2
             ElseIf (m_alignment = 1) Then
-                curPosX = imgWidth - rightMarginX - szText.Width
+                curPosX = imgWidth - rightMarginX - textSize.Width
             ElseIf m_alignment = 3 Then
                 curPosX = blockPosX
             End If
@@ -1794,7 +1794,7 @@ Public Class InteropBitmapRender
             If (m_boxType < 132) Then
                 rectBox.X = curPosX - m_boxPadLeft - m_borderSize
                 rectBox.Y = CInt(rowTop) - m_boxPadTop
-                rectBox.Width = CInt(szText.Width) + m_boxPadLeft + m_boxPadRight + (m_borderSize * 2)
+                rectBox.Width = CInt(textSize.Width) + m_boxPadLeft + m_boxPadRight + (m_borderSize * 2)
                 rectBox.Height = CInt(lFontEm) + m_boxPadTop + m_boxPadBottom
 
             ElseIf (m_boxType > 131) Then
@@ -1809,7 +1809,7 @@ Public Class InteropBitmapRender
                 rectBox.Width = imgWidth
             End If
             If (m_boxType > 128) And Not m_borderBlurDepth AndAlso _
-             (szText.Width - ((myLineStringArray.Length * m_spacing) - m_spacing)) > 0 Then
+             (textSize.Width - ((lineChars.Length * m_spacing) - m_spacing)) > 0 Then
                 outputGraphic.FillRectangle(brushBox, rectBox)
             End If
 
@@ -1825,42 +1825,42 @@ Public Class InteropBitmapRender
                 Dim charStartPos As Integer
 
 
-                For charStartPos = 0 To myLineStringsArray(r).Length - 1
-                    If (myLineStringArray(charStartPos) = "<") Then
+                For charStartPos = 0 To lines(r).Length - 1
+                    If (lineChars(charStartPos) = "<") Then
                         boolIsItalic = True
                         imageText = " "
                         currentFont = italicFont
                         charStyle = FontStyle.Italic
-                    ElseIf (myLineStringArray(charStartPos) = ">") Then
+                    ElseIf (lineChars(charStartPos) = ">") Then
                         boolIsItalic = False
                         imageText = " "
                         currentFont = baseFont
                         charStyle = FontStyle.Regular
-                    ElseIf (myLineStringArray(charStartPos) = m_boldCharLeft) Then
+                    ElseIf (lineChars(charStartPos) = m_boldCharLeft) Then
                         isHalfBold = True
                         imageText = ""
                         currentFont = boldFont
                         charStyle = FontStyle.Bold
-                    ElseIf (myLineStringArray(charStartPos) = m_boldCharRight) Then
+                    ElseIf (lineChars(charStartPos) = m_boldCharRight) Then
                         isHalfBold = False
                         imageText = ""
                         currentFont = baseFont
                         charStyle = FontStyle.Regular
-                    ElseIf (myLineStringArray(charStartPos) = ChrW(1)) Then
+                    ElseIf (lineChars(charStartPos) = ChrW(1)) Then
                         imageText = ""
-                    ElseIf (myLineStringArray(charStartPos) = ChrW(2)) Then
+                    ElseIf (lineChars(charStartPos) = ChrW(2)) Then
                         imageText = ""
-                    ElseIf (myLineStringArray(charStartPos) = ChrW(3)) Then
+                    ElseIf (lineChars(charStartPos) = ChrW(3)) Then
                         imageText = ""
-                    ElseIf (myLineStringArray(charStartPos) = ChrW(4)) Then
+                    ElseIf (lineChars(charStartPos) = ChrW(4)) Then
                         imageText = ""
-                    ElseIf (myLineStringArray(charStartPos) = ChrW(5)) Then
+                    ElseIf (lineChars(charStartPos) = ChrW(5)) Then
                         imageText = ""
-                    ElseIf (myLineStringArray(charStartPos) = ChrW(6)) Then
+                    ElseIf (lineChars(charStartPos) = ChrW(6)) Then
                         imageText = ""
                     Else
                         ' Single text point
-                        imageText = myLineStringArray(charStartPos)
+                        imageText = lineChars(charStartPos)
                     End If
 
 
@@ -1913,8 +1913,8 @@ Public Class InteropBitmapRender
                     outlinePaths.Dispose()
 
                     ' Determine horizontal size of char string, add to horiz offset
-                    szText = MeasureString(imageText, outputGraphic, currentFont)
-                    curPos += szText.Width + m_spacing
+                    textSize = MeasureString(imageText, outputGraphic, currentFont)
+                    curPos += textSize.Width + m_spacing
                 Next
 
                 curPos = 0.0
@@ -1932,24 +1932,24 @@ Public Class InteropBitmapRender
         End If
 
         ' Pass 2: the characters themselves
-        For r = 0 To myLineStringsArray.Length - 1
-            Dim myLineStringArray() As Char
-            myLineStringArray = myLineStringsArray(r).ToCharArray()
-            szText = Me.GetStringSizeF(myLineStringArray, outputGraphic, currentFont, italicFont, baseFont)
-            szText.Width += (myLineStringArray.Length * m_spacing) - m_spacing
+        For r = 0 To lines.Length - 1
+            Dim lineChars() As Char
+            lineChars = lines(r).ToCharArray()
+            textSize = Me.GetStringSizeF(lineChars, outputGraphic, currentFont, italicFont, baseFont)
+            textSize.Width += (lineChars.Length * m_spacing) - m_spacing
             Dim firstRowAtCeiling As Boolean = False
             Dim slotHeight As Integer
             Dim freeSlots As Integer
-            If rowNumber + myLineStringsArray.Length > 10 Then
-                rowNumber = MAX_LINES - myLineStringsArray.Length
+            If rowNumber + lines.Length > 10 Then
+                rowNumber = MAX_LINES - lines.Length
                 firstRowAtCeiling = True
             End If
-            freeSlots = MAX_LINES - myLineStringsArray.Length
+            freeSlots = MAX_LINES - lines.Length
             If (freeSlots <= 0) Then
                 freeSlots = 1
             End If
-            slotHeight = ((baselineY - ceilingY - (myLineStringsArray.Length * lFontEm - m_rowSpacing)) / freeSlots)
-            rowTop = baselineY - lFontEm * myLineStringsArray.Length + lFontEm * r - rowNumber * slotHeight - m_rowSpacing * ((myLineStringsArray.Length - 1) - r)
+            slotHeight = ((baselineY - ceilingY - (lines.Length * lFontEm - m_rowSpacing)) / freeSlots)
+            rowTop = baselineY - lFontEm * lines.Length + lFontEm * r - rowNumber * slotHeight - m_rowSpacing * ((lines.Length - 1) - r)
             If (firstRowAtCeiling) Then
                 If (r = 0) Then
                     rowTop = ceilingY
@@ -1967,9 +1967,9 @@ Public Class InteropBitmapRender
             If (m_alignment = 0) Then
                 curPosX = leftMarginX
             ElseIf (m_alignment = 2) Then
-                curPosX = (imgWidth - szText.Width) / 2
+                curPosX = (imgWidth - textSize.Width) / 2
             ElseIf (m_alignment = 1) Then
-                curPosX = imgWidth - rightMarginX - szText.Width
+                curPosX = imgWidth - rightMarginX - textSize.Width
             ElseIf m_alignment = 3 Then
                 curPosX = blockPosX
             End If
@@ -1994,52 +1994,52 @@ Public Class InteropBitmapRender
             End Select
 
 
-            For charPos = 0 To myLineStringsArray(r).Length - 1
-                If (myLineStringArray(charPos) = "<") Then
+            For charPos = 0 To lines(r).Length - 1
+                If (lineChars(charPos) = "<") Then
                     boolIsItalic = True
                     fillText = " "
                     currentFont = italicFont
                     charStyle = charStyle Or FontStyle.Italic
 
-                ElseIf (myLineStringArray(charPos) = ">") Then
+                ElseIf (lineChars(charPos) = ">") Then
                     boolIsItalic = False
                     fillText = " "
                     currentFont = baseFont
                     charStyle = FontStyle.Regular
 
-                ElseIf (myLineStringArray(charPos) = m_boldCharLeft) Then
+                ElseIf (lineChars(charPos) = m_boldCharLeft) Then
                     isHalfBold = True
                     fillText = ""
                     currentFont = boldFont
                     charStyle = charStyle Or FontStyle.Bold
 
-                ElseIf (myLineStringArray(charPos) = m_boldCharRight) Then
+                ElseIf (lineChars(charPos) = m_boldCharRight) Then
                     isHalfBold = False
                     fillText = ""
                     currentFont = baseFont
                     charStyle = FontStyle.Regular
 
-                ElseIf (myLineStringArray(charPos) = ChrW(1)) Then 'RED
+                ElseIf (lineChars(charPos) = ChrW(1)) Then 'RED
                     fillText = ""
                     fontBrush.Color = Color.Red
-                ElseIf (myLineStringArray(charPos) = ChrW(2)) Then 'GRN
+                ElseIf (lineChars(charPos) = ChrW(2)) Then 'GRN
                     fillText = ""
                     fontBrush.Color = Color.Green
-                ElseIf (myLineStringArray(charPos) = ChrW(3)) Then 'YEL
+                ElseIf (lineChars(charPos) = ChrW(3)) Then 'YEL
                     fillText = ""
                     fontBrush.Color = Color.Yellow
-                ElseIf (myLineStringArray(charPos) = ChrW(4)) Then 'BLU
+                ElseIf (lineChars(charPos) = ChrW(4)) Then 'BLU
                     fillText = ""
                     fontBrush.Color = Color.Blue
-                ElseIf (myLineStringArray(charPos) = ChrW(5)) Then 'MAG
+                ElseIf (lineChars(charPos) = ChrW(5)) Then 'MAG
                     fillText = ""
                     fontBrush.Color = Color.Magenta
-                ElseIf (myLineStringArray(charPos) = ChrW(6)) Then 'CYA
+                ElseIf (lineChars(charPos) = ChrW(6)) Then 'CYA
                     fillText = ""
                     fontBrush.Color = Color.Cyan
                 Else
                     ' Single text point
-                    fillText = myLineStringArray(charPos)
+                    fillText = lineChars(charPos)
                 End If
 
                 If (isHalfBold) And Not (boolIsItalic) Then
@@ -2078,8 +2078,8 @@ Public Class InteropBitmapRender
                 outputGraphic.FillPath(fontBrush, newPath)
                 newPath.Dispose()
 
-                szText = MeasureString(fillText, outputGraphic, currentFont)
-                curPos += szText.Width + m_spacing
+                textSize = MeasureString(fillText, outputGraphic, currentFont)
+                curPos += textSize.Width + m_spacing
 
             Next
 
@@ -2138,7 +2138,7 @@ Public Class InteropBitmapRender
         Dim rectBox As Rectangle
         Dim rectVector() As Rectangle
         Dim c, r As Integer
-        Dim szText As SizeF
+        Dim textSize As SizeF
         Dim outputGraphic As Graphics
         Dim rectBorderMargin As Rectangle
         Dim curPosX As Integer
@@ -2197,49 +2197,49 @@ Public Class InteropBitmapRender
         outputGraphic.InterpolationMode = InterpolationMode.HighQualityBicubic
         outputGraphic.CompositingQuality = CompositingQuality.HighQuality
 
-        Dim myLineStringsArray() As String
+        Dim lines() As String
 
-        myLineStringsArray = Split(m_subtitleText, vbNewLine)
+        lines = Split(m_subtitleText, vbNewLine)
 
-        ReDim rectVector(myLineStringsArray.Length - 1)
+        ReDim rectVector(lines.Length - 1)
         curLogicalWidth = 0
         blockPosX = 0
         If m_alignment = 3 Then
-            For c = 0 To myLineStringsArray.Length - 1
-                Dim myLineStringArray() As Char
-                myLineStringArray = myLineStringsArray(c).ToCharArray()
-                szText = Me.GetStringSizeF(myLineStringArray, outputGraphic, currentFont, italicFont, baseFont)
+            For c = 0 To lines.Length - 1
+                Dim lineChars() As Char
+                lineChars = lines(c).ToCharArray()
+                textSize = Me.GetStringSizeF(lineChars, outputGraphic, currentFont, italicFont, baseFont)
 
-                szText.Width += (myLineStringArray.Length * m_spacing) - m_spacing
+                textSize.Width += (lineChars.Length * m_spacing) - m_spacing
 
-                If (szText.Width > curLogicalWidth) Then
-                    curLogicalWidth = szText.Width
+                If (textSize.Width > curLogicalWidth) Then
+                    curLogicalWidth = textSize.Width
                     blockPosX = CInt((imgWidth - curLogicalWidth) / 2)
                 End If
             Next
         End If
 
         ' Pass 1: borders and boxes
-        For r = 0 To myLineStringsArray.Length - 1
-            Dim myLineStringArray() As Char
-            myLineStringArray = myLineStringsArray(r).ToCharArray()
+        For r = 0 To lines.Length - 1
+            Dim lineChars() As Char
+            lineChars = lines(r).ToCharArray()
             ' Width is the plain measured line with no CharacterSpacing added. The box test below
             ' still subtracts spacing gaps.
-            szText = MeasureString(myLineStringsArray(r), outputGraphic, currentFont)
+            textSize = MeasureString(lines(r), outputGraphic, currentFont)
 
             Dim firstRowAtCeiling As Boolean = False
             Dim slotHeight As Integer
             Dim freeSlots As Integer
-            If rowNumber + myLineStringsArray.Length > 10 Then
-                rowNumber = MAX_LINES - myLineStringsArray.Length
+            If rowNumber + lines.Length > 10 Then
+                rowNumber = MAX_LINES - lines.Length
                 firstRowAtCeiling = True
             End If
-            freeSlots = MAX_LINES - myLineStringsArray.Length
+            freeSlots = MAX_LINES - lines.Length
             If (freeSlots <= 0) Then
                 freeSlots = 1
             End If
-            slotHeight = ((baselineY - ceilingY - (myLineStringsArray.Length * lFontEm - m_rowSpacing)) / freeSlots)
-            rowTop = baselineY - lFontEm * myLineStringsArray.Length + lFontEm * r - rowNumber * slotHeight - m_rowSpacing * ((myLineStringsArray.Length - 1) - r)
+            slotHeight = ((baselineY - ceilingY - (lines.Length * lFontEm - m_rowSpacing)) / freeSlots)
+            rowTop = baselineY - lFontEm * lines.Length + lFontEm * r - rowNumber * slotHeight - m_rowSpacing * ((lines.Length - 1) - r)
             If (firstRowAtCeiling) Then
                 If (r = 0) Then
                     rowTop = ceilingY
@@ -2257,9 +2257,9 @@ Public Class InteropBitmapRender
             If (m_alignment = 0) Then
                 curPosX = leftMarginX
             ElseIf (m_alignment = 2) Then
-                curPosX = (imgWidth - szText.Width) / 2
+                curPosX = (imgWidth - textSize.Width) / 2
             ElseIf (m_alignment = 1) Then
-                curPosX = imgWidth - rightMarginX - szText.Width
+                curPosX = imgWidth - rightMarginX - textSize.Width
             ElseIf m_alignment = 3 Then
                 curPosX = blockPosX
             End If
@@ -2279,7 +2279,7 @@ Public Class InteropBitmapRender
             If (m_boxType < 132) Then
                 rectBox.X = curPosX - m_boxPadLeft - m_borderSize
                 rectBox.Y = CInt(rowTop) - m_boxPadTop
-                rectBox.Width = CInt(szText.Width) + m_boxPadLeft + m_boxPadRight + (m_borderSize * 2)
+                rectBox.Width = CInt(textSize.Width) + m_boxPadLeft + m_boxPadRight + (m_borderSize * 2)
                 rectBox.Height = CInt(lFontEm) + m_boxPadTop + m_boxPadBottom
 
             ElseIf (m_boxType > 131) Then
@@ -2293,7 +2293,7 @@ Public Class InteropBitmapRender
                 rectBox.Width = imgWidth
             End If
             If (m_boxType > 128) And Not m_borderBlurDepth AndAlso _
-             (szText.Width - ((myLineStringArray.Length * m_spacing) - m_spacing)) > 0 Then
+             (textSize.Width - ((lineChars.Length * m_spacing) - m_spacing)) > 0 Then
                 outputGraphic.FillRectangle(brushBox, rectBox)
             End If
 
@@ -2312,7 +2312,7 @@ Public Class InteropBitmapRender
                 charFormat.FormatFlags = System.Drawing.StringFormatFlags.DirectionRightToLeft Or System.Drawing.StringFormatFlags.FitBlackBox Or System.Drawing.StringFormatFlags.NoClip
 
                 Dim outlinePaths As New GraphicsPath
-                outlinePaths.AddString(myLineStringsArray(r), _
+                outlinePaths.AddString(lines(r), _
                        currentFont.FontFamily, _
                        charStyle, _
                        FontSize, _
@@ -2340,25 +2340,25 @@ Public Class InteropBitmapRender
         End If
 
         ' Pass 2: the text itself
-        For r = 0 To myLineStringsArray.Length - 1
-            Dim myLineStringArray() As Char
-            myLineStringArray = myLineStringsArray(r).ToCharArray()
-            szText = MeasureString(myLineStringsArray(r), outputGraphic, currentFont)
+        For r = 0 To lines.Length - 1
+            Dim lineChars() As Char
+            lineChars = lines(r).ToCharArray()
+            textSize = MeasureString(lines(r), outputGraphic, currentFont)
 
             Dim firstRowAtCeiling As Boolean = False
             Dim slotHeight As Integer
             Dim freeSlots As Integer
 
-            If rowNumber + myLineStringsArray.Length > 10 Then
-                rowNumber = MAX_LINES - myLineStringsArray.Length
+            If rowNumber + lines.Length > 10 Then
+                rowNumber = MAX_LINES - lines.Length
                 firstRowAtCeiling = True
             End If
-            freeSlots = MAX_LINES - myLineStringsArray.Length
+            freeSlots = MAX_LINES - lines.Length
             If (freeSlots <= 0) Then
                 freeSlots = 1
             End If
-            slotHeight = ((baselineY - ceilingY - (myLineStringsArray.Length * lFontEm - m_rowSpacing)) / freeSlots)
-            rowTop = baselineY - lFontEm * myLineStringsArray.Length + lFontEm * r - rowNumber * slotHeight - m_rowSpacing * ((myLineStringsArray.Length - 1) - r)
+            slotHeight = ((baselineY - ceilingY - (lines.Length * lFontEm - m_rowSpacing)) / freeSlots)
+            rowTop = baselineY - lFontEm * lines.Length + lFontEm * r - rowNumber * slotHeight - m_rowSpacing * ((lines.Length - 1) - r)
             If (firstRowAtCeiling) Then
                 If (r = 0) Then
                     rowTop = ceilingY
@@ -2376,9 +2376,9 @@ Public Class InteropBitmapRender
             If (m_alignment = 0) Then
                 curPosX = leftMarginX
             ElseIf (m_alignment = 2) Then
-                curPosX = (imgWidth - szText.Width) / 2
+                curPosX = (imgWidth - textSize.Width) / 2
             ElseIf (m_alignment = 1) Then
-                curPosX = imgWidth - rightMarginX - szText.Width
+                curPosX = imgWidth - rightMarginX - textSize.Width
             ElseIf m_alignment = 3 Then
                 curPosX = blockPosX
             End If
@@ -2400,7 +2400,7 @@ Public Class InteropBitmapRender
             outputGraphic.CompositingQuality = CompositingQuality.HighQuality
             outputGraphic.TextRenderingHint = TextRenderingHint.AntiAlias
             ' The text is drawn unshifted while the outline above carries the shadow offset.
-            outputGraphic.DrawString(myLineStringsArray(r), currentFont, fontBrush, New Point(curPosX, glyphY), charFormat)
+            outputGraphic.DrawString(lines(r), currentFont, fontBrush, New Point(curPosX, glyphY), charFormat)
 
         Next
 
