@@ -863,9 +863,9 @@ Public Class InteropBitmapRender
         Dim rightMarginX As Single
         Dim brushBorder As System.Drawing.SolidBrush
         Dim brushBox As System.Drawing.SolidBrush
-        Dim descentProportional As Single
-        Dim lFontEm As Single
-        Dim lFontAscent As Single
+        Dim fontDescent As Single
+        Dim fontEm As Single
+        Dim fontAscent As Single
         Dim lineSpacing As Single
         Dim leading As Single
         Dim TextBounds As Rectangle
@@ -961,14 +961,14 @@ Public Class InteropBitmapRender
         outputGraphic = Graphics.FromImage(m_Bitmap)
 
         ' Design units are scaled by font.Size read as points. Example: FontSize 32 at DpiY 96
-        ' gives lFontEm = 96 × 32 / 72 = 42.67.
-        lFontEm = GetPixelsFromDesignUnits(currentFont.FontFamily.GetEmHeight(currentFont.Style), currentFont, outputGraphic.DpiY)
-        lFontAscent = GetPixelsFromDesignUnits(currentFont.FontFamily.GetCellAscent(currentFont.Style), currentFont, outputGraphic.DpiY)
+        ' gives fontEm = 96 × 32 / 72 = 42.67.
+        fontEm = GetPixelsFromDesignUnits(currentFont.FontFamily.GetEmHeight(currentFont.Style), currentFont, outputGraphic.DpiY)
+        fontAscent = GetPixelsFromDesignUnits(currentFont.FontFamily.GetCellAscent(currentFont.Style), currentFont, outputGraphic.DpiY)
         lineSpacing = GetPixelsFromDesignUnits(currentFont.FontFamily.GetLineSpacing(currentFont.Style), currentFont, outputGraphic.DpiY)
-        descentProportional = GetPixelsFromDesignUnits(currentFont.FontFamily.GetCellDescent(currentFont.Style), currentFont, outputGraphic.DpiY)
+        fontDescent = GetPixelsFromDesignUnits(currentFont.FontFamily.GetCellDescent(currentFont.Style), currentFont, outputGraphic.DpiY)
         ' Leading is line spacing minus ascent and descent. It is used to place each row's glyph
         ' origin.
-        leading = lineSpacing - (lFontAscent + descentProportional)
+        leading = lineSpacing - (fontAscent + fontDescent)
         '=============================================================
         outputGraphic.Clear(Color.Transparent)
 
@@ -976,9 +976,9 @@ Public Class InteropBitmapRender
         ' In 8-bit mode the image is flooded with exact magenta, which SaveBitmap keys to
         ' transparent. This colour and the 255,0,255 test in SaveBitmap must stay in step.
         If m_bitDepth = 8 Then
-            Dim brushPink As SolidBrush = New SolidBrush(Color.Magenta)
-            outputGraphic.FillRectangle(brushPink, New Rectangle(0, 0, imgWidth, imgHeight))
-            brushPink.Dispose()
+            Dim brushMagenta As SolidBrush = New SolidBrush(Color.Magenta)
+            outputGraphic.FillRectangle(brushMagenta, New Rectangle(0, 0, imgWidth, imgHeight))
+            brushMagenta.Dispose()
         End If
 
         outputGraphic.SmoothingMode = m_smoothingMode
@@ -1054,9 +1054,9 @@ Public Class InteropBitmapRender
                 freeSlots = 1
             End If
             ' Step in pixels per unit of rowNumber. Example: baselineY 518.4, ceilingY 57.6, two
-            ' lines, lFontEm 42.67, RowSpacing 2 gives (460.8 - 83.33) / 9 = 41.94. Stored in an
+            ' lines, fontEm 42.67, RowSpacing 2 gives (460.8 - 83.33) / 9 = 41.94. Stored in an
             ' Integer, that becomes 42.
-            slotHeight = ((baselineY - ceilingY - (lines.Length * lFontEm - m_rowSpacing)) / freeSlots)
+            slotHeight = ((baselineY - ceilingY - (lines.Length * fontEm - m_rowSpacing)) / freeSlots)
 
             ' With more than 8 lines, rows before the first empty line stack down from the ceiling
             ' and rows after the last empty line stack up from the baseline. Rows from the first
@@ -1064,9 +1064,9 @@ Public Class InteropBitmapRender
             ' the loop.
             If lines.Length > 8 Then
                 If firstEmptyLine = -1 Or (lastEmptyLine > -1 And r > lastEmptyLine) Then
-                    rowTop = baselineY - lFontEm * lines.Length + lFontEm * r - rowNumber * slotHeight + m_rowSpacing
+                    rowTop = baselineY - fontEm * lines.Length + fontEm * r - rowNumber * slotHeight + m_rowSpacing
                 ElseIf r < firstEmptyLine Then
-                    rowTop = ceilingY + (lFontEm * r) + IIf(Not (r = 0), m_rowSpacing, 0)
+                    rowTop = ceilingY + (fontEm * r) + IIf(Not (r = 0), m_rowSpacing, 0)
                 End If
 
             Else
@@ -1074,7 +1074,7 @@ Public Class InteropBitmapRender
                 ' slotHeight. Example (2 lines, rowNumber 0, RowSpacing 2, em 42.67, baselineY
                 ' 518.4): row 0 at 435.07, row 1 at 475.73. Here the spacing term is added, which
                 ' moves each row down by RowSpacing for every row below it.
-                rowTop = baselineY - lFontEm * lines.Length + lFontEm * r - rowNumber * slotHeight + m_rowSpacing * ((lines.Length - 1) - r)
+                rowTop = baselineY - fontEm * lines.Length + fontEm * r - rowNumber * slotHeight + m_rowSpacing * ((lines.Length - 1) - r)
 
             End If
 
@@ -1089,7 +1089,7 @@ Public Class InteropBitmapRender
             If rowTop < ceilingY Then rowTop = ceilingY
             ' end of calculations
 
-            glyphYOffset = lFontEm - currentFont.Height + leading + m_ascentAdjust - m_borderSize
+            glyphYOffset = fontEm - currentFont.Height + leading + m_ascentAdjust - m_borderSize
             ' The glyph origin is shifted down by em minus font height plus leading and
             ' AscentAdjust, and up by BorderSize so the outline stays inside the row. currentFont
             ' here is whatever the markup of the previous row left selected.
@@ -1142,14 +1142,14 @@ Public Class InteropBitmapRender
                 ' DrawBitmapBorderAndShadow and DrawBitmapRightToLeft use rowTop alone.
                 rectBox.Y = CInt(rowTop) - m_boxPadTop + glyphYOffset / 2
                 rectBox.Width = CInt(textSize.Width) + m_boxPadLeft + m_boxPadRight + (m_borderSize * 2)
-                rectBox.Height = CInt(lFontEm) + m_boxPadTop + m_boxPadBottom
+                rectBox.Height = CInt(fontEm) + m_boxPadTop + m_boxPadBottom
 
             ElseIf (m_boxType > 131) Then
 
                 rectBox.X = 0
                 rectBox.Y = CInt(rowTop) - m_boxPadTop + glyphYOffset / 2
                 rectBox.Width = imgWidth
-                rectBox.Height = CInt(lFontEm) + m_boxPadTop + m_boxPadBottom
+                rectBox.Height = CInt(fontEm) + m_boxPadTop + m_boxPadBottom
             End If
             ' Any 3D offset widens the box to the full image so the shifted text stays covered.
             If (m_xOffset3D <> 0) Then
@@ -1268,11 +1268,11 @@ Public Class InteropBitmapRender
                     charFormat = System.Drawing.StringFormat.GenericTypographic
                     charFormat.FormatFlags = System.Drawing.StringFormatFlags.FitBlackBox
                     charFormat.Alignment = StringAlignment.Near
-                    Dim outlinePaths As New GraphicsPath
+                    Dim outlinePath As New GraphicsPath
                     ' emSize is FontSize in pixels, matching the GraphicsUnit.Pixel fonts. Point
                     ' takes integers, so each character's x is rounded from the running Single
                     ' position.
-                    outlinePaths.AddString(imageText, _
+                    outlinePath.AddString(imageText, _
                            currentFont.FontFamily, _
                            charStyle, _
                            FontSize, _
@@ -1290,12 +1290,12 @@ Public Class InteropBitmapRender
                     outputGraphic.CompositingQuality = m_compositingQuality
                     outputGraphic.TextRenderingHint = TextRenderingHint.AntiAliasGridFit
 
-                    outputGraphic.DrawPath(outlinePen, outlinePaths)
+                    outputGraphic.DrawPath(outlinePen, outlinePath)
                     ' Only positive offsets make a shadow. The shadow is the same outline stroke,
                     ' moved, not a filled copy of the text.
                     If (ShadowX > 0) Or (ShadowY > 0) Then
-                        outlinePaths.Reset()
-                        outlinePaths.AddString(imageText, _
+                        outlinePath.Reset()
+                        outlinePath.AddString(imageText, _
                                currentFont.FontFamily, _
                                charStyle, _
                                FontSize, _
@@ -1303,10 +1303,10 @@ Public Class InteropBitmapRender
                                charFormat)
 
 
-                        outputGraphic.DrawPath(outlinePen, outlinePaths)
+                        outputGraphic.DrawPath(outlinePen, outlinePath)
                     End If
                     outlinePen.Dispose()
-                    outlinePaths.Dispose()
+                    outlinePath.Dispose()
 
                     ' Determine horizontal size of char string, add to horiz offset
                     textSize = MeasureString(imageText, outputGraphic, currentFont)
@@ -1325,7 +1325,7 @@ Public Class InteropBitmapRender
         If m_borderBlurDepth > 0 Then
 
             blurMatrix.SetHigh()
-            For iCount As Integer = 1 To CInt(Math.Round(m_borderBlurDepth))
+            For blurPass As Integer = 1 To CInt(Math.Round(m_borderBlurDepth))
                 ' Each pass replaces m_Bitmap with the returned image.
                 m_Bitmap = Bitmaps.BlurBitmapSrc32(m_Bitmap, blurMatrix, 0, rectVector(0).Y, 0, 0)
             Next
@@ -1358,17 +1358,17 @@ Public Class InteropBitmapRender
             If (freeSlots <= 0) Then
                 freeSlots = 1
             End If
-            slotHeight = ((baselineY - ceilingY - (lines.Length * lFontEm - m_rowSpacing)) / freeSlots)
+            slotHeight = ((baselineY - ceilingY - (lines.Length * fontEm - m_rowSpacing)) / freeSlots)
 
             If lines.Length > 8 Then
                 If firstEmptyLine = -1 Or (lastEmptyLine > -1 And r > lastEmptyLine) Then
-                    rowTop = baselineY - lFontEm * lines.Length + lFontEm * r - rowNumber * slotHeight + m_rowSpacing
+                    rowTop = baselineY - fontEm * lines.Length + fontEm * r - rowNumber * slotHeight + m_rowSpacing
                 ElseIf r < firstEmptyLine Then
-                    rowTop = ceilingY + (lFontEm * r) + IIf(Not (r = 0), m_rowSpacing, 0)
+                    rowTop = ceilingY + (fontEm * r) + IIf(Not (r = 0), m_rowSpacing, 0)
                 End If
 
             Else
-                rowTop = baselineY - lFontEm * lines.Length + lFontEm * r - rowNumber * slotHeight + m_rowSpacing * ((lines.Length - 1) - r)
+                rowTop = baselineY - fontEm * lines.Length + fontEm * r - rowNumber * slotHeight + m_rowSpacing * ((lines.Length - 1) - r)
 
             End If
 
@@ -1381,7 +1381,7 @@ Public Class InteropBitmapRender
             If rowTop < ceilingY Then rowTop = ceilingY
             ' end of calculations
 
-            glyphYOffset = lFontEm - currentFont.Height + leading + m_ascentAdjust - m_borderSize
+            glyphYOffset = fontEm - currentFont.Height + leading + m_ascentAdjust - m_borderSize
             glyphY = rowTop + glyphYOffset
 
             If AlignmentString <> "00000000000" Then
@@ -1534,8 +1534,8 @@ Public Class InteropBitmapRender
                 charFormat.FormatFlags = System.Drawing.StringFormatFlags.FitBlackBox
                 charFormat.Alignment = StringAlignment.Near
 
-                Dim newPath = New GraphicsPath
-                newPath.AddString(fillText, _
+                Dim glyphPath = New GraphicsPath
+                glyphPath.AddString(fillText, _
                      currentFont.FontFamily, _
                      charStyle, _
                      FontSize, _
@@ -1550,8 +1550,8 @@ Public Class InteropBitmapRender
 
                 ' The fill goes over the outline drawn in pass 1, which is why outlines must be
                 ' drawn first.
-                outputGraphic.FillPath(fontBrush, newPath)
-                newPath.Dispose()
+                outputGraphic.FillPath(fontBrush, glyphPath)
+                glyphPath.Dispose()
 
 
                 textSize = MeasureString(fillText, outputGraphic, currentFont)
@@ -1609,9 +1609,9 @@ Public Class InteropBitmapRender
 
         outputGraphic.Clear(Color.Transparent)
         If m_bitDepth = 8 Then
-            Dim brushPink As SolidBrush = New SolidBrush(Color.Magenta)
-            outputGraphic.FillRectangle(brushPink, New Rectangle(0, 0, imgWidth, imgHeight))
-            brushPink.Dispose()
+            Dim brushMagenta As SolidBrush = New SolidBrush(Color.Magenta)
+            outputGraphic.FillRectangle(brushMagenta, New Rectangle(0, 0, imgWidth, imgHeight))
+            brushMagenta.Dispose()
         End If
         outputGraphic.Dispose()
     End Sub
@@ -1636,9 +1636,9 @@ Public Class InteropBitmapRender
         Dim rightMarginX As Integer
         Dim brushBorder As System.Drawing.SolidBrush
         Dim brushBox As System.Drawing.SolidBrush
-        Dim descentProportional As Single
-        Dim lFontEm As Single
-        Dim lFontAscent As Single
+        Dim fontDescent As Single
+        Dim fontEm As Single
+        Dim fontAscent As Single
         Dim lineSpacing As Single
         Dim leading As Single
         Dim italicFont As Font
@@ -1694,19 +1694,19 @@ Public Class InteropBitmapRender
 
         outputGraphic = Graphics.FromImage(m_Bitmap)
 
-        lFontEm = GetPixelsFromDesignUnits(currentFont.FontFamily.GetEmHeight(currentFont.Style), currentFont, outputGraphic.DpiY)
-        lFontAscent = GetPixelsFromDesignUnits(currentFont.FontFamily.GetCellAscent(currentFont.Style), currentFont, outputGraphic.DpiY)
+        fontEm = GetPixelsFromDesignUnits(currentFont.FontFamily.GetEmHeight(currentFont.Style), currentFont, outputGraphic.DpiY)
+        fontAscent = GetPixelsFromDesignUnits(currentFont.FontFamily.GetCellAscent(currentFont.Style), currentFont, outputGraphic.DpiY)
         lineSpacing = GetPixelsFromDesignUnits(currentFont.FontFamily.GetLineSpacing(currentFont.Style), currentFont, outputGraphic.DpiY)
-        descentProportional = GetPixelsFromDesignUnits(currentFont.FontFamily.GetCellDescent(currentFont.Style), currentFont, outputGraphic.DpiY)
-        leading = lineSpacing - (lFontAscent + descentProportional)
+        fontDescent = GetPixelsFromDesignUnits(currentFont.FontFamily.GetCellDescent(currentFont.Style), currentFont, outputGraphic.DpiY)
+        leading = lineSpacing - (fontAscent + fontDescent)
         '=============================================================
         outputGraphic.Clear(Color.Transparent)
 
 
         If m_bitDepth = 8 Then
-            Dim brushPink As SolidBrush = New SolidBrush(Color.Magenta)
-            outputGraphic.FillRectangle(brushPink, New Rectangle(0, 0, imgWidth, imgHeight))
-            brushPink.Dispose()
+            Dim brushMagenta As SolidBrush = New SolidBrush(Color.Magenta)
+            outputGraphic.FillRectangle(brushMagenta, New Rectangle(0, 0, imgWidth, imgHeight))
+            brushMagenta.Dispose()
         End If
 
         outputGraphic.SmoothingMode = m_smoothingMode
@@ -1752,10 +1752,10 @@ Public Class InteropBitmapRender
             If (freeSlots <= 0) Then
                 freeSlots = 1
             End If
-            slotHeight = ((baselineY - ceilingY - (lines.Length * lFontEm - m_rowSpacing)) / freeSlots)
+            slotHeight = ((baselineY - ceilingY - (lines.Length * fontEm - m_rowSpacing)) / freeSlots)
             ' The spacing term is subtracted, so higher rows move up. Example with 2 lines: row 0
             ' at 518 - 85.33 - 2 = 430.67.
-            rowTop = baselineY - lFontEm * lines.Length + lFontEm * r - rowNumber * slotHeight - m_rowSpacing * ((lines.Length - 1) - r)
+            rowTop = baselineY - fontEm * lines.Length + fontEm * r - rowNumber * slotHeight - m_rowSpacing * ((lines.Length - 1) - r)
             If (firstRowAtCeiling) Then
                 If (r = 0) Then
                     rowTop = ceilingY
@@ -1767,7 +1767,7 @@ Public Class InteropBitmapRender
             End If
 
             ' end of calculations
-            glyphYOffset = lFontEm - currentFont.Height + leading + m_ascentAdjust - m_borderSize
+            glyphYOffset = fontEm - currentFont.Height + leading + m_ascentAdjust - m_borderSize
             glyphY = rowTop + glyphYOffset
 
             If (m_alignment = 0) Then
@@ -1795,14 +1795,14 @@ Public Class InteropBitmapRender
                 rectBox.X = curPosX - m_boxPadLeft - m_borderSize
                 rectBox.Y = CInt(rowTop) - m_boxPadTop
                 rectBox.Width = CInt(textSize.Width) + m_boxPadLeft + m_boxPadRight + (m_borderSize * 2)
-                rectBox.Height = CInt(lFontEm) + m_boxPadTop + m_boxPadBottom
+                rectBox.Height = CInt(fontEm) + m_boxPadTop + m_boxPadBottom
 
             ElseIf (m_boxType > 131) Then
 
                 rectBox.X = 0
                 rectBox.Y = CInt(rowTop) - m_boxPadTop
                 rectBox.Width = imgWidth
-                rectBox.Height = CInt(lFontEm) + m_boxPadTop + m_boxPadBottom
+                rectBox.Height = CInt(fontEm) + m_boxPadTop + m_boxPadBottom
             End If
             If (m_xOffset3D <> 0) Then
                 rectBox.X = 0
@@ -1883,8 +1883,8 @@ Public Class InteropBitmapRender
                     charFormat = System.Drawing.StringFormat.GenericTypographic
                     charFormat.FormatFlags = System.Drawing.StringFormatFlags.FitBlackBox
                     charFormat.Alignment = StringAlignment.Near
-                    Dim outlinePaths As New GraphicsPath
-                    outlinePaths.AddString(imageText, _
+                    Dim outlinePath As New GraphicsPath
+                    outlinePath.AddString(imageText, _
                            currentFont.FontFamily, _
                            charStyle, _
                            FontSize, _
@@ -1897,20 +1897,20 @@ Public Class InteropBitmapRender
                     outputGraphic.InterpolationMode = InterpolationMode.HighQualityBicubic
                     outputGraphic.CompositingQuality = CompositingQuality.HighQuality
                     outputGraphic.PixelOffsetMode = m_pixelOffsetMode
-                    outputGraphic.DrawPath(outlinePen, outlinePaths)
+                    outputGraphic.DrawPath(outlinePen, outlinePath)
                     If (ShadowX > 0) Or (ShadowY > 0) Then
-                        outlinePaths.Reset()
-                        outlinePaths.AddString(imageText, _
+                        outlinePath.Reset()
+                        outlinePath.AddString(imageText, _
                                currentFont.FontFamily, _
                                charStyle, _
                                FontSize, _
                                New Point(curPosX + curPos + ShadowX, glyphY + ShadowY), _
                                charFormat)
 
-                        outputGraphic.DrawPath(outlinePen, outlinePaths)
+                        outputGraphic.DrawPath(outlinePen, outlinePath)
                     End If
                     outlinePen.Dispose()
-                    outlinePaths.Dispose()
+                    outlinePath.Dispose()
 
                     ' Determine horizontal size of char string, add to horiz offset
                     textSize = MeasureString(imageText, outputGraphic, currentFont)
@@ -1925,7 +1925,7 @@ Public Class InteropBitmapRender
         If m_borderBlurDepth > 0 Then
 
             blurMatrix.SetHigh()
-            For iCount As Integer = 1 To CInt(Math.Round(m_borderBlurDepth))
+            For blurPass As Integer = 1 To CInt(Math.Round(m_borderBlurDepth))
                 m_Bitmap = Bitmaps.BlurBitmapSrc32(m_Bitmap, blurMatrix, 0, rectVector(0).Y, 0, 0)
             Next
             m_Bitmap = Bitmaps.SetAlphaLevels3(m_Bitmap, m_borderColor, borderAlpha)
@@ -1948,8 +1948,8 @@ Public Class InteropBitmapRender
             If (freeSlots <= 0) Then
                 freeSlots = 1
             End If
-            slotHeight = ((baselineY - ceilingY - (lines.Length * lFontEm - m_rowSpacing)) / freeSlots)
-            rowTop = baselineY - lFontEm * lines.Length + lFontEm * r - rowNumber * slotHeight - m_rowSpacing * ((lines.Length - 1) - r)
+            slotHeight = ((baselineY - ceilingY - (lines.Length * fontEm - m_rowSpacing)) / freeSlots)
+            rowTop = baselineY - fontEm * lines.Length + fontEm * r - rowNumber * slotHeight - m_rowSpacing * ((lines.Length - 1) - r)
             If (firstRowAtCeiling) Then
                 If (r = 0) Then
                     rowTop = ceilingY
@@ -1961,7 +1961,7 @@ Public Class InteropBitmapRender
             End If
 
             ' end of calculations
-            glyphYOffset = lFontEm - currentFont.Height + leading + m_ascentAdjust - m_borderSize
+            glyphYOffset = fontEm - currentFont.Height + leading + m_ascentAdjust - m_borderSize
             glyphY = rowTop + glyphYOffset
 
             If (m_alignment = 0) Then
@@ -2063,9 +2063,9 @@ Public Class InteropBitmapRender
                 charFormat = System.Drawing.StringFormat.GenericTypographic
                 charFormat.FormatFlags = System.Drawing.StringFormatFlags.FitBlackBox
                 charFormat.Alignment = StringAlignment.Near
-                Dim newPath = New GraphicsPath
+                Dim glyphPath = New GraphicsPath
 
-                newPath.AddString(fillText, _
+                glyphPath.AddString(fillText, _
                      currentFont.FontFamily, _
                      charStyle, _
                      FontSize, _
@@ -2075,8 +2075,8 @@ Public Class InteropBitmapRender
                 outputGraphic.InterpolationMode = InterpolationMode.HighQualityBicubic
                 outputGraphic.CompositingQuality = CompositingQuality.HighQuality
                 outputGraphic.PixelOffsetMode = m_pixelOffsetMode
-                outputGraphic.FillPath(fontBrush, newPath)
-                newPath.Dispose()
+                outputGraphic.FillPath(fontBrush, glyphPath)
+                glyphPath.Dispose()
 
                 textSize = MeasureString(fillText, outputGraphic, currentFont)
                 curPos += textSize.Width + m_spacing
@@ -2127,9 +2127,9 @@ Public Class InteropBitmapRender
         Dim rightMarginX As Integer
         Dim brushBorder As System.Drawing.SolidBrush
         Dim brushBox As System.Drawing.SolidBrush
-        Dim descentProportional As Single
-        Dim lFontEm As Single
-        Dim lFontAscent As Single
+        Dim fontDescent As Single
+        Dim fontEm As Single
+        Dim fontAscent As Single
         Dim lineSpacing As Single
         Dim leading As Single
         Dim italicFont As Font
@@ -2178,19 +2178,19 @@ Public Class InteropBitmapRender
 
         outputGraphic = Graphics.FromImage(m_Bitmap)
 
-        lFontEm = GetPixelsFromDesignUnits(currentFont.FontFamily.GetEmHeight(currentFont.Style), currentFont, outputGraphic.DpiY)
-        lFontAscent = GetPixelsFromDesignUnits(currentFont.FontFamily.GetCellAscent(currentFont.Style), currentFont, outputGraphic.DpiY)
+        fontEm = GetPixelsFromDesignUnits(currentFont.FontFamily.GetEmHeight(currentFont.Style), currentFont, outputGraphic.DpiY)
+        fontAscent = GetPixelsFromDesignUnits(currentFont.FontFamily.GetCellAscent(currentFont.Style), currentFont, outputGraphic.DpiY)
         lineSpacing = GetPixelsFromDesignUnits(currentFont.FontFamily.GetLineSpacing(currentFont.Style), currentFont, outputGraphic.DpiY)
-        descentProportional = GetPixelsFromDesignUnits(currentFont.FontFamily.GetCellDescent(currentFont.Style), currentFont, outputGraphic.DpiY)
-        leading = lineSpacing - (lFontAscent + descentProportional)
+        fontDescent = GetPixelsFromDesignUnits(currentFont.FontFamily.GetCellDescent(currentFont.Style), currentFont, outputGraphic.DpiY)
+        leading = lineSpacing - (fontAscent + fontDescent)
         '=============================================================
         outputGraphic.Clear(Color.Transparent)
 
 
         If m_bitDepth = 8 Then
-            Dim brushPink As SolidBrush = New SolidBrush(Color.Magenta)
-            outputGraphic.FillRectangle(brushPink, New Rectangle(0, 0, imgWidth, imgHeight))
-            brushPink.Dispose()
+            Dim brushMagenta As SolidBrush = New SolidBrush(Color.Magenta)
+            outputGraphic.FillRectangle(brushMagenta, New Rectangle(0, 0, imgWidth, imgHeight))
+            brushMagenta.Dispose()
         End If
 
         outputGraphic.SmoothingMode = m_smoothingMode
@@ -2238,8 +2238,8 @@ Public Class InteropBitmapRender
             If (freeSlots <= 0) Then
                 freeSlots = 1
             End If
-            slotHeight = ((baselineY - ceilingY - (lines.Length * lFontEm - m_rowSpacing)) / freeSlots)
-            rowTop = baselineY - lFontEm * lines.Length + lFontEm * r - rowNumber * slotHeight - m_rowSpacing * ((lines.Length - 1) - r)
+            slotHeight = ((baselineY - ceilingY - (lines.Length * fontEm - m_rowSpacing)) / freeSlots)
+            rowTop = baselineY - fontEm * lines.Length + fontEm * r - rowNumber * slotHeight - m_rowSpacing * ((lines.Length - 1) - r)
             If (firstRowAtCeiling) Then
                 If (r = 0) Then
                     rowTop = ceilingY
@@ -2251,7 +2251,7 @@ Public Class InteropBitmapRender
             End If
 
             ' end of calculations
-            glyphYOffset = lFontEm - currentFont.Height + leading + m_ascentAdjust - m_borderSize
+            glyphYOffset = fontEm - currentFont.Height + leading + m_ascentAdjust - m_borderSize
             glyphY = rowTop + glyphYOffset
 
             If (m_alignment = 0) Then
@@ -2280,13 +2280,13 @@ Public Class InteropBitmapRender
                 rectBox.X = curPosX - m_boxPadLeft - m_borderSize
                 rectBox.Y = CInt(rowTop) - m_boxPadTop
                 rectBox.Width = CInt(textSize.Width) + m_boxPadLeft + m_boxPadRight + (m_borderSize * 2)
-                rectBox.Height = CInt(lFontEm) + m_boxPadTop + m_boxPadBottom
+                rectBox.Height = CInt(fontEm) + m_boxPadTop + m_boxPadBottom
 
             ElseIf (m_boxType > 131) Then
                 rectBox.X = 0
                 rectBox.Y = CInt(rowTop) - m_boxPadTop
                 rectBox.Width = imgWidth
-                rectBox.Height = CInt(lFontEm) + m_boxPadTop + m_boxPadBottom
+                rectBox.Height = CInt(fontEm) + m_boxPadTop + m_boxPadBottom
             End If
             If (m_xOffset3D <> 0) Then
                 rectBox.X = 0
@@ -2311,8 +2311,8 @@ Public Class InteropBitmapRender
                 ' line's reading start.
                 charFormat.FormatFlags = System.Drawing.StringFormatFlags.DirectionRightToLeft Or System.Drawing.StringFormatFlags.FitBlackBox Or System.Drawing.StringFormatFlags.NoClip
 
-                Dim outlinePaths As New GraphicsPath
-                outlinePaths.AddString(lines(r), _
+                Dim outlinePath As New GraphicsPath
+                outlinePath.AddString(lines(r), _
                        currentFont.FontFamily, _
                        charStyle, _
                        FontSize, _
@@ -2323,9 +2323,9 @@ Public Class InteropBitmapRender
                 outlinePen.LineJoin = m_borderShape
                 outputGraphic.TextRenderingHint = TextRenderingHint.AntiAlias
                 outputGraphic.PixelOffsetMode = m_pixelOffsetMode
-                outputGraphic.DrawPath(outlinePen, outlinePaths)
+                outputGraphic.DrawPath(outlinePen, outlinePath)
                 outlinePen.Dispose()
-                outlinePaths.Dispose()
+                outlinePath.Dispose()
 
             End If
 
@@ -2333,7 +2333,7 @@ Public Class InteropBitmapRender
 
         If m_borderBlurDepth > 0 Then
             blurMatrix.SetHigh()
-            For iCount As Integer = 1 To CInt(Math.Round(m_borderBlurDepth))
+            For blurPass As Integer = 1 To CInt(Math.Round(m_borderBlurDepth))
                 m_Bitmap = Bitmaps.BlurBitmapSrc32(m_Bitmap, blurMatrix, 0, rectVector(0).Y, 0, 0)
             Next
             m_Bitmap = Bitmaps.SetAlphaLevels3(m_Bitmap, m_borderColor, borderAlpha)
@@ -2357,8 +2357,8 @@ Public Class InteropBitmapRender
             If (freeSlots <= 0) Then
                 freeSlots = 1
             End If
-            slotHeight = ((baselineY - ceilingY - (lines.Length * lFontEm - m_rowSpacing)) / freeSlots)
-            rowTop = baselineY - lFontEm * lines.Length + lFontEm * r - rowNumber * slotHeight - m_rowSpacing * ((lines.Length - 1) - r)
+            slotHeight = ((baselineY - ceilingY - (lines.Length * fontEm - m_rowSpacing)) / freeSlots)
+            rowTop = baselineY - fontEm * lines.Length + fontEm * r - rowNumber * slotHeight - m_rowSpacing * ((lines.Length - 1) - r)
             If (firstRowAtCeiling) Then
                 If (r = 0) Then
                     rowTop = ceilingY
@@ -2370,7 +2370,7 @@ Public Class InteropBitmapRender
             End If
 
             ' end of calculations
-            glyphYOffset = lFontEm - currentFont.Height + leading + m_ascentAdjust - m_borderSize
+            glyphYOffset = fontEm - currentFont.Height + leading + m_ascentAdjust - m_borderSize
             glyphY = rowTop + glyphYOffset
 
             If (m_alignment = 0) Then
