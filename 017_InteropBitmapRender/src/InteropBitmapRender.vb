@@ -2465,16 +2465,16 @@ Public Class InteropBitmapRender
     ''' Trailing spaces are measured so that a single space, and '&lt;' or '&gt;' drawn as one,
     ''' still advances the pen. The width limit of Integer.MaxValue keeps the string on one line.
     ''' </summary>
-    Private Function MeasureString(ByVal szText As String, ByVal g As Graphics, ByVal f As Font) As SizeF
-        Dim lCharFormat As StringFormat
+    Private Function MeasureString(ByVal text As String, ByVal g As Graphics, ByVal f As Font) As SizeF
+        Dim measureFormat As StringFormat
 
-        lCharFormat = System.Drawing.StringFormat.GenericTypographic
-        lCharFormat.FormatFlags = System.Drawing.StringFormatFlags.FitBlackBox Or _
+        measureFormat = System.Drawing.StringFormat.GenericTypographic
+        measureFormat.FormatFlags = System.Drawing.StringFormatFlags.FitBlackBox Or _
            System.Drawing.StringFormatFlags.MeasureTrailingSpaces Or _
            System.Drawing.StringFormatFlags.LineLimit Or _
            System.Drawing.StringFormatFlags.NoClip
 
-        Return g.MeasureString(szText, f, Integer.MaxValue, lCharFormat)
+        Return g.MeasureString(text, f, Integer.MaxValue, measureFormat)
 
 
     End Function
@@ -2517,7 +2517,7 @@ Public Class InteropBitmapRender
     ''' the first character in the font in effect after the loop.
     ''' </summary>
     Private Function GetStringSizeF(ByVal chars() As Char, ByVal g As Graphics, _
-                                    ByVal fontBase As Font, ByVal fontItalic As Font, _
+                                    ByVal fontCurrent As Font, ByVal fontItalic As Font, _
                                     ByVal fontNormal As Font) As SizeF
         Dim isItalic As Boolean = False
         Dim returnSize As New SizeF
@@ -2531,21 +2531,21 @@ Public Class InteropBitmapRender
             If (chars(i) = "<") Then
                 isItalic = True
                 curChar = " "
-                fontBase = fontItalic
+                fontCurrent = fontItalic
             ElseIf (chars(i) = ">") Then
                 isItalic = False
                 curChar = " "
-                fontBase = fontNormal
+                fontCurrent = fontNormal
             Else
                 curChar = chars(i)
             End If
 
             'Set the width by adding the width of the current string
-            returnSize.Width += Me.MeasureString(curChar, g, fontBase).Width
+            returnSize.Width += Me.MeasureString(curChar, g, fontCurrent).Width
 
         Next i
         'Set the height to the height of the first character
-        returnSize.Height = Me.MeasureString(chars(0), g, fontBase).Height
+        returnSize.Height = Me.MeasureString(chars(0), g, fontCurrent).Height
 
         Return returnSize
 
