@@ -103,11 +103,11 @@ Public Class Form1
 
     Private Function ReadSourceFile(ByVal FileName As String) As Boolean
 
-        Dim F As System.Int32
+        Dim FrameCount As System.Int32
         Dim InTime As Integer, OutTime As Integer
         Dim parser As Microsoft.VisualBasic.FileIO.TextFieldParser
         Dim CurrentRow As String()
-        Dim TestForComment As String
+        Dim RowMarker As String
         Dim ex As Exception
 
         ' Leaves one default entry, so a file with no data rows still yields a one-element array.
@@ -124,9 +124,9 @@ Public Class Form1
                     Try
                         ' Only the first two characters pick the row type: "//" lines are skipped
                         ' and "**" lines carry the target canvas. Everything else is a frame row.
-                        TestForComment = .PeekChars(2)
-                        If String.Compare(TestForComment, FILE_COMMENT) = 0 Then .ReadLine() : Continue While
-                        If String.Compare(TestForComment, FILE_DATA) = 0 Then
+                        RowMarker = .PeekChars(2)
+                        If String.Compare(RowMarker, FILE_COMMENT) = 0 Then .ReadLine() : Continue While
+                        If String.Compare(RowMarker, FILE_DATA) = 0 Then
                             CurrentRow = .ReadFields()
                             ' Field 0 of the header row is the "**" marker itself, so width and
                             ' height start at index 1.
@@ -146,35 +146,35 @@ Public Class Form1
                             Continue While
                         End If
                         CurrentRow = .ReadFields()
-                        ' Grows the array by one per frame row. F counts only frame rows, so
+                        ' Grows the array by one per frame row. FrameCount counts only frame rows, so
                         ' comment and header rows leave no gaps.
-                        ReDim Preserve bsi(F)
+                        ReDim Preserve bsi(FrameCount)
                         ' Only the file name from column 0 is kept, joined to the folder of the
                         ' .sbs file. For example, "sub\a.bmp" listed in C:\x\list.sbs becomes
                         ' C:\x\a.bmp.
-                        bsi(F).FileName = System.IO.Path.Combine(System.IO.Path.GetDirectoryName(FileName), System.IO.Path.GetFileName(CurrentRow(0).Replace("\", "/")))
+                        bsi(FrameCount).FileName = System.IO.Path.Combine(System.IO.Path.GetDirectoryName(FileName), System.IO.Path.GetFileName(CurrentRow(0).Replace("\", "/")))
                         InTime = CInt(CurrentRow(1))
                         OutTime = CInt(CurrentRow(2))
                         ' The digits are grouped in pairs from the right, so 1234567 becomes
                         ' "01:23:45:67".
-                        bsi(F).InTime = Format(InTime, "00:00:00:00")
-                        bsi(F).OutTime = Format(OutTime, "00:00:00:00")
-                        bsi(F).xPos = CInt(CurrentRow(3))
-                        bsi(F).yPos = CInt(CurrentRow(4))
-                        bsi(F).OutlineData = CurrentRow(5)
+                        bsi(FrameCount).InTime = Format(InTime, "00:00:00:00")
+                        bsi(FrameCount).OutTime = Format(OutTime, "00:00:00:00")
+                        bsi(FrameCount).xPos = CInt(CurrentRow(3))
+                        bsi(FrameCount).yPos = CInt(CurrentRow(4))
+                        bsi(FrameCount).OutlineData = CurrentRow(5)
                         ' Columns 6 to 9 are optional crop values. Rows without them get zeros.
                         If CurrentRow.Length > 6 Then
-                            bsi(F).xStart = CInt(CurrentRow(6))
-                            bsi(F).yStart = CInt(CurrentRow(7))
-                            bsi(F).xWidth = CInt(CurrentRow(8))
-                            bsi(F).yHeight = CInt(CurrentRow(9))
+                            bsi(FrameCount).xStart = CInt(CurrentRow(6))
+                            bsi(FrameCount).yStart = CInt(CurrentRow(7))
+                            bsi(FrameCount).xWidth = CInt(CurrentRow(8))
+                            bsi(FrameCount).yHeight = CInt(CurrentRow(9))
                         Else
-                            bsi(F).xStart = 0
-                            bsi(F).yStart = 0
-                            bsi(F).xWidth = 0
-                            bsi(F).yHeight = 0
+                            bsi(FrameCount).xStart = 0
+                            bsi(FrameCount).yStart = 0
+                            bsi(FrameCount).xWidth = 0
+                            bsi(FrameCount).yHeight = 0
                         End If
-                        F += 1
+                        FrameCount += 1
                     Catch ex
                         MsgBox("Failed to read source file: " & ex.Message)
                         ' The first malformed row ends the read. Rows already parsed stay in bsi.
@@ -190,9 +190,9 @@ Public Class Form1
 
     Private Sub ConvertBitmaps()
 
-        Dim TempBitmap As Bitmaps.Matrix
+        Dim BlurMatrix As Bitmaps.Matrix
         Dim BitmapIndex As Integer, BitmapCount As Integer
-        Dim F As Integer
+        Dim Pass As Integer
         Dim FileName As String
         Dim NewBitmap As Bitmap, Bitmap2 As Bitmap
         Dim ImaginaryXScale As Integer, ImaginaryYScale As Integer, ImaginaryHScale As Integer, ImaginaryWScale As Integer
@@ -220,13 +220,13 @@ Public Class Form1
             ' Values outside 0 to 3 call no setter.
             Select Case MatrixType
                 Case 0
-                    TempBitmap.SetLow()
+                    BlurMatrix.SetLow()
                 Case 1
-                    TempBitmap.SetMedium()
+                    BlurMatrix.SetMedium()
                 Case 2
-                    TempBitmap.SetHigh()
+                    BlurMatrix.SetHigh()
                 Case 3
-                    TempBitmap.SetHighest()
+                    BlurMatrix.SetHighest()
             End Select
 
             ImaginaryXScale = (bsi(BitmapIndex).xStart)
@@ -237,8 +237,8 @@ Public Class Form1
             ' Blur is applied only to frames whose outline field is "0". BlurPasses of 0 or less
             ' skips it.
             If bsi(BitmapIndex).OutlineData = "0" Then
-                For F = 1 To BlurPasses
-                    NewBitmap = Bitmaps.BlurBitmapSrc(NewBitmap, TempBitmap, 0, 0, 0, 0)
+                For Pass = 1 To BlurPasses
+                    NewBitmap = Bitmaps.BlurBitmapSrc(NewBitmap, BlurMatrix, 0, 0, 0, 0)
                 Next
             End If
 
@@ -321,8 +321,8 @@ Public Class Form1
     ''' </summary>
     Private Sub ConvertLocalBitmap(ByVal FileName As String)
 
-        Dim TempBitmap As Bitmaps.Matrix
-        Dim F As Integer
+        Dim BlurMatrix As Bitmaps.Matrix
+        Dim Pass As Integer
         Dim LocalBitmap As Bitmap, LocalBitmap2 As Bitmap
 
 
@@ -330,17 +330,17 @@ Public Class Form1
 
         Select Case MatrixType
             Case 0
-                TempBitmap.SetLow()
+                BlurMatrix.SetLow()
             Case 1
-                TempBitmap.SetMedium()
+                BlurMatrix.SetMedium()
             Case 2
-                TempBitmap.SetHigh()
+                BlurMatrix.SetHigh()
             Case 3
-                TempBitmap.SetHighest()
+                BlurMatrix.SetHighest()
         End Select
 
-        For F = 1 To BlurPasses
-            LocalBitmap = Bitmaps.BlurBitmapSrc(LocalBitmap, TempBitmap, 0, 0, 0, 0)
+        For Pass = 1 To BlurPasses
+            LocalBitmap = Bitmaps.BlurBitmapSrc(LocalBitmap, BlurMatrix, 0, 0, 0, 0)
         Next
 
         'copy to new bitmap
