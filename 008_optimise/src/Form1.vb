@@ -195,7 +195,6 @@ Public Class Form1
         Dim Pass As Integer
         Dim FileName As String
         Dim NewBitmap As Bitmap, Bitmap2 As Bitmap
-        Dim ImaginaryXScale As Integer, ImaginaryYScale As Integer, ImaginaryHScale As Integer, ImaginaryWScale As Integer
         Dim SaveFormat As ImageFormat
         Dim ImagePixel As Color
 
@@ -228,11 +227,6 @@ Public Class Form1
                 Case 3
                     BlurMatrix.SetHighest()
             End Select
-
-            ImaginaryXScale = (bsi(BitmapIndex).xStart)
-            ImaginaryYScale = (bsi(BitmapIndex).yStart)
-            ImaginaryHScale = (bsi(BitmapIndex).yHeight)
-            ImaginaryWScale = (bsi(BitmapIndex).xWidth)
 
             ' Blur is applied only to frames whose outline field is "0". BlurPasses of 0 or less
             ' skips it.
