@@ -196,7 +196,6 @@ Public Class Form1
         Dim FileName As String
         Dim NewBitmap As Bitmap, Bitmap2 As Bitmap
         Dim SaveFormat As ImageFormat
-        Dim ImagePixel As Color
 
         BitmapCount = bsi.GetUpperBound(0)
         ' Maximum is one more than the last index, so the bar reaches full only after the loop.
@@ -237,8 +236,6 @@ Public Class Form1
             End If
 
             'copy to new bitmap
-            Bitmap2 = New Bitmap(NewBitmap.Width, NewBitmap.Height, Imaging.PixelFormat.Format32bppArgb)
-
             Bitmap2 = Bitmaps.Make32BitARGB(NewBitmap)
             ' A Bitmap loaded from a file keeps that file locked until disposed, and the result is
             ' later saved to the same path.
@@ -286,8 +283,7 @@ Public Class Form1
             If Is32BitPNG Then
                 ' Pixel (1,1) is taken as the background colour, and every pixel of that colour
                 ' becomes transparent. The bitmap must be at least 2 by 2.
-                ImagePixel = Bitmap2.GetPixel(1, 1)
-                Bitmap2.MakeTransparent(ImagePixel)
+                Bitmap2.MakeTransparent(Bitmap2.GetPixel(1, 1))
             End If
 
             ' The PNG is written beside the source with a .png extension. Otherwise the source
@@ -338,8 +334,6 @@ Public Class Form1
         Next
 
         'copy to new bitmap
-        LocalBitmap2 = New Bitmap(LocalBitmap.Width, LocalBitmap.Height, Imaging.PixelFormat.Format32bppArgb)
-
         LocalBitmap2 = Bitmaps.Make32BitARGB(LocalBitmap)
         LocalBitmap.Dispose()
 
@@ -370,8 +364,6 @@ Public Class Form1
             ProgressBar1.Value = BitmapIndex
             Application.DoEvents()
             LocalBitmap = New Bitmap(FileName)
-            LocalBitmap2 = New Bitmap(LocalBitmap.Width, LocalBitmap.Height, Imaging.PixelFormat.Format32bppArgb)
-
             LocalBitmap2 = Bitmaps.MakeMonoBitmap(Bitmaps.Make32BitARGB(LocalBitmap))
             ' Must be disposed before the save below, which writes to the path this bitmap holds
             ' locked.
