@@ -253,7 +253,7 @@ Public Class Form1
             ' This is reset on every frame so the outline override does not carry into the next
             ' frame.
             If IsMagenta AndAlso bsi(BitmapIndex).OutlineData = "1" Then
-                RescaleFormat = 6
+                RescaleFormat = Drawing2D.InterpolationMode.HighQualityBilinear
             Else
                 RescaleFormat = OriginalRescaleFormat
             End If
