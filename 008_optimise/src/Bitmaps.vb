@@ -190,14 +190,14 @@ Public Module Bitmaps
         Dim ps2 As Integer = ps1 * 2
         Dim sl1 As IntPtr = p1.Scan0
         Dim sl2 As IntPtr = p2.Scan0
-        Dim nOffset As Integer = b.Height * p1.Stride
-        Dim buffer1 As Byte() = New Byte(nOffset - 1) {}
-        Dim buffer2 As Byte() = New Byte(nOffset - 1) {}
-        Marshal.Copy(sl1, buffer1, 0, nOffset)
-        Marshal.Copy(sl2, buffer2, 0, nOffset)
+        Dim byteCount As Integer = b.Height * p1.Stride
+        Dim dst As Byte() = New Byte(byteCount - 1) {}
+        Dim src As Byte() = New Byte(byteCount - 1) {}
+        Marshal.Copy(sl1, dst, 0, byteCount)
+        Marshal.Copy(sl2, src, 0, byteCount)
         ' Bytes left to xStart of the next row once the inner loop has stepped over Width - 2 -
         ' xStart pixels; e.g. Width 100 with stride 300 and xStart 0 gives 300 - 294 = 6.
-        Dim nStride As Integer = ps1 - (b.Width - 2 - xStart) * 3
+        Dim rowStep As Integer = ps1 - (b.Width - 2 - xStart) * 3
         Dim nWidth As Integer = b.Width - 2
         Dim nHeight As Integer = b.Height - 2
         Dim i As Integer = yStart * ps1 + xStart * 3
@@ -207,14 +207,14 @@ Public Module Bitmaps
         ' A positive yEnd replaces the last row bound; zero keeps Height - 2.
         If yEnd > 0 Then nHeight = yEnd
         ' A positive xEnd likewise replaces the last column bound, and the row step follows it.
-        If xEnd > 0 Then nWidth = xEnd : nStride = ps1 - (nWidth - xStart) * 3
+        If xEnd > 0 Then nWidth = xEnd : rowStep = ps1 - (nWidth - xStart) * 3
         ' The filter loop and the copy back run under one module-wide lock, so only one call at a
         ' time does this part.
         SyncLock SyncLockBitmaps
             For y = yStart To nHeight - 1
                 For x = xStart To nWidth - 1
                     'R
-                    res = CInt((buffer2(i + 2) * m.TopLeft + buffer2(i + 5) * m.TopMid + buffer2(i + 8) * m.TopRight + buffer2(i + 2 + ps1) * m.MidLeft + buffer2(i + 5 + ps1) * m.Pixel + buffer2(i + 8 + ps1) * m.MidRight + buffer2(i + 2 + ps2) * m.BottomLeft + buffer2(i + 5 + ps2) * m.BottomMid + buffer2(i + 8 + ps2) * m.BottomRight) / m.Factor + m.Offset)
+                    res = CInt((src(i + 2) * m.TopLeft + src(i + 5) * m.TopMid + src(i + 8) * m.TopRight + src(i + 2 + ps1) * m.MidLeft + src(i + 5 + ps1) * m.Pixel + src(i + 8 + ps1) * m.MidRight + src(i + 2 + ps2) * m.BottomLeft + src(i + 5 + ps2) * m.BottomMid + src(i + 8 + ps2) * m.BottomRight) / m.Factor + m.Offset)
                     ' "/" divides as Double and CInt rounds halves to even. The result is then
                     ' clamped to a byte, since Sharpen's negative weights can push it below 0 or
                     ' above 255. Factor must not be zero: the division then gives infinity or NaN
@@ -222,22 +222,22 @@ Public Module Bitmaps
                     If res < 0 Then res = 0
                     If res > 255 Then res = 255
                     ' i + 3 + ps1 is the middle pixel of the 3x3 window.
-                    buffer1(i + 5 + ps1) = CByte(res)
+                    dst(i + 5 + ps1) = CByte(res)
                     'G
-                    res = CInt((buffer2(i + 1) * m.TopLeft + buffer2(i + 4) * m.TopMid + buffer2(i + 7) * m.TopRight + buffer2(i + 1 + ps1) * m.MidLeft + buffer2(i + 4 + ps1) * m.Pixel + buffer2(i + 7 + ps1) * m.MidRight + buffer2(i + 1 + ps2) * m.BottomLeft + buffer2(i + 4 + ps2) * m.BottomMid + buffer2(i + 7 + ps2) * m.BottomRight) / m.Factor + m.Offset)
+                    res = CInt((src(i + 1) * m.TopLeft + src(i + 4) * m.TopMid + src(i + 7) * m.TopRight + src(i + 1 + ps1) * m.MidLeft + src(i + 4 + ps1) * m.Pixel + src(i + 7 + ps1) * m.MidRight + src(i + 1 + ps2) * m.BottomLeft + src(i + 4 + ps2) * m.BottomMid + src(i + 7 + ps2) * m.BottomRight) / m.Factor + m.Offset)
                     If res < 0 Then res = 0
                     If res > 255 Then res = 255
-                    buffer1(i + 4 + ps1) = CByte(res)
+                    dst(i + 4 + ps1) = CByte(res)
                     'B
-                    res = CInt((buffer2(i + 0) * m.TopLeft + buffer2(i + 3) * m.TopMid + buffer2(i + 6) * m.TopRight + buffer2(i + 0 + ps1) * m.MidLeft + buffer2(i + 3 + ps1) * m.Pixel + buffer2(i + 6 + ps1) * m.MidRight + buffer2(i + 0 + ps2) * m.BottomLeft + buffer2(i + 3 + ps2) * m.BottomMid + buffer2(i + 6 + ps2) * m.BottomRight) / m.Factor + m.Offset)
+                    res = CInt((src(i + 0) * m.TopLeft + src(i + 3) * m.TopMid + src(i + 6) * m.TopRight + src(i + 0 + ps1) * m.MidLeft + src(i + 3 + ps1) * m.Pixel + src(i + 6 + ps1) * m.MidRight + src(i + 0 + ps2) * m.BottomLeft + src(i + 3 + ps2) * m.BottomMid + src(i + 6 + ps2) * m.BottomRight) / m.Factor + m.Offset)
                     If res < 0 Then res = 0
                     If res > 255 Then res = 255
-                    buffer1(i + 3 + ps1) = CByte(res)
+                    dst(i + 3 + ps1) = CByte(res)
                     i += 3
                 Next
-                i += nStride
+                i += rowStep
             Next
-            Marshal.Copy(buffer1, 0, sl1, nOffset)
+            Marshal.Copy(dst, 0, sl1, byteCount)
         End SyncLock
         b.UnlockBits(p1)
         buf.UnlockBits(p2)
@@ -255,9 +255,9 @@ Public Module Bitmaps
     Public Function BlurBitmapSrc32(ByVal b As Bitmap, ByVal m As Matrix, Optional ByVal xStart As Integer = 0, Optional ByVal yStart As Integer = 0, Optional ByVal xEnd As Integer = 0, Optional ByVal yEnd As Integer = 0) As Bitmap
         Dim data As BitmapData = b.LockBits(New Rectangle(0, 0, b.Width, b.Height), ImageLockMode.ReadWrite, PixelFormat.Format32bppArgb)
         Dim ps As Integer = data.Stride
-        Dim nOffset As Integer = b.Height * ps
-        Dim src As Byte() = New Byte(nOffset - 1) {}
-        Marshal.Copy(data.Scan0, src, 0, nOffset)
+        Dim byteCount As Integer = b.Height * ps
+        Dim src As Byte() = New Byte(byteCount - 1) {}
+        Marshal.Copy(data.Scan0, src, 0, byteCount)
         Dim dst As Byte() = CType(src.Clone(), Byte())
         Dim weights As Integer() = {m.TopLeft, m.TopMid, m.TopRight, m.MidLeft, m.Pixel, m.MidRight, m.BottomLeft, m.BottomMid, m.BottomRight}
         Dim nWidth As Integer = If(xEnd > 0, Math.Min(xEnd, b.Width - 2), b.Width - 2)
@@ -284,7 +284,7 @@ Public Module Bitmaps
                     dst(i + 3) = CByte(Math.Min(255, Math.Max(0, CInt(a / m.Factor + m.Offset))))
                 Next
             Next
-            Marshal.Copy(dst, 0, data.Scan0, nOffset)
+            Marshal.Copy(dst, 0, data.Scan0, byteCount)
         End SyncLock
         b.UnlockBits(data)
         Return b
