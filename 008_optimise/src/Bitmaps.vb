@@ -313,7 +313,6 @@ Public Module Bitmaps
         Dim clrBG As Color = b.GetPixel(1, 1)
         clrBG = Color.FromArgb(243, 243, 243)
         Dim data As System.Drawing.Imaging.BitmapData = b.LockBits(New Rectangle(0, 0, b.Width, b.Height), System.Drawing.Imaging.ImageLockMode.ReadWrite, Imaging.PixelFormat.Format32bppArgb)
-        Dim stride As Integer = data.Stride
 
         Dim bytes As Integer = data.Stride * b.Height
         Dim p As System.IntPtr = data.Scan0
@@ -390,9 +389,7 @@ Public Module Bitmaps
     End Function
 
     Public Function SetAlphaLevelsMagenta(b As Bitmap) As Bitmap
-        Dim clrBG As Color = b.GetPixel(0, 0)
         Dim data As System.Drawing.Imaging.BitmapData = b.LockBits(New Rectangle(0, 0, b.Width, b.Height), System.Drawing.Imaging.ImageLockMode.ReadWrite, Imaging.PixelFormat.Format32bppArgb)
-        Dim stride As Integer = data.Stride
 
         Dim bytes As Integer = data.Stride * b.Height
         Dim p As System.IntPtr = data.Scan0
@@ -402,7 +399,6 @@ Public Module Bitmaps
         For i = 0 To bytes - 4 Step 4
             ' Runs for every pixel, letting the UI process messages during the loop.
             Application.DoEvents()
-            Dim clr As Color = Color.FromArgb(rgbValues(i + 3), rgbValues(i + 2), rgbValues(i + 1), rgbValues(i))
             ' Matches exact blue, green, red bytes regardless of alpha.
             If rgbValues(i) = 1 And rgbValues(i + 1) = 3 And rgbValues(i + 2) = 5 Then
                 rgbValues(i) = 255 'blue
@@ -425,9 +421,7 @@ Public Module Bitmaps
     End Function
 
     Public Function SetMagentaBG(b As Bitmap) As Bitmap
-        Dim clrBG As Color = b.GetPixel(0, 0)
         Dim data As System.Drawing.Imaging.BitmapData = b.LockBits(New Rectangle(0, 0, b.Width, b.Height), System.Drawing.Imaging.ImageLockMode.ReadWrite, Imaging.PixelFormat.Format32bppArgb)
-        Dim stride As Integer = data.Stride
 
         Dim bytes As Integer = data.Stride * b.Height
         Dim p As System.IntPtr = data.Scan0
@@ -452,9 +446,7 @@ Public Module Bitmaps
     End Function
 
     Public Function SetDarkBG(b As Bitmap) As Bitmap
-        Dim clrBG As Color = b.GetPixel(0, 0)
         Dim data As System.Drawing.Imaging.BitmapData = b.LockBits(New Rectangle(0, 0, b.Width, b.Height), System.Drawing.Imaging.ImageLockMode.ReadWrite, Imaging.PixelFormat.Format32bppArgb)
-        Dim stride As Integer = data.Stride
 
         Dim bytes As Integer = data.Stride * b.Height
         Dim p As System.IntPtr = data.Scan0
